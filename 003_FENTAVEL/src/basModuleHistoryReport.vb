@@ -1,0 +1,165 @@
+Imports ADODB
+Imports System.ComponentModel
+Module basModuleHistoryReport
+    ''' <summary>
+    ''' For each id, reads that object's audit rows ordered by event date and maps event codes to
+    ''' names. The results are returned in one collection.
+    ''' </summary>
+    Public Function GenerateModuleHistoryReports(ByVal n As clsHistoryReportArgs, ByVal worker As BackgroundWorker, ByVal e As DoWorkEventArgs) As Collection
+        Dim rptcollection As Collection = Nothing, i As Integer
+        Dim rptitem As clsHistory = Nothing, maxcnt As Integer, locqual As String
+        Dim rsCAARD As DataSet = Nothing, varID As String       'locPassSCR
+        Dim locLine As String, progress As Integer = 0, rptid As String = Nothing
+        ' define collection object
+        ' New collection
+
+        i = 0
+        On Error GoTo DB_ERROR
+
+
+        rptcollection = New Collection
+        GenerateModuleHistoryReports = Nothing
+        For varIndex As Integer = LBound(n.ObjectIDs) To UBound(n.ObjectIDs)
+            If worker.CancellationPending = True Then
+                e.Cancel = True
+                Exit For
+            Else
+                rptid = n.ObjectIDs(varIndex)
+                worker.ReportProgress(progress, "Processing ")
+
+                ' ObjectType names both the table and, through varID, its key column.
+                Select Case n.ObjectType
+                    Case "FACILITY"
+                        varID = "facilityid"
+                    Case "PATIENT"
+                        varID = "fu_patid"
+                    Case "EMPLOYEE"
+                        varID = "logname"
+                    Case "ASSESSMENT"
+                        varID = "qid"
+                    Case Else
+                        varID = vbNullString
+                        ' An unknown type returns Nothing and drops rows already gathered.
+                        Exit Function
+                End Select
+
+                ' The id is quoted with doubled quotes. ObjectType goes in unquoted, and only the
+                ' four types above reach this line.
+                rsCAARD = Transaction.OpenRecordset("SELECT * FROM " & n.ObjectType & " WHERE " & varID & " = " & "'" & Replace(n.ObjectIDs(varIndex) & vbNullString, "'", "''") & "' ORDER BY EVENT_DATE", ModuleTrackConn)
+
+                If rsCAARD.Tables("BASE").Rows.Count > 0 Then
+
+                    For l As Integer = 0 To rsCAARD.Tables("BASE").Rows.Count - 1
+
+                        With rsCAARD.Tables("BASE").Rows(l)
+
+                            rptitem = New clsHistory
+
+                            '********************************
+                            'eventid - lookup table conversion to readable event
+                            rptitem.EventID = .Item("EVENT_ID").ToString
+
+                            ' The string is compared as a number. An empty EVENT_ID fails the
+                            ' conversion and goes to DB_ERROR. Codes 6–9 and 23 map to UNKNOWN.
+                            Select Case rptitem.EventID
+                                Case 1
+                                    rptitem.EventName = "PAT_ADD"
+                                Case 2
+                                    rptitem.EventName = "PAT_DEL"
+                                Case 3
+                                    rptitem.EventName = "PAT_EDIT"
+                                Case 4
+                                    rptitem.EventName = "FAC_EDIT"
+                                Case 5
+                                    rptitem.EventName = "AGT_EDIT"
+                                Case 10
+                                    rptitem.EventName = "PAT_ARCH"
+                                Case 11
+                                    rptitem.EventName = "PAT_HIDE"
+                                Case 12
+                                    rptitem.EventName = "PAT_DISP"
+                                Case 13
+                                    rptitem.EventName = "ASMT_ADD"
+                                Case 14
+                                    rptitem.EventName = "ASMT_EDIT"
+                                Case 15
+                                    rptitem.EventName = "ASMT_DEL"
+                                Case 16
+                                    rptitem.EventName = "ASMT_HIDE"
+                                Case 17
+                                    rptitem.EventName = "ASMT_DISP"
+                                Case 18
+                                    rptitem.EventName = "ASMT_VIEW"
+                                Case 19
+                                    rptitem.EventName = "ASMT_MOD"
+                                Case 20
+                                    rptitem.EventName = "ASMT_INACT"
+                                Case 21
+                                    rptitem.EventName = "ASMT_EXPT"
+                                Case 22
+                                    rptitem.EventName = "ASMT_COMP"
+                                Case 24
+                                    rptitem.EventName = "ASMT_DONE"
+
+                                Case 25
+                                    rptitem.EventName = "EMP_ADD"
+                                Case 26
+                                    rptitem.EventName = "EMP_DEL"
+                                Case 27
+                                    rptitem.EventName = "EMP_EDIT"
+                                Case 28
+                                    rptitem.EventName = "PAT_REST"
+                                Case Else
+                                    rptitem.EventName = "UNKNOWN"
+                            End Select
+
+                            rptitem.Occurrence = .Item("OCCURRENCE") & vbNullString
+                            rptitem.UserID = .Item("USERNAME") & vbNullString
+
+
+                            rptitem.Additional = .Item("TAG") & vbNullString
+                            rptitem.EventDate = .Item("EVENT_DATE") & vbNullString
+
+                            '********************************
+
+                            i += 1
+                            ' The key is the running count across all ids, so keys never repeat.
+                            rptcollection.Add(rptitem, i)
+                            rptitem = Nothing
+
+                        End With
+
+                    Next l
+                End If
+
+
+                rsCAARD.Dispose()
+
+
+                ' Fraction of ids done. For example, 1 of 3 gives 33.
+                progress = ((varIndex + 1) / (UBound(n.ObjectIDs) + 1)) * 100
+                worker.ReportProgress(progress)
+
+            End If
+
+        Next varIndex
+
+        GenerateModuleHistoryReports = rptcollection
+        Exit Function
+
+
+' With ShowErrors on, the message is shown and the function ends, returning Nothing. With
+' ShowErrors off, execution continues after the failing statement.
+DB_ERROR:
+        If ShowErrors = True Then
+            Share.MsgBox("An error has occurred in sub GenerateModuleHistoryReports.  Please see your System Administrator." & vbNewLine & "Error:" & Err.Description & " (" & Trim(Str(Err.Number)) & ")", MessageBoxIcon.Hand)
+        Else
+            Resume Next
+        End If
+
+
+        If rsCAARD IsNot Nothing Then
+            rsCAARD.Dispose()
+        End If
+    End Function
+End Module

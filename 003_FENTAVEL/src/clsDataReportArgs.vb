@@ -1,0 +1,5 @@
+Imports System
+Public Class clsDataReportArgs
+    Public prn_qids() As String
+    Public OptionsSelected As Collection
+End Class

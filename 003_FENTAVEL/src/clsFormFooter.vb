@@ -1,0 +1,4 @@
+Public Class clsFormFooter
+    Public FacName As String
+    Public FacMdcrProv As String
+End Class

@@ -1,0 +1,4 @@
+Public Class clsHistoryReportArgs
+    Public ObjectIDs() As String
+    Public ObjectType As String
+End Class

@@ -1,0 +1,7 @@
+Public Class clsModuleConfig
+
+    Public VersionID As String
+    Public VersionDate As String
+    Public DictionaryDate As String
+
+End Class

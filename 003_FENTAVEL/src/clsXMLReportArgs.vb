@@ -1,0 +1,5 @@
+Imports System
+Public Class clsXMLReportArgs
+    Public SelectedQID As String
+    Public OptionsSelected As Collection
+End Class

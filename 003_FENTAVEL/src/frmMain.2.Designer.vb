@@ -1,0 +1,63 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Public WithEvents archPatient_button As System.Windows.Forms.Button
+    Public WithEvents addPatient_Button As System.Windows.Forms.Button
+    Public WithEvents patientDBList As System.Windows.Forms.ListView
+    Public WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Public WithEvents correctAss_button As System.Windows.Forms.Button
+    Public WithEvents patientNameLabel As System.Windows.Forms.Label
+    Public WithEvents readOnlyCheckbox As System.Windows.Forms.CheckBox
+    Public WithEvents hiddenAssCheckbox As System.Windows.Forms.CheckBox
+    Public WithEvents addAss_button As System.Windows.Forms.Button
+    Public WithEvents Exit_button As System.Windows.Forms.Button
+    Public WithEvents assDBList As System.Windows.Forms.ListView
+    Public WithEvents EnterData_Button As System.Windows.Forms.Button
+    Public WithEvents CMG_button As System.Windows.Forms.Button
+    Public WithEvents PrintForms_button As System.Windows.Forms.Button
+    Public WithEvents printReport_button As System.Windows.Forms.Button
+    Public WithEvents Panel2 As System.Windows.Forms.Panel
+    Public WithEvents Panel5 As System.Windows.Forms.Panel
+    Public WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+    Public WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
+    Public WithEvents ToolStripButton3 As System.Windows.Forms.ToolStripButton
+    Public WithEvents ToolStripButton4 As System.Windows.Forms.ToolStripButton
+    Public WithEvents Panel4 As System.Windows.Forms.Panel
+    Public WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Public WithEvents TestingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents TestingToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents TestingToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents TestingToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents UserListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ViewPrintReportsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents PrintAssessmentsFromFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ImportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ExportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents HideDisplayAssessmentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents HideToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents DeleteAssessmentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents AdministrationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MaintainFacilityDatabaseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MaintainFacilityDatabaseToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MaintainPatientDatabaseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ListOpenAssessmentsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ResetOpenStatusToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ArchiveSetupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents TrackingSetupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents PreferencesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents GeneralHelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripButton5 As System.Windows.Forms.ToolStripButton
+    Public WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents OptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+
+End Class

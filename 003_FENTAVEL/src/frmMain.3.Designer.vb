@@ -1,0 +1,53 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents AdministrationToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents HelpToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents GetHelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents AboutToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Public WithEvents logOff As System.Windows.Forms.ToolStripButton
+    Public WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ViewPrintReportsBtn As System.Windows.Forms.ToolStripButton
+    Public WithEvents printAssessments As System.Windows.Forms.ToolStripButton
+    Public WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ImportBtn As System.Windows.Forms.ToolStripButton
+    Public WithEvents ExportBtn As System.Windows.Forms.ToolStripButton
+    Public WithEvents toolBarImpExSeperator As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents HideDisplayAss As System.Windows.Forms.ToolStripButton
+    Public WithEvents HideAllAss As System.Windows.Forms.ToolStripButton
+    Public WithEvents deleteAss As System.Windows.Forms.ToolStripButton
+    Public WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents maintainEmpDB As System.Windows.Forms.ToolStripButton
+    Public WithEvents maintainFacilityDB As System.Windows.Forms.ToolStripButton
+    Public WithEvents maintainPatient As System.Windows.Forms.ToolStripButton
+    Public WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents helpToolButton As System.Windows.Forms.ToolStripButton
+    Public WithEvents exitToolButton As System.Windows.Forms.ToolStripButton
+    Public WithEvents menuOpenArchive As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ExitToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents LogOffOnToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents UserListToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ViewPrintReportsToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents PrintAssessmentsFromFileToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents menuHideDisplayAss As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuHideAllAss As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuDeleteSeperator As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents menuDeleteAss As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuEmp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MaintainDatabaseToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MaintainDatabaseToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ListOpenAssessmentsToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuReset As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator16 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ArchiveSetupToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuTracking As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuPref As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Public WithEvents menuImpExpSep As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents menuImport As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuExport As System.Windows.Forms.ToolStripMenuItem
+End Class
