@@ -5,6 +5,72 @@ Partial Module basIRFPAIValidate
     ''' </summary>
     Private Const IRFPAISTRINGLENGTH_CRLF As Integer = 1260
 
+#Region "Validate IRF-PAI Header"
+    ''' <summary>
+    ''' Checks the header record as the trailer check does: the record type, the filler and the data end
+    ''' character, then each facility field: a value is required unless its range allows spaces (SP), a
+    ''' DATE field must hold a valid YYYYMMDD date and a STATE field a valid state code.
+    ''' </summary>
+    Public Function Errorcheck_IRF_PAI_Header(ByVal locdatastring As String, ByVal IRFPAI_header_set As Collection, ByVal loc_IRFPAI_error_set As Collection)
+        On Error GoTo ErrorHandler
+
+        Dim i As Integer
+        Dim loc_string As String
+
+        If Not (Len(locdatastring) = IRFPAISTRINGLENGTH Or Len(locdatastring) = IRFPAISTRINGLENGTH_CRLF) Then
+            Call Build_Error_Collection(Nothing, -1, "The IRF-PAI header string is not the correct byte length.", "FATAL", _
+            loc_IRFPAI_error_set, Nothing, Nothing)
+        End If
+
+        For i = 1 To IRFPAI_header_set.Count
+            loc_string = Mid(locdatastring, IRFPAI_header_set(i).start_pos, IRFPAI_header_set(i).IRFPAIlen)
+
+            Select Case IRFPAI_header_set(i).location
+                Case "REC_ID"
+                    If Not loc_string = IRFPAIHEADER Then
+                        Call Build_Error_Collection(IRFPAI_header_set(i).location, -1, "The header REC_ID is incorrect.", "FATAL", _
+                        loc_IRFPAI_error_set, Nothing, Nothing)
+                    End If
+                Case "FILLER1"
+                    If Not Trim(loc_string) = Nothing Then
+                        Call Build_Error_Collection(IRFPAI_header_set(i).location, -1, "The header filler field must be blank.", "FATAL", _
+                        loc_IRFPAI_error_set, Nothing, Nothing)
+                    End If
+                Case "DATA_END"
+                    If Not Trim(loc_string) = "%" Then
+                        Call Build_Error_Collection(IRFPAI_header_set(i).location, -1, "The Data End character must be '%'.", "ERROR", _
+                        loc_IRFPAI_error_set, Nothing, Nothing)
+                    End If
+                Case Else
+                    If Trim(loc_string) = Nothing Then
+                        If InStr(UCase(IRFPAI_header_set(i).range), "SP") = 0 Then
+                            Call Build_Error_Collection(IRFPAI_header_set(i).location, -1, "A value is required for the header field " & IRFPAI_header_set(i).form_desc & ".", "ERROR", _
+                            loc_IRFPAI_error_set, Nothing, Nothing)
+                        End If
+                    ElseIf Trim(IRFPAI_header_set(i).fld_type) = "DATE" Then
+                        If Not CustomIsDate(Mid(loc_string, 5, 2) & "/" & Mid(loc_string, 7, 2) & "/" & Mid(loc_string, 1, 4)) Then
+                            Call Build_Error_Collection(IRFPAI_header_set(i).location, -1, "The header field " & IRFPAI_header_set(i).form_desc & " is not a valid date. (" & loc_string & ")", "ERROR", _
+                            loc_IRFPAI_error_set, Nothing, Nothing)
+                        End If
+                    ElseIf InStr(UCase(IRFPAI_header_set(i).range), "STATE") > 0 Then
+                        If Not IsState(Trim(loc_string)) Then
+                            Call Build_Error_Collection(IRFPAI_header_set(i).location, -1, "The header field " & IRFPAI_header_set(i).form_desc & " is not a valid state code. (" & loc_string & ")", "ERROR", _
+                            loc_IRFPAI_error_set, Nothing, Nothing)
+                        End If
+                    End If
+            End Select
+        Next i
+
+        Errorcheck_IRF_PAI_Header = True
+
+Exit Function
+ErrorHandler:
+    Exit Function
+
+    End Function
+
+#End Region
+
 #Region "Validate IRF-PAI Trailer"
     ''' <summary>
     ''' Every check runs even after a fatal error, so one record can report several problems. True

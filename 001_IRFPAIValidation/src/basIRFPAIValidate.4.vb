@@ -102,6 +102,11 @@ test_IsUpperCase_error:
 		
 	End Function
 	
+	Private Function IsLeftJustified(ByVal cString As String) As Boolean
+		'this function returns whether the string starts in its first column
+		IsLeftJustified = Left(cString, 1) <> Space(1)
+	End Function
+	
 	Private Function IsState(ByVal locstate As String) As Boolean
 		'if state found in the list of valid states, return true
 		

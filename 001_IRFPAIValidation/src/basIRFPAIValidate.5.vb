@@ -42,7 +42,7 @@ Partial Module basIRFPAIValidate
 
         Dim lclupload As New clsIRFPAIValidate
         ' Only the three collections are kept; the loader object is released straight after.
-        lclupload.LoadCollections(QualifyPath(apppath) & "IRFDICT.MDB", Nothing)
+        lclupload.LoadCollections("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & QualifyPath(apppath) & "IRFDICT.MDB", Nothing)
         var_array = lclupload.IRFPAIVars
         header_array = lclupload.HeaderVars
         trailer_array = lclupload.TrailerVars
@@ -68,14 +68,14 @@ Partial Module basIRFPAIValidate
                     loopcount = errorarray.Count
                     On Error GoTo ErrBranch
                     If loopcount > -1 Then
-                        Write(outseq, "Error(s) for a header record (Line " & Trim(Str(inrecnum)) & "):")
+                        WriteLine(outseq, "Error(s) for a header record (Line " & Trim(Str(inrecnum)) & "):")
                         If errorarray.Count = 0 Then
-                            Write(outseq, "   None")
+                            WriteLine(outseq, "   None")
                         End If
                         For loopcount = 1 To errorarray.Count
-                            Write(outseq, "   " & errorarray(loopcount).errorstring)
+                            WriteLine(outseq, "   " & errorarray(loopcount).errorstring)
                         Next loopcount
-                        Write(outseq)
+                        WriteLine(outseq)
                     End If
                     header_count = header_count + 1
                     record_count = record_count + 1
@@ -92,14 +92,14 @@ Partial Module basIRFPAIValidate
                     loopcount = errorarray.Count
                     On Error GoTo ErrBranch
                     If loopcount > -1 Then
-                        Write(outseq, "Error(s) for a trailer record.  (Line " & Trim(Str(inrecnum)) & "):")
+                        WriteLine(outseq, "Error(s) for a trailer record.  (Line " & Trim(Str(inrecnum)) & "):")
                         If errorarray.Count = 0 Then
-                            Write(outseq, Space(3) & "None")
+                            WriteLine(outseq, Space(3) & "None")
                         End If
                         For loopcount = 1 To errorarray.Count
-                            Write(outseq, Space(3) & errorarray(loopcount).errorstring)
+                            WriteLine(outseq, Space(3) & errorarray(loopcount).errorstring)
                         Next loopcount
-                        Write(outseq)
+                        WriteLine(outseq)
                     End If
                 Else
                     ' Both B2 and X2 records reach this branch and are counted as assessment
@@ -120,24 +120,24 @@ Partial Module basIRFPAIValidate
                     On Error GoTo ErrBranch
                     If loopcount > -1 Then
                         ' Characters 167 to 184 label the assessment in the report heading.
-                        Write(outseq, "Error(s) for an assessment record.  (" & Trim(Mid(datastring, 167, 18)) & ", line " & Trim(Str(inrecnum)) & "):")
+                        WriteLine(outseq, "Error(s) for an assessment record.  (" & Trim(Mid(datastring, 167, 18)) & ", line " & Trim(Str(inrecnum)) & "):")
                         If errorarray.Count = 0 Then
-                            Write(outseq, Space(3) & "None")
+                            WriteLine(outseq, Space(3) & "None")
                         End If
                         For loopcount = 1 To errorarray.Count
-                            Write(outseq, Space(3) & Trim(errorarray(loopcount).errorstring))
+                            WriteLine(outseq, Space(3) & Trim(errorarray(loopcount).errorstring))
                         Next loopcount
-                        Write(outseq)
+                        WriteLine(outseq)
                     End If
                 End If
             End If
             inrecnum = inrecnum + 1
         Loop
         ' The total is always equal to record_count.
-        Write(outseq, "Error Check Complete.  Checked " & Trim(Str(header_count + assess_count + trailer_count)) & " records.")
-        Write(outseq, "  Header records checked=" & Trim(Str(header_count)))
-        Write(outseq, "  Data records checked=" & Trim(Str(assess_count)))
-        Write(outseq, "  Trailer records checked=" & Trim(Str(trailer_count)))
+        WriteLine(outseq, "Error Check Complete.  Checked " & Trim(Str(header_count + assess_count + trailer_count)) & " records.")
+        WriteLine(outseq, "  Header records checked=" & Trim(Str(header_count)))
+        WriteLine(outseq, "  Data records checked=" & Trim(Str(assess_count)))
+        WriteLine(outseq, "  Trailer records checked=" & Trim(Str(trailer_count)))
 
         FileClose(inseq)
 

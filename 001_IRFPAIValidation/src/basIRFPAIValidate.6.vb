@@ -260,4 +260,46 @@ ErrorHandler:
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' Checks one data record: parses it into IRFPAI_vars when buildset is set (otherwise .data is already
+    ''' filled), marks the fields that may stay blank, checks every field, then the order of the birth,
+    ''' admission, assessment and discharge dates. The spacing of the assessment date is only a warning and
+    ''' is checked when show_warn is set. Errors are appended to loc_IRFPAI_error_set.
+    ''' </summary>
+    Public Function Errorcheck_IRF_PAI(ByVal locdatastring As String, ByVal IRFPAI_vars As Collection, ByVal loc_IRFPAI_error_set As Collection, _
+    ByVal buildset As Boolean, ByVal IgnoreValueShouldBeBlank As Boolean, ByVal show_warn As Boolean, ByVal AdmCompOnAsmt As Boolean, _
+    ByVal IgnoreExtraData As Boolean)
+        On Error GoTo ErrorHandler
+
+        Dim i As Integer
+
+        If buildset Then
+            Call Build_IRF_PAI_Rset_Data_From_String(locdatastring, IRFPAI_vars, IgnoreExtraData)
+        End If
+
+        ' The skip marks of the previous record are cleared before this record's are set.
+        For i = 1 To IRFPAI_vars.Count
+            IRFPAI_vars(i).skipme = Nothing
+        Next i
+        Call InitIRF_PAISkips(IRFPAI_vars, locdatastring, AdmCompOnAsmt)
+
+        Call Validate_IRF_PAI_Data(IRFPAI_vars, loc_IRFPAI_error_set, IgnoreValueShouldBeBlank, IgnoreExtraData)
+
+        Call DateCheck(IRFPAI_vars, "6", "12", IRFPAI_vars("6").form_desc, IRFPAI_vars("12").form_desc, IRFPAI_vars("6").data, IRFPAI_vars("12").data, loc_IRFPAI_error_set, ">=", False)
+        Call DateCheck(IRFPAI_vars, "12", "13", IRFPAI_vars("12").form_desc, IRFPAI_vars("13").form_desc, IRFPAI_vars("12").data, IRFPAI_vars("13").data, loc_IRFPAI_error_set, ">=", False)
+        Call DateCheck(IRFPAI_vars, "12", "40", IRFPAI_vars("12").form_desc, IRFPAI_vars("40").form_desc, IRFPAI_vars("12").data, IRFPAI_vars("40").data, loc_IRFPAI_error_set, ">=", False)
+        If show_warn Then
+            Call DateCheck2(IRFPAI_vars, "12", "13", IRFPAI_vars("12").form_desc, IRFPAI_vars("13").form_desc, IRFPAI_vars("12").data, IRFPAI_vars("13").data, loc_IRFPAI_error_set, 3, "WITHIN")
+        End If
+
+        Errorcheck_IRF_PAI = True
+        Exit Function
+
+ErrorHandler:
+        If Not suppress_messages Then
+            MsgBox(Err.Description)
+        End If
+
+    End Function
 End Module

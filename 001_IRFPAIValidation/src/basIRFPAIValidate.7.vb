@@ -143,11 +143,11 @@ ErrorHandler:
 
         ' If either date does not parse, no overlap check runs.
         If IsDate(locprevious_date) And IsDate(loctest_date) Then
-            ' "*" is the wildcard for this LIKE, and quotes are doubled. The current case,
+            ' "%" is the wildcard for this LIKE, and quotes are doubled. The current case,
             ' corrected rows and corr_num 99 are excluded.
             rs_utility_tracks = Transaction.OpenRecordset("select irf12, irf40, irf13 from " & module_name & _
                                                           " where qid like '" & Replace(locHRR, "'", "''") & _
-                                                          "-*' and qid <> '" & Replace(currentcase, "'", "''") & _
+                                                          "-%' and qid <> '" & Replace(currentcase, "'", "''") & _
                                                           "' and corrected is null and corr_num <> '99'", _
                                                         module_data_conn)
             If rs_utility_tracks.Tables("BASE").Rows.Count > 0 Then

@@ -41,8 +41,6 @@ Partial Module basIRFPAIValidate
                 needit = Trim(IRFPAI_vars(cntr).fieldname) = "CNT_FILLER" Or Trim(IRFPAI_vars(cntr).fieldname) = "FILLER_END"
 
                 If needit Or InStr(UCase(IRFPAI_vars(cntr).fieldname), "CMS_OTH") > 0 Then
-                    'Good stuff
-                Else
                     datachunk = Nothing
                 End If
 

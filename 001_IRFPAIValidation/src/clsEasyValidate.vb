@@ -25,7 +25,7 @@ Public Class clsEasyValidate
     ''' record. The dictionary is reloaded from IRFDICT.MDB on every call, and the trailer check
     ''' gets record number -1.
     ''' </summary>
-    Public Function EasyIRFPAIErrorCheck(ByVal DataString As String, ByVal Path_To_IRFPAIDICT_MDB As String, ByVal Path_To_Application As String, ByVal Ignored_Values_Not_Blank_That_Should_Be As Boolean, ByVal Include_Warnings As Boolean, ByVal Return_Array_Error_Text() As String, ByVal Return_Array_Error_Type() As String, ByVal Public_SAPI As Boolean) As Object
+    Public Function EasyIRFPAIErrorCheck(ByVal DataString As String, ByVal Path_To_IRFPAIDICT_MDB As String, ByVal Path_To_Application As String, ByVal Ignored_Values_Not_Blank_That_Should_Be As Boolean, ByVal Include_Warnings As Boolean, ByRef Return_Array_Error_Text() As String, ByRef Return_Array_Error_Type() As String, ByVal Public_SAPI As Boolean) As Object
         Dim counter As Integer
         Dim locHeaderVars, locTrailerVars, locIRFPAIVars, locErrorSet As Collection
         Dim newUpper As Integer
@@ -38,7 +38,7 @@ Public Class clsEasyValidate
         ' locIRFPAIVars was just set to Nothing, so this branch always runs.
         If locIRFPAIVars Is Nothing Then
             MyIRFPAIObject = New clsIRFPAIValidate
-            MyIRFPAIObject.LoadCollections(QualifyPath(Path_To_IRFPAIDICT_MDB) & "IRFDICT.MDB", Nothing)
+            MyIRFPAIObject.LoadCollections("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & QualifyPath(Path_To_IRFPAIDICT_MDB) & "IRFDICT.MDB", Nothing)
         End If
 
         If Mid(DataString, 1, 2) = "A2" Then
@@ -75,7 +75,7 @@ Public Class clsEasyValidate
         suppress_messages = False
     End Function
 
-    Public Function EasyIRFPAIErrorCheck2(ByVal DataString As String, ByVal Path_To_IRFPAIDICT_MDB As String, ByVal Path_To_Application As String, ByVal Ignored_Values_Not_Blank_That_Should_Be As Boolean, ByVal Include_Warnings As Boolean, ByVal Return_Array_Error_Text() As String, ByVal Return_Array_Error_Type() As String, ByVal SkipHeaderCheck As Boolean, ByVal IgnoreExtraData As Boolean, ByVal Public_SAPI As Boolean) As Object
+    Public Function EasyIRFPAIErrorCheck2(ByVal DataString As String, ByVal Path_To_IRFPAIDICT_MDB As String, ByVal Path_To_Application As String, ByVal Ignored_Values_Not_Blank_That_Should_Be As Boolean, ByVal Include_Warnings As Boolean, ByRef Return_Array_Error_Text() As String, ByRef Return_Array_Error_Type() As String, ByVal SkipHeaderCheck As Boolean, ByVal IgnoreExtraData As Boolean, ByVal Public_SAPI As Boolean) As Object
         Dim counter As Integer
         Dim locHeaderVars, locTrailerVars, locIRFPAIVars, locErrorSet As Collection
         Dim newUpper As Integer
@@ -90,7 +90,7 @@ Public Class clsEasyValidate
 
         If locIRFPAIVars Is Nothing Then
             MyIRFPAIObject = New clsIRFPAIValidate
-            MyIRFPAIObject.LoadCollections(QualifyPath(Path_To_IRFPAIDICT_MDB) & "IRFDICT.MDB", Nothing)
+            MyIRFPAIObject.LoadCollections("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & QualifyPath(Path_To_IRFPAIDICT_MDB) & "IRFDICT.MDB", Nothing)
         End If
 
         If Mid(DataString, 1, 2) = "A2" Then

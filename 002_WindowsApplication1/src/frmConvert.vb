@@ -145,7 +145,7 @@ Public Class frmConvert
         holdindx = 0
         For indx = 1 To Len(locstr)
             liter = Mid(locstr, indx, 1)
-            If liter = "\" Then
+            If liter = "\" Or liter = "/" Then
                 holdindx = indx
             ElseIf liter = Space(1) Then
             End If
