@@ -243,7 +243,7 @@ L1:
 
     Dim lmonth, lday, lyear As Integer
     lmonth = Month(thedate)
-    lday = Day(thedate)
+    lday = Microsoft.VisualBasic.DateAndTime.Day(thedate)
     lyear = Year(thedate)
     IsHoliday = True
     Select Case lmonth

@@ -155,7 +155,7 @@ MyError:
                 s.screenname = T.Tables.Item("BASE").Rows(z).Item("screenname")
                 s.id = s.screenname
                 s.title = T.Tables.Item("BASE").Rows(z).Item("title")
-                Screens.Add(Obj:=s, _
+                Screens.Add(Item:=s, _
                             Key:=UCase(Trim(s.screenname)))
                 s = Nothing
             Next z
@@ -198,7 +198,7 @@ MyError:
                     s.skipme = T.Tables.Item("BASE").Rows(z).Item("skipme")
                     s.screenlevel = T.Tables.Item("BASE").Rows(z).Item("screenlevel")
                     s.id = s.screenname
-                    Screens.Add(Obj:=s, _
+                    Screens.Add(Item:=s, _
                                 Key:=UCase(s.id & ""))
                     s = Nothing
                 End If
@@ -313,7 +313,7 @@ MyError:
                                                 NEWRecordSet.zobjAdapter, _
                                                 NEWRecordSet.zSQLCommand, _
                                                 NEWRecordSet.zDataTable)
-            ScreensetRecordSets.Add(Obj:=NEWRecordSet, Key:=UCase(Trim(NEWRecordSet.pcfile)))
+            ScreensetRecordSets.Add(Item:=NEWRecordSet, Key:=UCase(Trim(NEWRecordSet.pcfile)))
 
             'QUICK REALIZED if user creates pc file and forgets to fill in screen....bomb
             If manual Then
@@ -335,7 +335,7 @@ MyError:
                                                             NEWRecordSet.zobjAdapter, _
                                                             NEWRecordSet.zSQLCommand, _
                                                             NEWRecordSet.zDataTable)
-                        ScreensetRecordSets.Add(Obj:=NEWRecordSet, Key:=UCase(Trim(NEWRecordSet.pcfile)))
+                        ScreensetRecordSets.Add(Item:=NEWRecordSet, Key:=UCase(Trim(NEWRecordSet.pcfile)))
                         NEWRecordSet = Nothing
                     End If
                 End With
@@ -343,7 +343,7 @@ MyError:
             Zzrec.Dispose()
 
         Catch ex As Exception
-            MsgBox("Cannot load one-to-one public recordset:" & vbCrLf & ex.Message, 16)
+            MsgBox("Cannot load one-to-one public recordset:" & vbCrLf & ex.Message, MsgBoxStyle.Critical)
             If Zzrec IsNot Nothing Then Zzrec.Dispose()
             NEWRecordSet = Nothing
         End Try
@@ -371,10 +371,10 @@ MyError:
                                                     NEWRecordSet.zobjAdapter, _
                                                     NEWRecordSet.zSQLCommand, _
                                                     NEWRecordSet.zDataTable)
-            ScreensetRecordSets.Add(Obj:=NEWRecordSet, Key:=UCase(Trim(NEWRecordSet.pcfile)))
+            ScreensetRecordSets.Add(Item:=NEWRecordSet, Key:=UCase(Trim(NEWRecordSet.pcfile)))
             NEWRecordSet = Nothing
         Catch ex As Exception
-            MsgBox("Cannot load multiple public recordset:" & vbCrLf & ex.Message, 16)
+            MsgBox("Cannot load multiple public recordset:" & vbCrLf & ex.Message, MsgBoxStyle.Critical)
             NEWRecordSet = Nothing
         End Try
     End Sub

@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 
 Imports System.Array
-Imports System.String
 Imports System.Data.OleDb
 Imports ActiveReports
 Imports System.Drawing.Printing

@@ -51,7 +51,7 @@ Public Class frmPatients
     Cursor.Current = Cursors.Default
     Exit Sub
 Err__:
-    MsgBox(Err.Description, 16)
+    MsgBox(Err.Description, MsgBoxStyle.Critical)
     Exit Sub
   End Sub
 
@@ -1030,12 +1030,12 @@ Err__:
       AutoResizeColumns = False
       userChangedPatCol = True
       Call ResizePatCols()
-      MsgBox("The auto resizing of columns in the listviews is now turned off.", 16)
+      MsgBox("The auto resizing of columns in the listviews is now turned off.", MsgBoxStyle.Critical)
     Else
       AutoResizeColumns = True
       userChangedPatCol = False
       Call ResizePatCols()
-      MsgBox("The auto resizing of columns in the listviews is now turned on.", 16)
+      MsgBox("The auto resizing of columns in the listviews is now turned on.", MsgBoxStyle.Critical)
     End If
   End Sub
 End Class
