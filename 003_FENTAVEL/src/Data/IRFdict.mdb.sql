@@ -1,6 +1,7 @@
 -- IRFdict.mdb: the dictionary database (an SQLite file standing in for the Jet .mdb).
 -- Invented, neutral content: the record layout of the assessment file (header IRF_h100, data record
--- IRF_d100 joined to MASTER, trailer IRF_t100).
+-- IRF_d100 joined to MASTER, trailer IRF_t100); below it the data-entry dictionary (screen sets, screens, fields,
+-- rules, help), the impairment list, and the tracked objects and events.
 PRAGMA page_size=4096;
 CREATE TABLE MASTER (fieldname TEXT COLLATE NOCASE PRIMARY KEY, pcfile TEXT COLLATE NOCASE, edittype INTEGER, title TEXT COLLATE NOCASE,
  verttitle TEXT COLLATE NOCASE, fieldtitle TEXT COLLATE NOCASE, memotitle TEXT COLLATE NOCASE, help TEXT COLLATE NOCASE, mandatory BOOLEAN DEFAULT 0,
@@ -133,3 +134,112 @@ INSERT INTO IRF_t100 VALUES (1,'REC_ID','Record type',2,NULL,NULL,NULL);
 INSERT INTO IRF_t100 VALUES (2,'TOT_REC','Total records',6,'NUMERIC',NULL,NULL);
 INSERT INTO IRF_t100 VALUES (3,'FILLER1','Filler',1249,'SP',NULL,NULL);
 INSERT INTO IRF_t100 VALUES (4,'DATA_END','Data end',1,'%',NULL,NULL);
+-- Data entry: what the record fields above show on screen (their layout values stay as they are).
+UPDATE MASTER SET fielddata='Male;Female;', fieldvalue='1;2;', mandatory=1 WHERE fieldname='IRF8';
+UPDATE MASTER SET fielddata='Home;Another facility;Other;', fieldvalue='01;02;51;', help='Where the patient went on discharge.' WHERE fieldname='IRF20A';
+UPDATE MASTER SET fielddata='Home;Another facility;Other;', fieldvalue='01;02;51;', help='Where the patient came from.' WHERE fieldname='IRF20B';
+UPDATE MASTER SET fielddata='Family;Friends;None of the above;', fieldvalue='1;2;3;' WHERE fieldname='IRF22';
+UPDATE MASTER SET fieldformat='999999999', tag='REQDIGIT;' WHERE fieldname='IRF3';
+UPDATE MASTER SET fieldformat='99999' WHERE fieldname='IRF7';
+UPDATE MASTER SET fieldformat='999', help='Number of days with therapy.' WHERE fieldname='IRF30';
+UPDATE MASTER SET tag='UPPERCASE;' WHERE fieldname IN ('IRF4','IRF5A','IRF5B');
+UPDATE MASTER SET mandatory=1 WHERE fieldname IN ('IRF5A','IRF12');
+UPDATE MASTER SET help='Date the patient was admitted.' WHERE fieldname='IRF12';
+UPDATE MASTER SET tag='ICD9FILT:E;', help='Choose the code with the ICD9 Dx button.' WHERE fieldname='IRF21';
+-- Fields that only data entry uses (headings have no table).
+INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,help,mandatory,fieldformat,fieldlen,fielddata,fieldvalue,mreadonly,tag,fieldnumb) VALUES
+ ('HDR_ID',NULL,4,'Identification of the patient','Identification',NULL,0,NULL,0,NULL,NULL,0,NULL,39),
+ ('HDR_ADM',NULL,4,'Admission','Admission',NULL,0,NULL,0,NULL,NULL,0,NULL,40),
+ ('HDR_STAT',NULL,4,'Status at admission','Status',NULL,0,NULL,0,NULL,NULL,0,NULL,41),
+ ('HDR_DIS',NULL,4,'Discharge','Discharge',NULL,0,NULL,0,NULL,NULL,0,NULL,42),
+ ('DE_ADM_TM','IRF',9,'Admission time','Admission time','Time of day, HH:MM.',0,'HH:MM',5,NULL,NULL,0,NULL,43),
+ ('DE_IMPAIR','IRF',39,'Impairment group','Impairment group','Chosen from the impairment list.',0,NULL,5,'IRFdict.mdb;impairment;description;code;',NULL,0,NULL,44),
+ ('DE_PAIN','IRF',1,'Pain in the last week?','Pain',NULL,1,NULL,1,'No;Yes;','0;1;',0,NULL,45),
+ ('DE_PAIN_SC','IRF',7,'Pain score (0-10)','Pain score','Answer only when there was pain.',0,'99',2,NULL,NULL,0,NULL,46),
+ ('DE_SCORE1','IRF',7,'Mobility score (0-9)','Mobility score',NULL,0,'9',1,NULL,NULL,0,NULL,47),
+ ('DE_SCORE2','IRF',7,'Self-care score (0-9)','Self-care score',NULL,0,'9',1,NULL,NULL,0,NULL,48),
+ ('DE_TOTAL','IRF',7,'Total score','Total score','Sum of the two scores, filled in by the program.',0,'99',2,NULL,NULL,0,NULL,49),
+ ('DE_REMARK','IRF',30,'Remarks','Remarks',NULL,0,NULL,200,NULL,NULL,0,NULL,50);
+-- Screen sets (IRFSS000 opens an original assessment, IRFSS001 a modification), their screens, and the fields on them.
+CREATE TABLE SCREENSETS (screensetname TEXT COLLATE NOCASE PRIMARY KEY, "order" INTEGER, title TEXT COLLATE NOCASE,
+ modulename TEXT COLLATE NOCASE, rule_logic TEXT COLLATE NOCASE);
+INSERT INTO SCREENSETS VALUES ('IRFSS000',1,'Assessment','IRF',NULL),('IRFSS001',2,'Modification','IRF',NULL);
+CREATE TABLE SCREENLEVEL_XWALKTEST (screensetname TEXT COLLATE NOCASE, screenname TEXT COLLATE NOCASE, title TEXT COLLATE NOCASE NOT NULL,
+ "order" INTEGER, screenlevel INTEGER NOT NULL DEFAULT 1, multiple BOOLEAN NOT NULL DEFAULT 0, skipme BOOLEAN NOT NULL DEFAULT 0,
+ notes_fieldname TEXT COLLATE NOCASE, tag TEXT COLLATE NOCASE, group_screenname TEXT COLLATE NOCASE, fieldtitle TEXT COLLATE NOCASE,
+ rule_logic TEXT COLLATE NOCASE, PRIMARY KEY (screensetname, screenname));
+INSERT INTO SCREENLEVEL_XWALKTEST (screensetname,screenname,title,"order",fieldtitle) SELECT s.screensetname, c.* FROM SCREENSETS s,
+ (VALUES ('IRFID','1. Identification',1,'Identification'),('IRFADM','2. Admission',2,'Admission'),
+ ('IRFSTAT','3. Status',3,'Status'),('IRFDIS','4. Discharge',4,'Discharge')) c;
+-- Positions in twips (1440 to the inch).
+CREATE TABLE VIEWS (screenname TEXT COLLATE NOCASE, fieldname TEXT COLLATE NOCASE, "order" INTEGER, "top" INTEGER, "left" INTEGER,
+ height INTEGER, width INTEGER, readonly BOOLEAN NOT NULL DEFAULT 0, invisible BOOLEAN NOT NULL DEFAULT 0, invisible_label TEXT COLLATE NOCASE,
+ minimum TEXT COLLATE NOCASE, maximum TEXT COLLATE NOCASE, minmax_message TEXT COLLATE NOCASE, speak_labels TEXT COLLATE NOCASE,
+ speak_labels_after TEXT COLLATE NOCASE, tag TEXT COLLATE NOCASE, notes BOOLEAN NOT NULL DEFAULT 0, optional BOOLEAN NOT NULL DEFAULT 0,
+ may_require_notes BOOLEAN NOT NULL DEFAULT 0, report_page_number INTEGER DEFAULT 1, PRIMARY KEY (screenname, fieldname));
+INSERT INTO VIEWS (screenname,fieldname,"order","top","left",height,width) VALUES
+ ('IRFID','HDR_ID',1,0,120,300,6000),('IRFID','IRF4',2,400,120,600,3000),('IRFID','IRF5A',3,400,3300,600,3500),
+ ('IRFID','IRF5B',4,1100,120,600,1500),('IRFID','IRF3',5,1100,3300,600,2500),('IRFID','IRF8',6,1800,120,1000,2500),
+ ('IRFID','IRF6',7,1800,3300,600,2500),('IRFID','IRF7',8,2900,120,600,2000),
+ ('IRFADM','HDR_ADM',1,0,120,300,6000),('IRFADM','IRF12',2,400,120,600,2500),('IRFADM','DE_ADM_TM',3,400,3300,600,2000),
+ ('IRFADM','IRF13',4,1100,120,600,2500),('IRFADM','IRF21',5,1800,120,600,5000),('IRFADM','DE_IMPAIR',6,2500,120,600,5000),
+ ('IRFADM','IRF22',7,3200,120,1200,4000),
+ ('IRFSTAT','HDR_STAT',1,0,120,300,6000),('IRFSTAT','DE_PAIN',2,400,120,1000,2500),('IRFSTAT','DE_PAIN_SC',3,1500,120,600,2500),
+ ('IRFSTAT','DE_SCORE1',4,2200,120,600,2500),('IRFSTAT','DE_SCORE2',5,2200,3300,600,2500),('IRFSTAT','DE_TOTAL',6,2900,120,600,2500),
+ ('IRFSTAT','IRF30',7,3600,120,600,2500),
+ ('IRFDIS','HDR_DIS',1,0,120,300,6000),('IRFDIS','IRF40',2,400,120,600,2500),('IRFDIS','IRF20A',3,1100,120,1300,3000),
+ ('IRFDIS','IRF20B',4,1100,3300,1300,3000),('IRFDIS','DE_REMARK',5,2500,120,1200,6000);
+UPDATE VIEWS SET minimum='0', maximum='10', minmax_message='The pain score must be between 0 and 10.' WHERE fieldname='DE_PAIN_SC';
+UPDATE VIEWS SET readonly=1 WHERE fieldname='DE_TOTAL';
+-- Rules: eventtype OEENABLE (skip: targets enabled only while the condition holds), OEDISABLE, OESAVE (savevalue into the
+-- targets when the condition holds), OEDERIVE (tag JETENGINE:<SQL on the data file>, run with " AND qid = '<qid>'" added),
+-- OEFIRERULE (runs the rules filed under the field named in savevalue), OEVALIDATE (message when the condition holds).
+-- A rule is filed under each of its equation_fieldnames (DATA_ENTRY_START: when a screen opens) and acts on its
+-- equation_actionfieldnames.
+CREATE TABLE EQUATIONS (equationid INTEGER, "order" INTEGER, equation TEXT COLLATE NOCASE, eventtype TEXT COLLATE NOCASE,
+ screenname TEXT COLLATE NOCASE, message TEXT COLLATE NOCASE, savevalue TEXT COLLATE NOCASE, editmode TEXT COLLATE NOCASE,
+ tag TEXT COLLATE NOCASE, PRIMARY KEY (equationid, "order"));
+INSERT INTO EQUATIONS VALUES
+ (1,1,'DE_PAIN = 1','OEENABLE','IRFSTAT',NULL,NULL,NULL,NULL),
+ (2,1,'IRF20A = 01','OEDISABLE','IRFDIS',NULL,NULL,NULL,NULL),
+ (3,1,'IRF20A = 51','OESAVE','IRFDIS',NULL,'51',NULL,NULL),
+ (4,1,'','OEDERIVE','IRFSTAT',NULL,NULL,NULL,'JETENGINE:UPDATE IRF SET DE_TOTAL = Val(DE_SCORE1 & '''') + Val(DE_SCORE2 & '''') WHERE 1=1'),
+ (5,1,'','OEFIRERULE','IRFSTAT',NULL,'DE_SCORE1',NULL,NULL),
+ (6,1,'IRF13-IRF12 < 0','OEVALIDATE','IRFADM','The assessment reference date cannot be before the admission date.',NULL,NULL,NULL);
+CREATE TABLE EQUATION_FIELDNAMES (equationid INTEGER, fieldname TEXT COLLATE NOCASE);
+INSERT INTO EQUATION_FIELDNAMES VALUES (1,'DE_PAIN'),(2,'IRF20A'),(3,'IRF20A'),(4,'DE_SCORE1'),(4,'DATA_ENTRY_START'),(5,'DE_SCORE2'),
+ (6,'IRF12'),(6,'IRF13');
+CREATE TABLE EQUATION_ACTIONFIELDNAMES (equationid INTEGER, actionfieldname TEXT COLLATE NOCASE);
+INSERT INTO EQUATION_ACTIONFIELDNAMES VALUES (1,'DE_PAIN_SC'),(2,'IRF20B'),(3,'IRF20B'),(4,'DE_TOTAL'),(5,'DE_TOTAL'),(6,'IRF13');
+-- Help on the options of a field (the field's own help is MASTER.help).
+CREATE TABLE HELPLOOKUP (fieldname TEXT COLLATE NOCASE, code TEXT COLLATE NOCASE, helptext TEXT COLLATE NOCASE);
+INSERT INTO HELPLOOKUP VALUES ('IRF20A','01','The patient went home.'),('IRF20A','02','The patient went to another facility.'),
+ ('IRF20A','51','Any other place.'),('DE_PAIN','1','Any pain during the last seven days.');
+-- The external list of edit type 39 fields (MASTER.fielddata names file;table;text column;code column;).
+CREATE TABLE IMPAIRMENT (code TEXT COLLATE NOCASE PRIMARY KEY, description TEXT COLLATE NOCASE);
+INSERT INTO IMPAIRMENT VALUES ('01','Stroke'),('05','Amputation'),('08','Orthopedic condition'),('09','Cardiac condition'),('16','Debility');
+CREATE TABLE WORKSHEETS (name TEXT COLLATE NOCASE PRIMARY KEY, title TEXT COLLATE NOCASE);
+INSERT INTO WORKSHEETS VALUES ('IRFSTAT','Status worksheet');
+CREATE TABLE SYSTEM (versionid TEXT COLLATE NOCASE, versiondate TEXT COLLATE NOCASE, modulename TEXT COLLATE NOCASE);
+INSERT INTO SYSTEM VALUES ('2.5','10/01/2011','IRF');
+CREATE TABLE VERSIONS (version TEXT COLLATE NOCASE PRIMARY KEY, verdate TEXT COLLATE NOCASE, dict_date TEXT COLLATE NOCASE);
+INSERT INTO VERSIONS VALUES ('2.5','10/01/2011','10/01/2011');
+-- Indexes the data file should have (CreateModuleIndexes); PRIMARYKEY stands for the table's primary key.
+CREATE TABLE IRF_INDEX (indexname TEXT COLLATE NOCASE, tablename TEXT COLLATE NOCASE, indexfields TEXT COLLATE NOCASE);
+INSERT INTO IRF_INDEX VALUES ('PRIMARYKEY','IRF','QID'),('PRIMARYKEY','PATIENTS','FU_PATID'),('LASTNAME','PATIENTS','IRF5A');
+-- Event tracking: each tracked object names its log table in IRFtrack.mdb and the link columns filled by InsertEvent.
+CREATE TABLE TRACKED_OBJECTS (ID INTEGER PRIMARY KEY, Name TEXT COLLATE NOCASE, PCDB TEXT COLLATE NOCASE, pcfile TEXT COLLATE NOCASE,
+ LinkFields TEXT COLLATE NOCASE, RptFields TEXT COLLATE NOCASE, RptLabels TEXT COLLATE NOCASE);
+INSERT INTO TRACKED_OBJECTS VALUES (1,'PATIENT','IRF','PATIENTS','fu_patid','irf5a;irf4','Last name;First name'),
+ (2,'FACILITY','IRF','FACILITY','facilityid','fac_name','Facility'),(3,'ASSESSMENT','IRF','IRF','qid;reabstra','qid','Assessment'),
+ (4,'EMPLOYEE','IRF','EMPLOYEE','logname','logname','User');
+CREATE TABLE EVENTS (ID INTEGER PRIMARY KEY, ObjectID INTEGER, Name TEXT COLLATE NOCASE, Description TEXT COLLATE NOCASE,
+ Active BOOLEAN NOT NULL DEFAULT 1);
+INSERT INTO EVENTS (ID,ObjectID,Name,Description) VALUES (1,1,'PAT_ADD','Patient added'),(2,1,'PAT_DEL','Patient deleted'),
+ (3,1,'PAT_EDIT','Patient data copied into an assessment'),(4,2,'FAC_EDIT','Facility data changed'),(5,2,'AGT_EDIT','Agent data changed'),
+ (10,1,'PAT_ARCH','Patient archived'),(11,1,'PAT_HIDE','Patient hidden'),(12,1,'PAT_DISP','Patient shown'),
+ (13,3,'ASMT_ADD','Assessment added'),(14,3,'ASMT_EDIT','Assessment opened for entry'),(15,3,'ASMT_DEL','Assessment deleted'),
+ (16,3,'ASMT_HIDE','Assessment hidden'),(17,3,'ASMT_DISP','Assessment shown'),(18,3,'ASMT_VIEW','Assessment viewed'),
+ (19,3,'ASMT_MOD','Assessment modified'),(20,3,'ASMT_INACT','Assessment inactivated'),(21,3,'ASMT_EXPT','Assessment exported'),
+ (22,3,'ASMT_COMP','Assessment completed'),(24,3,'ASMT_DONE','Assessment ready for export'),(25,4,'EMP_ADD','User added'),
+ (26,4,'EMP_DEL','User deleted'),(27,4,'EMP_EDIT','User changed'),(28,1,'PAT_REST','Patient restored from the archive');
