@@ -456,11 +456,31 @@ Public Class frmEncrypt
   End Sub
 
   Public Function CreateAccessDatabase(ByVal DatabaseFullPath As String) As Boolean
-
+    ' The .mdb files are SQLite databases, for which an empty file is an empty database.
+    Try
+      IO.File.Create(DatabaseFullPath).Close()
+      CreateAccessDatabase = True
+    Catch ex As Exception
+      Share.MsgBox(ex.Message & ControlChars.CrLf & ControlChars.CrLf & ex.ToString, MessageBoxIcon.Error)
+      CreateAccessDatabase = False
+    End Try
   End Function
 
   Public Sub RenamePatientTable()
-
+    ' Jet SQL cannot rename a table: PATIENTS is created again as PATIENTS2 was, filled from PATIENTS2, which is then dropped.
+    Dim strSteps() As String = {"CREATE TABLE PATIENTS (FU_PATID varChar(6), IRF4 OLEObject, IRFMIDINIT varChar(1), IRF5A OLEObject, IRFSUFFIX varChar(3), IRF8 varChar(1), IRF6 varChar(10), IRF9 varChar(6), IRF7 OLEObject, IRF2 OLEObject, IRF3 OLEObject, IRF10 varChar(2), IRF11 varChar(5), UNIT varChar(6), IRF5B OLEObject, DELETED YesNo, FAC_DOC_CD varChar(8), ARCHIVED varChar(1), ARC_ID Number, LAST_ASMT_ID Number, PRIMARY KEY(FU_PATID))",
+                                "INSERT INTO PATIENTS SELECT * FROM PATIENTS2", "DROP TABLE PATIENTS2"}
+    Try
+      Using conPat As New OleDb.OleDbConnection(ModuleDataConn)
+        conPat.Open()
+        For Each strStep As String In strSteps
+          Dim cmdPat As New OleDb.OleDbCommand(strStep, conPat)
+          cmdPat.ExecuteNonQuery()
+        Next
+      End Using
+    Catch ex As Exception
+      Share.MsgBox(ex.Message & ControlChars.CrLf & ControlChars.CrLf & ex.ToString, MessageBoxIcon.Error)
+    End Try
   End Sub
 
   Private Sub btnCan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCan.Click
