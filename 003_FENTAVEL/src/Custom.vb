@@ -1,5 +1,7 @@
 Module Custom
 
+	' Set when Lookup_Value fails.
+	Public Lookup_Value_Error As Boolean = False
 
 	Public Function Lookup_Value(ByVal dictconn As String, ByVal Varcollection As Collection, ByVal action As String) As Object
 		'This function takes as input the data connection string, control collection, variable collection,

@@ -14,6 +14,8 @@ Module basAssessment
     Public Const ASMT_COMPLETED = "6" 'Assessment is set as completed.
 
     Public AdmissionAlreadyCompleted As Boolean = False
+    ' True when the assessment opened for data entry has its adm_comp filled in.
+    Public CurrAdmComp As Boolean = False
 
     ''' <summary>
     ''' Returns True only when errmsg stays empty. Records that are in use, exported, hidden or

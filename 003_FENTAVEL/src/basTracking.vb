@@ -24,6 +24,28 @@ Module basTracking
     Public Const EMP_DEL = 26
     Public Const EMP_EDIT = 27
     Public Const PAT_REST = 28
+
+    ' The event ids by what happened to an assessment, the facility or the agent...
+    Public Enum EventType
+        create = ASMT_ADD
+        delete = ASMT_DEL
+        hide = ASMT_HIDE
+        unhide = ASMT_DISP
+        open = ASMT_EDIT
+        view = ASMT_VIEW
+        reclass = ASMT_MOD
+        errcorr = ASMT_INACT
+        FACILITY_INFO_CHANGED = FAC_EDIT
+        AGENT_INFO_CHANGED = AGT_EDIT
+    End Enum
+    ' ...and to an employee.
+    Public Enum Events
+        AddUser = EMP_ADD
+        EditUser = EMP_EDIT
+    End Enum
+
+    ' The tracked_objects of the dictionary, loaded at start-up by InitTrackedObjectsCollection.
+    Public TrackedObjects As Collection
     '--------------------------------------------------------------
     Public Function InitTrackedObjectsCollection() As Collection
         On Error GoTo subError

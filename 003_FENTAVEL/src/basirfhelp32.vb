@@ -126,4 +126,9 @@ Module basirfhelp32
 	Public Const IDH_repaircompactutilityformicrosoftaccessdatabase As Integer = 112
 	Public Const IDH_repairandcompact As Integer = 113
 	
+	' Topics of the general help by the job a screen does.
+	Public Enum gintGeneralHelpOption
+		eImportAssessments = IDH_irvendataimport
+	End Enum
+	
 End Module

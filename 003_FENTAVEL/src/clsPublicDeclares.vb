@@ -13,6 +13,7 @@ Public Class clsPublicDeclares
     Public contract_id As String
     Public plan_id As String
     Public public_manual As Boolean
+    Public public_manageviewstatus As Boolean
     Public public_de_colorson As Boolean
     Public public_de_screensetname As String
     Public public_de_screenname As String
