@@ -49,8 +49,8 @@ Public Class LoginTests
     ' folder is set so that the main window does not ask for one.
     Private Shared Function DataFolder() As String
         Dim dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "login_" & Guid.NewGuid().ToString("N"))).FullName & "/"
-        File.Copy(Path.Combine(BinFolder, "IRF.mdb"), dir & "IRF.MDB")
-        File.Copy(Path.Combine(BinFolder, "IRFtrack.mdb"), dir & "IRFTRACK.MDB")
+        File.Copy(Path.Combine(BinFolder, "IRF.MDB"), dir & "IRF.MDB")
+        File.Copy(Path.Combine(BinFolder, "IRFTRACK.MDB"), dir & "IRFTRACK.MDB")
         Using cn As New SqliteConnection("Data Source=" & dir & "IRF.MDB")
             cn.Open()
             Using cmd = cn.CreateCommand()
