@@ -156,14 +156,14 @@ Partial Public Class frmMain
 
                         'this checking is completed to avoid the operations done later or in
                         'other modules to stop working 
-                        temp6 = vDataRow.Item("IRF5B").ToString()
-                        temp2 = vDataRow.Item("IRF4").ToString() 'FName
-                        temp = vDataRow.Item("IRF5A").ToString() 'LName
+                        temp6 = PatientText(vDataRow.Item("IRF5B"))
+                        temp2 = PatientText(vDataRow.Item("IRF4")) 'FName
+                        temp = PatientText(vDataRow.Item("IRF5A")) 'LName
                         temp3 = vDataRow.Item("IRFMIDINIT").ToString() 'midint
-                        temp4 = vDataRow.Item("IRF7").ToString() 'SSN
+                        temp4 = PatientText(vDataRow.Item("IRF7")) 'SSN
                         temp5 = vDataRow.Item("UNIT").ToString()
-                        temp7 = vDataRow.Item("IRF2").ToString() 'City
-                        temp8 = vDataRow.Item("IRF3").ToString() 'Zip
+                        temp7 = PatientText(vDataRow.Item("IRF2")) 'City
+                        temp8 = PatientText(vDataRow.Item("IRF3")) 'Zip
                         temp9 = vDataRow.Item("DELETED").ToString()
                         temp10 = vDataRow.Item("ARCHIVED").ToString()
                         temp11 = vDataRow.Item("IRF6").ToString()
