@@ -215,7 +215,16 @@ L0:
             themask.Cut()
         End If
     End Sub
+    ''' <summary>
+    ''' Gives a masked box its right-click menu (Undo, Cut, Copy, Paste, Delete), each item handled
+    ''' by PopUp.
+    ''' </summary>
     Sub PopUp_Menu(ByVal theform As Form, ByVal themask As Object)
+        Dim themenu As New ContextMenu
+        For Each theoption As String In New String() {"Undo", "Cut", "Copy", "Paste", "Delete"}
+            themenu.MenuItems.Add(theoption, Sub(sender As Object, e As EventArgs) PopUp(UCase(sender.Text), themask))
+        Next
+        themask.ContextMenu = themenu
     End Sub
 
 End Module

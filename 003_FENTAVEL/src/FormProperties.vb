@@ -12,12 +12,38 @@ Module FormProperties
 	'-------------------------------------------------------------------------------------
 
 	Public Sub Print_Form(ByVal locForm As System.Windows.Forms.Form)
+		Dim theimage As New System.Drawing.Bitmap(locForm.Width, locForm.Height)
+		Dim thedocument As New System.Drawing.Printing.PrintDocument
+		Dim thedialog As New System.Windows.Forms.PrintDialog
+		Dim thecontrols As New System.Collections.Generic.Queue(Of Control)
+		Dim thecontrol As Control
+		Dim theplace As System.Drawing.Point
 
-		On Error GoTo PROC_ERR
-
-		'UPGRADE_ISSUE: Method 'PrintForm' was not upgraded. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="0AE59A1C-2F87-479D-A1DF-62AA2E528C3D"'
-
-PROC_ERR:
+		' The form as it shows, scaled down to the page when it is larger. Each control is drawn in
+		' its place too, parents first: Mono's DrawToBitmap draws a control without its children.
+		Try
+			locForm.DrawToBitmap(theimage, New System.Drawing.Rectangle(0, 0, locForm.Width, locForm.Height))
+			thecontrols.Enqueue(locForm)
+			Do While thecontrols.Count > 0
+				thecontrol = thecontrols.Dequeue()
+				For Each thechild As Control In thecontrol.Controls
+					If thechild.Visible Then
+						theplace = thecontrol.PointToScreen(thechild.Location)
+						thechild.DrawToBitmap(theimage, New System.Drawing.Rectangle(theplace.X - locForm.Left, theplace.Y - locForm.Top, thechild.Width, thechild.Height))
+						thecontrols.Enqueue(thechild)
+					End If
+				Next
+			Loop
+			thedocument.DocumentName = locForm.Text
+			AddHandler thedocument.PrintPage, Sub(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs)
+				Dim thescale As Single = Math.Min(1.0!, Math.Min(e.MarginBounds.Width / theimage.Width, e.MarginBounds.Height / theimage.Height))
+				e.Graphics.DrawImage(theimage, e.MarginBounds.Left, e.MarginBounds.Top, theimage.Width * thescale, theimage.Height * thescale)
+			End Sub
+			thedialog.Document = thedocument
+			If thedialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then thedocument.Print()
+		Catch ex As Exception
+			Share.MsgBox("The screen could not be printed: " & ex.Message, MessageBoxIcon.Hand)
+		End Try
 	End Sub
 
 	''' <summary>

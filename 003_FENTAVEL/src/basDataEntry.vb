@@ -117,9 +117,12 @@ DO_OVER:
         Dim startnow As New StartDataEntry
         startnow.BeginDataEntry(manual, painted, paintoption, dataconn, dictconn, screenset_name, de_public.public_de_screenname, de_public.public_screentitle, apppath, helpfile, status, locScreen_Name, _
        locModuleName, view_only, password, userid, software_name, CallingForm, qid, Nothing, de_public.public_de_overridetable, Screens, newfontsize, accessoptions, de_public.public_de_formtitle)
-        ' An empty locScreen_Name after BeginDataEntry leaves the sub here, without the save and
-        ' cleanup under READY_TO_END.
-        If locScreen_Name = Nothing Then Exit Sub
+        ' An empty locScreen_Name after BeginDataEntry ends the screen set: the loading window
+        ' closes and the save and cleanup under READY_TO_END run.
+        If locScreen_Name = Nothing Then
+            If de_public.paintvertical Then vertbackgroundWindow.Close() Else backgroundWindow.Close()
+            GoTo READY_TO_END
+        End If
 
         ' Otherwise locScreen_Name holds the next screen's id, and its name and title become the
         ' start point for the next pass.

@@ -390,7 +390,7 @@ PROC_ERR:
     Private Sub txtICD9Desc_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtICD9Desc.TextChanged
         ' The code search and the description search exclude each other, so typing here empties
         ' the code box.
-        MaskedTextBox1.Text = Nothing
+        MaskedTextBox1.Text = ""
         lbICD9.Items.Clear()
 
         If txtICD9Desc.Text <> Nothing Then
@@ -417,7 +417,7 @@ PROC_ERR:
         'IF USER ENTERS AN "E" AND IS NOT ALLOWED TO DO SO, EMPTY THE FIELD AND GIVE FEEDBACK:
         If Me.IncludeECodes = False And MaskedTextBox1.Text = "E" Then
             Share.MsgBox("E codes are not allowed for this data item.", Windows.Forms.MessageBoxIcon.Error)
-            MaskedTextBox1.Text = Nothing
+            MaskedTextBox1.Text = ""
             Exit Sub
         End If
 
@@ -425,7 +425,7 @@ PROC_ERR:
         ' character typed.
         If Me.IncludeVCodes = False And MaskedTextBox1.Text = "V" Then
             Share.MsgBox("V codes are not allowed for this data item.", Windows.Forms.MessageBoxIcon.Error)
-            MaskedTextBox1.Text = Nothing
+            MaskedTextBox1.Text = ""
             Exit Sub
         End If
 
