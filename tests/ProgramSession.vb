@@ -1,0 +1,127 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Mono.Data.Sqlite
+Imports FENTAVEL
+
+''' <summary>
+''' The main program (003) started as basMain.Main starts it, on a data folder of its own, with a timer that acts as the
+''' user on the windows it shows and answers its message boxes.
+''' </summary>
+Friend Module ProgramSession
+
+    Public ReadOnly Program As Assembly = GetType(frmLogin).Assembly
+
+    ' A field of one of the program's modules (they are Friend).
+    Public Function ModuleField(ByVal moduleName As String, ByVal name As String) As Object
+        Return Program.GetType("FENTAVEL." & moduleName).GetField(name).GetValue(Nothing)
+    End Function
+
+    Public Sub SetField(ByVal moduleName As String, ByVal name As String, ByVal value As Object)
+        Program.GetType("FENTAVEL." & moduleName).GetField(name).SetValue(Nothing, value)
+    End Sub
+
+    Public Function Run(ByVal moduleName As String, ByVal name As String, ByVal ParamArray args() As Object) As Object
+        Return Program.GetType("FENTAVEL." & moduleName).GetMethod(name).Invoke(Nothing, args)
+    End Function
+
+    Public ReadOnly Property Settings As Object
+        Get
+            Return Program.GetType("FENTAVEL.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        End Get
+    End Property
+
+    Public Function Ctl(ByVal f As Form, ByVal name As String) As Control
+        Return f.Controls.Find(name, True)(0)
+    End Function
+
+    Public Function Employee(ByVal dataFolder As String, ByVal column As String) As String
+        Using cn As New SqliteConnection("Data Source=" & dataFolder & "IRF.MDB")
+            cn.Open()
+            Using cmd = cn.CreateCommand()
+                cmd.CommandText = "SELECT " & column & " FROM EMPLOYEE WHERE LOGNAME = 'admin'"
+                Return If(cmd.ExecuteScalar(), "").ToString()
+            End Using
+        End Using
+    End Function
+
+    ' A data folder with copies of the shipped data files and one patient, set as the program's DataPath; the backup
+    ' folder is set so that the main window does not ask for one.
+    Public Function DataFolder() As String
+        Dim dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "login_" & Guid.NewGuid().ToString("N"))).FullName & "/"
+        File.Copy(Path.Combine(BinFolder, "IRF.MDB"), dir & "IRF.MDB")
+        File.Copy(Path.Combine(BinFolder, "IRFTRACK.MDB"), dir & "IRFTRACK.MDB")
+        Using cn As New SqliteConnection("Data Source=" & dir & "IRF.MDB")
+            cn.Open()
+            Using cmd = cn.CreateCommand()
+                cmd.CommandText = "INSERT INTO PATIENTS (FU_PATID, IRF4, IRF5A, IRF6, IRF7, IRF5B) VALUES ('1', 'ANN', 'TESTPATIENT', '01/01/1950', '000000001', 'PC0001');" &
+                    "UPDATE FACILITY SET LAST_PAT_ID = '1'"
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        Settings.Item("DataPath") = dir
+        Settings.Item("BackupPath") = dir
+        Return dir
+    End Function
+
+    ' Starts the program as basMain.Main does and shows its login window; every 100 ms step gets the login window and
+    ' the main window (Nothing while not shown) and does what the user would. Message boxes are answered with OK (or No)
+    ' and their texts returned. Main itself cannot run here: it takes the dictionary and the other program files from
+    ' Application.StartupPath, which in a test is the test host's folder, so its steps are taken one by one with the
+    ' tests' folder (where the build puts the program and its files) as the program's folder.
+    Public Function RunMain(ByVal dataFolder As String, ByVal stepAct As Action(Of frmLogin, frmMain)) As List(Of String)
+        Dim said As New List(Of String), started = Now
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               Dim open = Application.OpenForms.Cast(Of Form)().ToList()
+                               For Each box In open.Where(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")
+                                   said.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
+                                   box.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK" OrElse b.Text = "No").PerformClick()
+                                   Return
+                               Next
+                               If (Now - started).TotalSeconds > 60 Then
+                                   said.Add("timed out")
+                                   open.ForEach(Sub(f) f.Dispose())
+                                   Return
+                               End If
+                               Dim login = open.OfType(Of frmLogin)().FirstOrDefault(Function(f) f.Visible AndAlso f.Enabled)
+                               Dim main = open.OfType(Of frmMain)().FirstOrDefault(Function(f) f.Visible)
+                               If login IsNot Nothing OrElse main IsNot Nothing Then stepAct(login, main)
+                           End Sub
+        t.Start()
+        Try
+            ' basMain.Main, step by step
+            SetField("basModuleShare", "ShowErrors", True)
+            SetField("basFENTAVEL", "changesMade", False)
+            SetField("basModuleShare", "AccessOptions", New clsAccessibility)
+            Assert.True(File.Exists(dataFolder & "IRF.MDB") AndAlso File.Exists(dataFolder & "IRFTRACK.MDB")) ' the path check
+            Run("basMain", "SetDataConnVars")
+            For Each conn In {"ModuleDictConn=IRFdict.mdb", "ModuleICD9Conn=ICD9.mdb", "ModuleExportConn=export.mdb", "ModulePrinterConn=printer.mdb"}
+                SetField("basModuleShare", conn.Split("="c)(0), "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Path.Combine(BinFolder, conn.Split("="c)(1)))
+            Next
+            Dim dictConn = ModuleField("basModuleShare", "ModuleDictConn")
+            Run("ManageVars", "LoadMasterPCFile", dictConn)
+            Dim validate As New IRF_PAI_Validation.clsIRFPAIValidate
+            validate.LoadCollections(dictConn, Nothing)
+            SetField("basMain", "IRFPAI_vars", validate.IRFPAIVars)
+            SetField("basMain", "IRFPAI_header_vars", validate.HeaderVars)
+            SetField("basMain", "IRFPAI_trailer_vars", validate.TrailerVars)
+            Run("basFacility", "UpdateFacilityNonVisualFields")
+            File.Copy(Path.Combine(BinFolder, "IRFempty.mdb"), dataFolder & "IRFARCH.MDB")
+            Settings.Item("archiveInf") = dataFolder & "IRFARCH.MDB"
+            Settings.Save()
+            SetField("basTracking", "TrackedObjects", Run("basTracking", "InitTrackedObjectsCollection"))
+            Dim forms As Object = Program.GetType("FENTAVEL.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+            forms.frmLogin.ShowDialog()
+        Finally
+            t.Dispose()
+        End Try
+        Return said
+    End Function
+
+    ' Clicks a button once the timer's tick has returned, as a click from the message loop.
+    Public Sub Click(ByVal f As Form, ByVal button As Object)
+        f.BeginInvoke(New MethodInvoker(Sub() button.PerformClick()))
+    End Sub
+
+End Module
