@@ -69,6 +69,7 @@ Partial Class frmDataEntry
         '
         'cmdok
         '
+        Me.cmdok.Name = "cmdok"
         Me.cmdok.Location = New System.Drawing.Point(8, 8)
         Me.cmdok.Size = New System.Drawing.Size(75, 25)
         Me.cmdok.TabIndex = 1001
@@ -76,6 +77,7 @@ Partial Class frmDataEntry
         '
         'cmdcancel
         '
+        Me.cmdcancel.Name = "cmdcancel"
         Me.cmdcancel.CausesValidation = False
         Me.cmdcancel.Location = New System.Drawing.Point(88, 8)
         Me.cmdcancel.Size = New System.Drawing.Size(75, 25)
@@ -84,6 +86,7 @@ Partial Class frmDataEntry
         '
         'cmdprev
         '
+        Me.cmdprev.Name = "cmdprev"
         Me.cmdprev.Location = New System.Drawing.Point(176, 8)
         Me.cmdprev.Size = New System.Drawing.Size(75, 25)
         Me.cmdprev.TabIndex = 1003
@@ -91,6 +94,7 @@ Partial Class frmDataEntry
         '
         'cmdnext
         '
+        Me.cmdnext.Name = "cmdnext"
         Me.cmdnext.Location = New System.Drawing.Point(256, 8)
         Me.cmdnext.Size = New System.Drawing.Size(75, 25)
         Me.cmdnext.TabIndex = 1004
@@ -98,12 +102,14 @@ Partial Class frmDataEntry
         '
         'lblgoto
         '
+        Me.lblgoto.Name = "lblgoto"
         Me.lblgoto.Location = New System.Drawing.Point(344, 12)
         Me.lblgoto.Size = New System.Drawing.Size(80, 20)
         Me.lblgoto.Text = "&Go to screen:"
         '
         'cmbgoto
         '
+        Me.cmbgoto.Name = "cmbgoto"
         Me.cmbgoto.AccessibleName = "Go to screen"
         Me.cmbgoto.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbgoto.Location = New System.Drawing.Point(424, 9)

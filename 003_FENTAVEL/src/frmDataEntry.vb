@@ -232,7 +232,17 @@ Public Class frmDataEntry
         Dim i As Integer
         If de_public.startDataEntryflag Then Exit Sub
         If TypeOf sender Is RadioButton Then
-            If sender.Checked Then EnterValue(sender, sender.Text, sender.AccessibleDescription)
+            ' Mono checks a radio button as the focus comes to it (Tab, arrows): only a click or the
+            ' space bar on the focused button answers; otherwise the stored answer is shown again.
+            If sender.Checked And Not sender.Focused And Control.MouseButtons = MouseButtons.None Then
+                de_public.startDataEntryflag = True
+                For Each item As clsControl In ScreenControls(sender.Tag).Controls
+                    Load_Control(item.screencontrol, ScreenVars)
+                Next
+                de_public.startDataEntryflag = False
+            ElseIf sender.Checked Then
+                EnterValue(sender, sender.Text, sender.AccessibleDescription)
+            End If
         ElseIf TypeOf sender Is CheckBox Then
             EnterValue(sender, IIf(sender.Checked, "1", "0"), sender.AccessibleDescription)
         ElseIf TypeOf sender Is ComboBox Then

@@ -24,9 +24,9 @@ Partial Class frmLoadingNew
         '
         'lblLoading
         '
+        Me.lblLoading.Name = "lblLoading"
         Me.lblLoading.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblLoading.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblLoading.Name = "lblLoading"
         Me.lblLoading.Text = "Loading the screen, please wait..."
         Me.lblLoading.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '

@@ -25,6 +25,7 @@ Partial Class frmVarHelp
         '
         'txtHelp
         '
+        Me.txtHelp.Name = "txtHelp"
         Me.txtHelp.Location = New System.Drawing.Point(12, 12)
         Me.txtHelp.Multiline = True
         Me.txtHelp.ReadOnly = True
@@ -34,6 +35,7 @@ Partial Class frmVarHelp
         '
         'cmdOK
         '
+        Me.cmdOK.Name = "cmdOK"
         Me.cmdOK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.cmdOK.Location = New System.Drawing.Point(324, 220)
         Me.cmdOK.Size = New System.Drawing.Size(88, 24)

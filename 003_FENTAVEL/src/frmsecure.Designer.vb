@@ -26,12 +26,14 @@ Partial Class frmsecure
         '
         'lblMessage
         '
+        Me.lblMessage.Name = "lblMessage"
         Me.lblMessage.Location = New System.Drawing.Point(12, 12)
         Me.lblMessage.Size = New System.Drawing.Size(300, 34)
         Me.lblMessage.Text = "Data entry is locked. Enter your password to go on."
         '
         'txtPassword
         '
+        Me.txtPassword.Name = "txtPassword"
         Me.txtPassword.AccessibleName = "Data entry is locked. Enter your password to go on."
         Me.txtPassword.Location = New System.Drawing.Point(12, 52)
         Me.txtPassword.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
@@ -40,6 +42,7 @@ Partial Class frmsecure
         '
         'cmdOK
         '
+        Me.cmdOK.Name = "cmdOK"
         Me.cmdOK.Location = New System.Drawing.Point(224, 50)
         Me.cmdOK.Size = New System.Drawing.Size(88, 24)
         Me.cmdOK.TabIndex = 1
