@@ -50,6 +50,7 @@ Public Class frmDataEntry
         If Not view_only Then Run_Derived_Before_Entry(dictconn, ScreenVars, False, VarRules)
         FireAllDisableRules(dictconn, ScreenVars, VarRules, Not view_only)
 
+        ' No font size set (0) paints at 9 points, the size the vertical layout scales from.
         If newfontsize <= 0 Then newfontsize = 9
         If de_public.paintvertical Then
             PaintVarsVertical(IIf(My.Settings.VDEUseCombo, "VERTICAL_COMBO", "VERTICAL"), ScreenVars, Me, newfontsize, view_only)
@@ -58,12 +59,14 @@ Public Class frmDataEntry
         End If
         ScreenControls = New Collection
         AddScreenControls(Me)
+        ' With colours on, labels show mandatory fields red and the others blue.
         de_public.public_de_colorson = My.Settings.SBColor
         Load_Form_Properties(ScreenVars, Me, form_title, ScreenControls, view_only)
         de_public.startDataEntryflag = True
         LoadData_into_Form(ScreenVars, Me)
         de_public.startDataEntryflag = False
 
+        ' The screen can be locked when a password is given (the caller passes False for none).
         mnuLock.Enabled = password <> vbNullString And password <> CStr(False)
         cmdprev.Enabled = cmbgoto.SelectedIndex > 0
         cmdnext.Enabled = cmbgoto.SelectedIndex < cmbgoto.Items.Count - 1
