@@ -181,7 +181,7 @@ Public Class ValidationTests
         Next
         table.Columns.Add("qid")
         row("REC_ID") = "B2" : row("CORR_NUM") = "0" : row("IRF2") = "pc0001" : row("IRF12") = "01/02/2024"
-        row("IRF22") = "001" : row("IRF21") = "123.4" : row("IRF30") = "10" : row("IRF5A") = "-"
+        row("IRF22") = "010" : row("IRF21") = "123.4" : row("IRF30") = "10" : row("IRF5A") = "-"
         table.Rows.Add(row)
         Dim record As String = ""
         Dim msg As String = Nothing

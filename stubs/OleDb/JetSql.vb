@@ -127,7 +127,8 @@ Namespace Global.System.Data.OleDb
         Inherits SqliteFunction
 
         Public Overrides Function Invoke(args As Object()) As Object
-            If IsDBNull(args(0)) Then Return DBNull.Value
+            ' Jet's & treats Null as empty text, where SQLite's || gives Null: Val(x & '') of a Null x is 0 as in Jet.
+            If IsDBNull(args(0)) Then Return 0
             Dim d = Conversion.Val(JetSql.Text(args(0)))
             ' A whole number is stored as such ("7", not "7.0").
             If d = Math.Floor(d) AndAlso Math.Abs(d) < Long.MaxValue Then Return CLng(d)

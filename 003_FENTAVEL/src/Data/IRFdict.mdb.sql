@@ -16,17 +16,17 @@ CREATE TABLE IRF_h100 (export_order INTEGER, location TEXT COLLATE NOCASE UNIQUE
 CREATE TABLE IRF_t100 (export_order INTEGER, location TEXT COLLATE NOCASE UNIQUE, form_desc TEXT COLLATE NOCASE, Len INTEGER NOT NULL,
  range TEXT COLLATE NOCASE, pict TEXT COLLATE NOCASE, fld_type TEXT COLLATE NOCASE);
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('REC_ID','IRF',18,'Record type','Record type',2,1);
-INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF1A','IRF',18,'Facility name','Facility name',25,2);
+INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF1A','IRF',18,'Facility name','Facility name',27,2);
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('FAC_ID','IRF',18,'Facility identifier','Facility identifier',10,3);
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('STATE_CD','IRF',18,'Facility state code','Facility state code',2,4);
-INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('CMS_OTH1','IRF',18,'Reserved','Reserved',2,5);
-INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF1B','IRF',18,'Facility federal number','Facility federal number',10,6);
-INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('SFTW_ID','IRF',18,'Software identifier','Software identifier',6,7);
-INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('CORR_NUM','IRF',7,'Correction number','Correction number',2,8);
-INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('CNT_FILLER','IRF',18,'Count filler','Count filler',10,9);
-INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('VERSION_CD1','IRF',18,'Record version','Record version',5,10);
-INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('VERSION_CD2','IRF',18,'Specification version','Specification version',5,11);
-INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('CMS_OTH2','IRF',18,'Reserved','Reserved',87,12);
+INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF1B','IRF',18,'Facility federal number','Facility federal number',10,5);
+INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('CMS_OTH1','IRF',18,'Reserved','Reserved',6,6);
+INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('CORR_NUM','IRF',7,'Correction number','Correction number',2,7);
+INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('CNT_FILLER','IRF',18,'Count filler','Count filler',10,8);
+INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('VERSION_CD1','IRF',18,'Record version','Record version',5,9);
+INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('VERSION_CD2','IRF',18,'Specification version','Specification version',5,10);
+INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('SFTW_ID','IRF',18,'Software identifier','Software identifier',9,11);
+INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('CMS_OTH2','IRF',18,'Reserved','Reserved',78,12);
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF2','IRF',18,'Patient control number','Patient control number',18,13);
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('CMS_OTH3','IRF',18,'Reserved','Reserved',61,14);
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF4','IRF',18,'First name','First name',12,15);
@@ -54,17 +54,17 @@ INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnum
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('CRG_RTN','IRF',18,'Carriage return','Carriage return',1,37);
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('LN_FD','IRF',18,'Line feed','Line feed',1,38);
 INSERT INTO IRF_d100 VALUES (1,1,2,'REC_ID','Record type','B2,X2',NULL,NULL,NULL,NULL,0,'REC_ID');
-INSERT INTO IRF_d100 VALUES (2,3,25,'1A','Facility name','TEXT,SP',NULL,NULL,NULL,NULL,0,'IRF1A');
-INSERT INTO IRF_d100 VALUES (3,28,10,'FAC_ID','Facility identifier','ALPHANUMERIC,SP',NULL,NULL,NULL,NULL,0,'FAC_ID');
-INSERT INTO IRF_d100 VALUES (4,38,2,'STATE_CD','Facility state code','ALPHANUMERIC,SP',NULL,NULL,NULL,NULL,0,'STATE_CD');
-INSERT INTO IRF_d100 VALUES (5,40,2,'CMS_OTH1','Reserved','SP',NULL,NULL,NULL,NULL,0,'CMS_OTH1');
-INSERT INTO IRF_d100 VALUES (6,42,10,'1B','Facility federal number','ALPHANUMERIC,SP',NULL,NULL,NULL,NULL,0,'IRF1B');
-INSERT INTO IRF_d100 VALUES (7,52,6,'SFTW_ID','Software identifier','ALPHANUMERIC,SP',NULL,NULL,NULL,NULL,0,'SFTW_ID');
-INSERT INTO IRF_d100 VALUES (8,58,2,'CORRECTION_NUM','Correction number','NUMERIC',NULL,NULL,NULL,NULL,0,'CORR_NUM');
-INSERT INTO IRF_d100 VALUES (9,60,10,'CNT_FILLER','Count filler','SP',NULL,NULL,NULL,NULL,0,'CNT_FILLER');
-INSERT INTO IRF_d100 VALUES (10,70,5,'VERSION_CD1','Record version','ALPHANUMERIC,SP',NULL,NULL,NULL,NULL,0,'VERSION_CD1');
-INSERT INTO IRF_d100 VALUES (11,75,5,'VERSION_CD2','Specification version','ALPHANUMERIC,SP',NULL,NULL,NULL,NULL,0,'VERSION_CD2');
-INSERT INTO IRF_d100 VALUES (12,80,87,'CMS_OTH2','Reserved','SP',NULL,NULL,NULL,NULL,0,'CMS_OTH2');
+INSERT INTO IRF_d100 VALUES (2,3,27,'1A','Facility name','TEXT,SP',NULL,NULL,NULL,NULL,0,'IRF1A');
+INSERT INTO IRF_d100 VALUES (3,30,10,'FAC_ID','Facility identifier','ALPHANUMERIC,SP',NULL,NULL,NULL,NULL,0,'FAC_ID');
+INSERT INTO IRF_d100 VALUES (4,40,2,'STATE_CD','Facility state code','ALPHANUMERIC,SP',NULL,NULL,NULL,NULL,0,'STATE_CD');
+INSERT INTO IRF_d100 VALUES (5,42,10,'1B','Facility federal number','ALPHANUMERIC,SP',NULL,NULL,NULL,NULL,0,'IRF1B');
+INSERT INTO IRF_d100 VALUES (6,52,6,'CMS_OTH1','Reserved','SP',NULL,NULL,NULL,NULL,0,'CMS_OTH1');
+INSERT INTO IRF_d100 VALUES (7,58,2,'CORRECTION_NUM','Correction number','NUMERIC',NULL,NULL,NULL,NULL,0,'CORR_NUM');
+INSERT INTO IRF_d100 VALUES (8,60,10,'CNT_FILLER','Count filler','SP',NULL,NULL,NULL,NULL,0,'CNT_FILLER');
+INSERT INTO IRF_d100 VALUES (9,70,5,'VERSION_CD1','Record version','TEXT,SP',NULL,NULL,NULL,NULL,0,'VERSION_CD1');
+INSERT INTO IRF_d100 VALUES (10,75,5,'VERSION_CD2','Specification version','TEXT,SP',NULL,NULL,NULL,NULL,0,'VERSION_CD2');
+INSERT INTO IRF_d100 VALUES (11,80,9,'SFTW_ID','Software identifier','ALPHANUMERIC,SP',NULL,NULL,NULL,NULL,0,'SFTW_ID');
+INSERT INTO IRF_d100 VALUES (12,89,78,'CMS_OTH2','Reserved','SP',NULL,NULL,NULL,NULL,0,'CMS_OTH2');
 INSERT INTO IRF_d100 VALUES (13,167,18,'2','Patient control number','ALPHANUMERIC',NULL,NULL,NULL,NULL,0,'IRF2');
 INSERT INTO IRF_d100 VALUES (14,185,61,'CMS_OTH3','Reserved','SP',NULL,NULL,NULL,NULL,0,'CMS_OTH3');
 INSERT INTO IRF_d100 VALUES (15,246,12,'4','First name','TEXT',NULL,NULL,NULL,NULL,0,'IRF4');
@@ -80,8 +80,8 @@ INSERT INTO IRF_d100 VALUES (24,315,8,'13','Assessment reference date',NULL,'YYY
 INSERT INTO IRF_d100 VALUES (25,323,2,'20A','Discharged to','01,02,51',NULL,NULL,'I','I',0,'IRF20A');
 INSERT INTO IRF_d100 VALUES (26,325,2,'20B','Discharged from','01,02,51,SP',NULL,NULL,'I','I',0,'IRF20B');
 INSERT INTO IRF_d100 VALUES (27,327,7,'21','Main diagnosis','VALID ICD-9',NULL,NULL,'I',NULL,0,'IRF21');
-INSERT INTO IRF_d100 VALUES (28,334,1,'22A','Support: family','0,1',NULL,'CHECKLIST','I',NULL,3,'IRF22');
-INSERT INTO IRF_d100 VALUES (29,335,1,'22B','Support: friends','0,1',NULL,'CHECKLIST','I',NULL,2,'IRF22');
+INSERT INTO IRF_d100 VALUES (28,334,1,'22A','Support: family','0,1',NULL,'CHECKLIST','I',NULL,2,'IRF22');
+INSERT INTO IRF_d100 VALUES (29,335,1,'22B','Support: friends','0,1',NULL,'CHECKLIST','I',NULL,3,'IRF22');
 INSERT INTO IRF_d100 VALUES (30,336,1,'22C','Support: none of the above','0,1',NULL,'CHECKLIST','I',NULL,1,'IRF22');
 INSERT INTO IRF_d100 VALUES (31,337,3,'30','Days of therapy','NUMERIC',NULL,'COUNT','I',NULL,0,'IRF30');
 INSERT INTO IRF_d100 VALUES (32,340,264,'CMS_OTH5','Reserved','SP',NULL,NULL,NULL,NULL,0,'CMS_OTH5');
@@ -182,8 +182,8 @@ INSERT INTO VIEWS (screenname,fieldname,"order","top","left",height,width) VALUE
  ('IRFID','IRF5B',4,1100,120,600,1500),('IRFID','IRF3',5,1100,3300,600,2500),('IRFID','IRF8',6,1800,120,1000,2500),
  ('IRFID','IRF6',7,1800,3300,600,2500),('IRFID','IRF7',8,2900,120,600,2000),
  ('IRFADM','HDR_ADM',1,0,120,300,6000),('IRFADM','IRF12',2,400,120,600,2500),('IRFADM','DE_ADM_TM',3,400,3300,600,2000),
- ('IRFADM','IRF13',4,1100,120,600,2500),('IRFADM','IRF21',5,1800,120,600,5000),('IRFADM','DE_IMPAIR',6,2500,120,600,5000),
- ('IRFADM','IRF22',7,3200,120,1200,4000),
+ ('IRFADM','IRF13',4,1100,120,600,2500),('IRFADM','IRF21',5,1800,120,900,5000),('IRFADM','DE_IMPAIR',6,2800,120,600,5000),
+ ('IRFADM','IRF22',7,3500,120,1200,4000),
  ('IRFSTAT','HDR_STAT',1,0,120,300,6000),('IRFSTAT','DE_PAIN',2,400,120,1000,2500),('IRFSTAT','DE_PAIN_SC',3,1500,120,600,2500),
  ('IRFSTAT','DE_SCORE1',4,2200,120,600,2500),('IRFSTAT','DE_SCORE2',5,2200,3300,600,2500),('IRFSTAT','DE_TOTAL',6,2900,120,600,2500),
  ('IRFSTAT','IRF30',7,3600,120,600,2500),
