@@ -65,6 +65,18 @@ Partial Module basFENTAVEL
     End Sub
 
     ''' <summary>
+    ''' The condition on PATIENTS of a search in the patient lists: the column of the search box's choice (0 last
+    ''' name IRF5A, 1 Medicare IRF2, 2 Medicaid IRF3, 3 patient ID IRF5B, 4 SSN IRF7) starts with text, and the unit
+    ''' starts with unit; a part only when its text is given, Nothing when neither is.
+    ''' </summary>
+    Public Function PatientSearchClause(ByVal choice As Integer, ByVal text As String, ByVal unit As String) As String
+        Dim clause As String = Nothing
+        If Trim(text) <> vbNullString Then clause = " " & New String() {"IRF5A", "IRF2", "IRF3", "IRF5B", "IRF7"}(choice) & " LIKE '" & Replace(text, "'", "''") & "%'"
+        If Trim(unit) <> vbNullString Then clause = IIf(clause = Nothing, "", clause & " AND") & " unit LIKE '" & Replace(Trim(unit), "'", "''") & "%'"
+        Return clause
+    End Function
+
+    ''' <summary>
     ''' True when the current facility (curfacil '*') is on file with its required information,
     ''' the same fields basFacility.NoFacDataExists checks.
     ''' </summary>

@@ -208,25 +208,9 @@ Err__:
             locsql += " ORDER BY irf5a ASC"
           End If
         Else
-          ' Case numbers follow the order of Items.Add in patients_Load: 0 last name IRF5A, 1
-          ' Medicare IRF2, 2 Medicaid IRF3, 3 patient ID IRF5B, 4 SSN IRF7. Reordering the combo
-          ' items changes which column is searched.
-          Select Case searchCombo1.SelectedIndex
-            Case 0 'lastname
-              If searchCombo1.SelectedIndex = 0 And Not loaded And Trim(tmpSearch) = "" Then
-                CurrentSearchClause = " IRF5A LIKE '" + tmpSearch + "%' ORDER BY irf5a ASC"
-              ElseIf searchCombo1.SelectedIndex = 0 Or (Trim(tmpSearch) = "" And loaded) Then
-                CurrentSearchClause = " IRF5A LIKE '" + tmpSearch + "%'"
-              End If
-            Case 1 'medicare
-              CurrentSearchClause = " IRF2 LIKE '" + tmpSearch + "%'"
-            Case 2 'medicaid
-              CurrentSearchClause = " IRF3 LIKE '" + tmpSearch + "%'"
-            Case 3 'patient id
-              CurrentSearchClause = " IRF5B LIKE '" + tmpSearch + "%'"
-            Case 4 'ssn
-              CurrentSearchClause = " IRF7 LIKE '" + tmpSearch + "%'"
-          End Select
+          ' The choice numbers of PatientSearchClause follow the order of Items.Add in
+          ' patients_Load. Reordering the combo items changes which column is searched.
+          CurrentSearchClause = PatientSearchClause(searchCombo1.SelectedIndex, searchTextField.Text, Nothing)
           If filterText.Text = Nothing Then
             locsql += " WHERE " + CurrentSearchClause + " ORDER BY irf5a ASC"
           Else
@@ -271,22 +255,7 @@ Err__:
             locsql = locsql
           End If
         Else
-          Select Case searchCombo1.SelectedIndex
-            Case 0 'lastname
-              If searchCombo1.SelectedIndex = 0 And Not loaded And Trim(tmpSearch) = "" Then
-                CurrentSearchClause = " IRF5A LIKE '" + tmpSearch + "%'"
-              ElseIf searchCombo1.SelectedIndex = 0 Or (Trim(tmpSearch) = "" And loaded) Then
-                CurrentSearchClause = " IRF5A LIKE '" + tmpSearch + "%'"
-              End If
-            Case 1 'medicare
-              CurrentSearchClause = " IRF2 LIKE '" + tmpSearch + "%'"
-            Case 2 'medicaid
-              CurrentSearchClause = " IRF3 LIKE '" + tmpSearch + "%'"
-            Case 3 'patient id
-              CurrentSearchClause = " IRF5B LIKE '" + tmpSearch + "%'"
-            Case 4 'ssn
-              CurrentSearchClause = " IRF7 LIKE '" + tmpSearch + "%'"
-          End Select
+          CurrentSearchClause = PatientSearchClause(searchCombo1.SelectedIndex, searchTextField.Text, Nothing)
           If filterText.Text = Nothing Then
             locsql += " WHERE " + CurrentSearchClause
           Else

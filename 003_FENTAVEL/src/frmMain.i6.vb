@@ -1,0 +1,37 @@
+Option Strict Off
+Option Explicit On
+
+''' <summary>
+''' The main window's patient search, the patient and assessment commands of its buttons, tool
+''' buttons and menus, help, about and exit.
+''' </summary>
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Search and Filter (the buttons, or Enter in their text boxes) list the patients whose column
+    ''' chosen in searchCombo1 starts with the search text and whose unit starts with the filter
+    ''' text, as frmPatients searches; with both texts empty every patient is listed.
+    ''' </summary>
+    Private Sub search_Button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles search_Button.Click, searchTextField.KeyDown, filter_button.Click, filterText.KeyDown
+        If TypeOf e Is KeyEventArgs AndAlso CType(e, KeyEventArgs).KeyCode <> Keys.Enter Then Exit Sub
+        RefreshPatientList(CurrentPatient, PatientSearchClause(searchCombo1.SelectedIndex, searchTextField.Text, filterText.Text))
+    End Sub
+
+    ''' <summary>
+    ''' The search text belonged to the field chosen before; the text box's name says which field is
+    ''' searched now.
+    ''' </summary>
+    Private Sub searchCombo1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles searchCombo1.SelectedIndexChanged
+        searchTextField.Text = vbNullString
+        searchTextField.AccessibleName = "Search text field. Patient search text field, searching by " & searchCombo1.Text & "."
+    End Sub
+
+    ''' <summary>
+    ''' A double-click selects the whole search text, so that typing replaces it.
+    ''' </summary>
+    Private Sub searchTextField_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles searchTextField.DoubleClick
+        searchTextField.SelectAll()
+    End Sub
+
+End Class

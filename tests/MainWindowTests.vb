@@ -1,0 +1,76 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Mono.Data.Sqlite
+Imports FENTAVEL
+
+' The main window's jobs from the program's start: patients, assessments, archive, roles, preferences, help, about, exit.
+Public Class MainWindowTests
+
+    Private Shared Sub Exec(ByVal dir As String, ByVal sql As String)
+        Using cn As New SqliteConnection("Data Source=" & dir & "IRF.MDB")
+            cn.Open()
+            Using cmd = cn.CreateCommand()
+                cmd.CommandText = sql
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Private Shared Function Column(ByVal list As ListView, ByVal index As Integer) As String
+        Return String.Join(",", list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(index).Text))
+    End Function
+
+    ' Signs in as admin and takes each step on the main window, one a tick; a dialog the program shows modally is given
+    ' to onDialog once. Then logs off and closes the login window. Returns the message boxes' texts.
+    Private Shared Function Session(ByVal dir As String, ByVal onDialog As Action(Of Form), ByVal answerYes As Func(Of String, Boolean),
+                                    ByVal ParamArray steps() As Action(Of frmMain)) As List(Of String)
+        Dim stage As Integer, seen As New HashSet(Of Form)
+        Return RunMain(dir, Sub(login, main)
+                                Dim dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso
+                                                 Not TypeOf f Is frmMain AndAlso Not TypeOf f Is frmLogin AndAlso Not seen.Contains(f))
+                                If dialog IsNot Nothing Then
+                                    seen.Add(dialog)
+                                    onDialog(dialog)
+                                ElseIf stage = 0 AndAlso login IsNot Nothing Then
+                                    stage = 1
+                                    Ctl(login, "Username").Text = "admin"
+                                    Ctl(login, "Password").Text = "admin123"
+                                    Click(login, Ctl(login, "btnOK"))
+                                ElseIf stage >= 1 AndAlso stage <= steps.Length AndAlso main IsNot Nothing Then
+                                    stage += 1
+                                    steps(stage - 2)(main)
+                                ElseIf stage = steps.Length + 1 AndAlso main IsNot Nothing Then
+                                    stage += 1
+                                    Click(main, main.logOff)
+                                ElseIf stage = steps.Length + 2 AndAlso login IsNot Nothing AndAlso main Is Nothing Then
+                                    stage += 1
+                                    Click(login, Ctl(login, "btnCancel"))
+                                End If
+                            End Sub, answerYes)
+    End Function
+
+    <Fact>
+    Public Sub FindPatientsByEachSearchChoiceAndByUnit()
+        Dim dir = DataFolder()
+        Exec(dir, "UPDATE PATIENTS SET IRF2 = 'MC111', IRF3 = 'MD111', UNIT = 'EAST';" &
+             "INSERT INTO PATIENTS (FU_PATID, IRF4, IRF5A, IRF6, IRF7, IRF5B, IRF2, IRF3, UNIT) VALUES ('2', 'BOB', 'OTHERMAN', '02/02/1940', '000000002', 'PC0002', 'MC222', 'MD222', 'WEST')")
+        Dim found As New List(Of String)
+        Dim said = Session(dir, Nothing, Nothing,
+                           Sub(main)
+                               For Each search In {"0 test", "1 MC2", "2 MD1", "3 PC0002", "4 000000001", "0 "}
+                                   main.searchCombo1.SelectedIndex = CInt(search.Split(" "c)(0))
+                                   main.searchTextField.Text = search.Split(" "c)(1)
+                                   main.search_Button.PerformClick()
+                                   found.Add(Column(main.patientDBList, 1))
+                               Next
+                               main.Search_Filter_Tab.SelectedTab = main.Filter_TabPage
+                               main.filterText.Text = "we"
+                               main.filter_button.PerformClick()
+                               found.Add(Column(main.patientDBList, 1))
+                           End Sub)
+        Assert.Empty(said)
+        Assert.Equal({"TESTPATIENT", "OTHERMAN", "TESTPATIENT", "OTHERMAN", "TESTPATIENT", "OTHERMAN,TESTPATIENT", "OTHERMAN"}, found)
+        Directory.Delete(dir, True)
+    End Sub
+
+End Class
