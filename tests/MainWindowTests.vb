@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports Mono.Data.Sqlite
 Imports FENTAVEL
@@ -20,33 +21,67 @@ Public Class MainWindowTests
         Return String.Join(",", list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(index).Text))
     End Function
 
-    ' Signs in as admin and takes each step on the main window, one a tick; a dialog the program shows modally is given
-    ' to onDialog once. Then logs off and closes the login window. Returns the message boxes' texts.
+    ' An action of the user's, run from the message loop; the session's next step waits until it has returned (with
+    ' the dialogs it opened closed).
+    Private Shared busy As Integer
+
+    Private Shared Sub Act(ByVal f As Form, ByVal action As Action)
+        busy += 1
+        f.BeginInvoke(New MethodInvoker(Sub()
+                                            Try
+                                                action()
+                                            Finally
+                                                busy -= 1
+                                            End Try
+                                        End Sub))
+    End Sub
+
+    Private Shared Sub Press(ByVal f As Form, ByVal button As Object)
+        Act(f, Sub() button.PerformClick())
+    End Sub
+
+    ' Raises a control's event (On<name>), as the user's mouse or key would.
+    Private Shared Sub Raise(ByVal f As Form, ByVal ctl As Control, ByVal name As String, ByVal e As EventArgs)
+        Act(f, Sub() GetType(Control).GetMethod("On" & name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {e}))
+    End Sub
+
+    ' Signs in as admin and takes each step on the main window, one a tick (after the last action); a dialog the program shows modally is given
+    ' to onDialog once. Then logs off and closes the login window. Returns the message boxes' texts; a step's failure
+    ' ends the steps and is thrown.
     Private Shared Function Session(ByVal dir As String, ByVal onDialog As Action(Of Form), ByVal answerYes As Func(Of String, Boolean),
                                     ByVal ParamArray steps() As Action(Of frmMain)) As List(Of String)
-        Dim stage As Integer, seen As New HashSet(Of Form)
-        Return RunMain(dir, Sub(login, main)
-                                Dim dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso
-                                                 Not TypeOf f Is frmMain AndAlso Not TypeOf f Is frmLogin AndAlso Not seen.Contains(f))
-                                If dialog IsNot Nothing Then
-                                    seen.Add(dialog)
-                                    onDialog(dialog)
-                                ElseIf stage = 0 AndAlso login IsNot Nothing Then
-                                    stage = 1
-                                    Ctl(login, "Username").Text = "admin"
-                                    Ctl(login, "Password").Text = "admin123"
-                                    Click(login, Ctl(login, "btnOK"))
-                                ElseIf stage >= 1 AndAlso stage <= steps.Length AndAlso main IsNot Nothing Then
-                                    stage += 1
-                                    steps(stage - 2)(main)
-                                ElseIf stage = steps.Length + 1 AndAlso main IsNot Nothing Then
-                                    stage += 1
-                                    Click(main, main.logOff)
-                                ElseIf stage = steps.Length + 2 AndAlso login IsNot Nothing AndAlso main Is Nothing Then
-                                    stage += 1
-                                    Click(login, Ctl(login, "btnCancel"))
-                                End If
-                            End Sub, answerYes)
+        Dim stage As Integer, seen As New HashSet(Of Form), failure As Exception = Nothing
+        Dim said = RunMain(dir, Sub(login, main)
+                                    Try
+                                        Dim dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso
+                                                         Not TypeOf f Is frmMain AndAlso Not TypeOf f Is frmLogin AndAlso Not seen.Contains(f))
+                                        If dialog IsNot Nothing Then
+                                            seen.Add(dialog)
+                                            onDialog(dialog)
+                                        ElseIf stage = 0 AndAlso login IsNot Nothing Then
+                                            stage = 1
+                                            Ctl(login, "Username").Text = "admin"
+                                            Ctl(login, "Password").Text = "admin123"
+                                            Click(login, Ctl(login, "btnOK"))
+                                        ElseIf busy > 0 Then
+                                        ElseIf stage >= 1 AndAlso stage <= steps.Length AndAlso main IsNot Nothing Then
+                                            stage += 1
+                                            steps(stage - 2)(main)
+                                        ElseIf stage = steps.Length + 1 AndAlso main IsNot Nothing Then
+                                            stage += 1
+                                            Click(main, main.logOff)
+                                        ElseIf stage = steps.Length + 2 AndAlso login IsNot Nothing AndAlso main Is Nothing Then
+                                            stage += 1
+                                            Click(login, Ctl(login, "btnCancel"))
+                                        End If
+                                    Catch ex As Exception
+                                        failure = ex
+                                        busy = 0
+                                        stage = steps.Length + 1
+                                    End Try
+                                End Sub, answerYes)
+        If failure IsNot Nothing Then Throw New Exception("step " & stage & " failed after " & String.Join(" | ", said), failure)
+        Return said
     End Function
 
     <Fact>
@@ -70,6 +105,37 @@ Public Class MainWindowTests
                            End Sub)
         Assert.Empty(said)
         Assert.Equal({"TESTPATIENT", "OTHERMAN", "TESTPATIENT", "OTHERMAN", "TESTPATIENT", "OTHERMAN,TESTPATIENT", "OTHERMAN"}, found)
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub AddAPatientSeeItSelectedAndViewItsDetails()
+        Dim dir = DataFolder()
+        Dim selected As String = Nothing, shownName As String = Nothing, viewed As String = Nothing, viewReadOnly As Boolean
+        Dim said = Session(dir, Sub(dialog)
+                                    If dialog.Text = "Add Patient" Then
+                                        Ctl(dialog, "txtLastName").Text = "NEWMAN"
+                                        Ctl(dialog, "txtFirstName").Text = "JOHN"
+                                        Ctl(dialog, "txtDOB").Text = "03/04/1945"
+                                        CType(Ctl(dialog, "cmbSex"), ComboBox).SelectedIndex = 0
+                                        Press(dialog, Ctl(dialog, "btnSave"))
+                                    Else
+                                        viewed = dialog.Text & ": " & Ctl(dialog, "txtLastName").Text & " " & Ctl(dialog, "txtDOB").Text
+                                        viewReadOnly = CType(Ctl(dialog, "txtLastName"), TextBox).ReadOnly
+                                        Press(dialog, Ctl(dialog, "btnCancel"))
+                                    End If
+                                End Sub, Nothing,
+                           Sub(main) Press(main, main.addPatient_Button),
+                           Sub(main)
+                               selected = Column(main.patientDBList, 1) & " / " & main.patientDBList.SelectedItems(0).SubItems(10).Text
+                               shownName = main.patientNameLabel.Text
+                               Raise(main, main.patientDBList, "DoubleClick", EventArgs.Empty)
+                           End Sub)
+        Assert.Empty(said)
+        Assert.Equal("NEWMAN,TESTPATIENT / 2", selected)
+        Assert.Equal("JOHN NEWMAN", shownName)
+        Assert.Equal("View Patient: NEWMAN 03/04/1945", viewed)
+        Assert.True(viewReadOnly)
         Directory.Delete(dir, True)
     End Sub
 

@@ -34,4 +34,15 @@ Partial Public Class frmMain
         searchTextField.SelectAll()
     End Sub
 
+    ''' <summary>
+    ''' Add Patient: frmPatientInfo takes the new patient, and the list is searched again as in
+    ''' frmPatients, with the patient added selected (RefreshPatientList takes lastPatAdded).
+    ''' </summary>
+    Private Sub addPatient_Button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles addPatient_Button.Click
+        Using frm As New frmPatientInfo
+            frm.newPat()
+        End Using
+        search_Button_Click(sender, e)
+    End Sub
+
 End Class
