@@ -68,15 +68,17 @@ Friend Module ProgramSession
     ' the main window (Nothing while not shown) and does what the user would. Message boxes are answered with OK (or No)
     ' and their texts returned. Main itself cannot run here: it takes the dictionary and the other program files from
     ' Application.StartupPath, which in a test is the test host's folder, so its steps are taken one by one with the
-    ' tests' folder (where the build puts the program and its files) as the program's folder.
-    Public Function RunMain(ByVal dataFolder As String, ByVal stepAct As Action(Of frmLogin, frmMain)) As List(Of String)
+    ' tests' folder (where the build puts the program and its files) as the program's folder. answer, when given, names
+    ' the button for a message box's text (Nothing: OK or No).
+    Public Function RunMain(ByVal dataFolder As String, ByVal stepAct As Action(Of frmLogin, frmMain), Optional ByVal answer As Func(Of String, String) = Nothing) As List(Of String)
         Dim said As New List(Of String), started = Now
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                Dim open = Application.OpenForms.Cast(Of Form)().ToList()
                                For Each box In open.Where(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")
                                    said.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
-                                   box.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK" OrElse b.Text = "No").PerformClick()
+                                   Dim choice = If(answer Is Nothing, Nothing, answer(said.Last()))
+                                   box.Controls.OfType(Of Button)().First(Function(b) If(choice Is Nothing, b.Text = "OK" OrElse b.Text = "No", b.Text = choice)).PerformClick()
                                    Return
                                Next
                                If (Now - started).TotalSeconds > 60 Then

@@ -355,6 +355,7 @@ handle:
     Private Sub PrintToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolStripMenuItem.Click
 
         ' Printing uses the same report field as export, chosen by pubRptType.
+        On Error GoTo handle
         Select Case pubRptType
             Case "DATA"
                 pubRpt.Document.Print()
@@ -365,6 +366,9 @@ handle:
             Case "FORM"
                 pubFormRpt.Document.Print()
         End Select
+        Exit Sub
+handle:
+        MsgBox("Error in Print:  " & Err.Description, MsgBoxStyle.Critical)
     End Sub
 
     ''' <summary>

@@ -1,0 +1,176 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Mono.Data.Sqlite
+Imports FENTAVEL
+
+' The reports and printing of the main window, as a user does them: the administrator signs in, selects the test
+' patient's assessment and uses Print Report, View / Print Reports, Print Forms or Print Assessment(s) From File; the
+' viewer's menu, the file dialogs and the message boxes are answered as a user would.
+Public Class ReportTests
+
+    Private Shared ReadOnly StandIn As String = Path.GetFullPath(Path.Combine(BinFolder, "../../../../stubs/Acrobat/ACRORD32.EXE"))
+
+    Private Shared Sub Sql(ByVal file As String, ByVal text As String, ByVal ParamArray values() As Object)
+        Using cn As New SqliteConnection("Data Source=" & file)
+            cn.Open()
+            Using cmd = cn.CreateCommand()
+                cmd.CommandText = text
+                For Each v In values
+                    cmd.Parameters.Add(New SqliteParameter With {.Value = v})
+                Next
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    ' A data folder holding an assessment of the test patient with values on each screen and its export record; the
+    ' reports are written to it.
+    Private Shared Function AssessmentFolder() As String
+        Dim dir = DataFolder()
+        Sql(dir & "IRF.MDB", "INSERT INTO IRF (QID, REC_ID, CORR_NUM, ACTIONRS, ABSTDATE, IRFSYSDT, REVTIME, IRF1A, IRF1B, IRF4, IRF5A, IRF5B, " &
+            "IRF8, IRF20A, IRF22, DE_IMPAIR, DE_PAIN, DE_REMARK, IRFEXPRT) VALUES ('1-1', 'B2', '00', '3', '01/20/2024', '01/04/2024', '10:15', " &
+            "'GENERAL HOSPITAL', '1234567890', 'JANE', 'EXAMPLE', 'PC0001', '2', '01', '010', '08', '1', 'Walks with a cane', ?)", DataRecord())
+        Settings.Item("ReportPath") = dir
+        Return dir
+    End Function
+
+    ' Signs in, selects the assessment and takes the steps in turn, one a timer tick, each again until it returns True;
+    ' then logs off and closes the login window, which ends the program. Returns the message boxes' texts.
+    Private Shared Function Session(ByVal dir As String, ByVal answer As Func(Of String, String), ByVal ParamArray steps() As Func(Of frmMain, Boolean)) As List(Of String)
+        Dim stage = -2
+        Dim said = RunMain(dir, Sub(login, main)
+                                    If stage = -2 AndAlso login IsNot Nothing Then
+                                        stage = -1
+                                        Ctl(login, "Username").Text = "admin"
+                                        Ctl(login, "Password").Text = "admin123"
+                                        Click(login, Ctl(login, "btnOK"))
+                                    ElseIf stage = -1 AndAlso main IsNot Nothing Then
+                                        stage = 0
+                                        main.patientDBList.Items(0).Selected = True
+                                        main.assDBList.Items(0).Selected = True
+                                    ElseIf stage >= 0 AndAlso stage < steps.Length AndAlso main IsNot Nothing Then
+                                        If steps(stage)(main) Then stage += 1
+                                    ElseIf stage = steps.Length AndAlso main IsNot Nothing Then
+                                        stage += 1
+                                        Click(main, main.logOff)
+                                    ElseIf stage = steps.Length + 1 AndAlso login IsNot Nothing AndAlso main Is Nothing Then
+                                        stage += 1
+                                        Click(login, Ctl(login, "btnCancel"))
+                                    End If
+                                End Sub, answer)
+        Assert.Equal(steps.Length + 2, stage)
+        Return said
+    End Function
+
+    Private Shared Function Press(ByVal f As Form, ByVal item As Object) As Boolean
+        Click(f, item)
+        Return True
+    End Function
+
+    Private Shared Function Shown(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+    End Function
+
+    Private Shared Function All(ByVal items As ToolStripItemCollection) As IEnumerable(Of ToolStripItem)
+        Return items.Cast(Of ToolStripItem)().SelectMany(Function(i) {i}.Concat(If(TypeOf i Is ToolStripDropDownItem, All(CType(i, ToolStripDropDownItem).DropDownItems), {})))
+    End Function
+
+    Private Shared Function All(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(All(x)))
+    End Function
+
+    ' Picks a command of the shown viewer's menu; False while no viewer is shown.
+    Private Shared Function Use(ByVal name As String) As Boolean
+        Dim v = Shown(Of frmAR3Viewer)()
+        Return v IsNot Nothing AndAlso Press(v, All(CType(Ctl(v, "MenuStrip1"), MenuStrip).Items).First(Function(i) i.Name = name))
+    End Function
+
+    ' Picks a report from the menu View / Print Reports shows; False before it is shown.
+    Private Shared Function Choose(ByVal main As frmMain, ByVal text As String) As Boolean
+        Dim menu = CType(GetType(frmMain).GetField("reportMenu", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main), ContextMenuStrip)
+        If menu Is Nothing OrElse Not menu.Visible Then Return False
+        menu.Close()
+        Return Press(main, All(menu.Items).First(Function(i) i.Text = text))
+    End Function
+
+    ' The text the shown viewer shows (Nothing while none is shown), then its Exit.
+    Private Shared Function ViewerText() As String
+        Dim v = Shown(Of frmAR3Viewer)()
+        If v Is Nothing Then Return Nothing
+        ViewerText = Ctl(v, "Viewer1").Controls(0).Text
+        Use("ExitToolStripMenuItem")
+    End Function
+
+    ' Types the file name into the shown file dialog whose button has that text and presses it; False while none is shown.
+    Private Shared Function FileDialog(ByVal button As String, ByVal fileName As String) As Boolean
+        For Each d In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso f.Modal)
+            Dim ok = All(d).OfType(Of Button)().FirstOrDefault(Function(b) b.Text = button)
+            If ok Is Nothing Then Continue For
+            All(d).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
+            ok.PerformClick()
+            Return True
+        Next
+        Return False
+    End Function
+
+    ' Sets the program's Acrobat Reader location to a folder holding the Acrobat stand-in under the names the program
+    ' uses, its output added to the file printed.
+    Private Shared Sub UseReader(ByVal dir As String, ByVal printed As String)
+        Dim folder = Directory.CreateDirectory(dir & "Acrobat").FullName & "/"
+        For Each name In {"ACRORD32.EXE", "AcroRd32.EXE"}
+            File.WriteAllText(folder & name, "#!/bin/sh" & vbLf & "exec """ & StandIn & """ ""$@"" >> """ & printed & """" & vbLf)
+            Process.Start("chmod", "+x " & folder & name).WaitForExit()
+        Next
+        Settings.Item("adobeLocation") = folder
+    End Sub
+
+    ' The forms are printed from the blank form in Application.StartupPath, in a test the test host's folder: it is put
+    ' there while act runs.
+    Private Shared Sub WithBlankForm(ByVal act As Action)
+        Dim blank = Path.Combine(Application.StartupPath, "IRFPAIFORM.PDF"), put = Not File.Exists(blank)
+        If put Then File.Copy(Path.Combine(BinFolder, "IRFPAIFORM.PDF"), blank)
+        Try
+            act()
+        Finally
+            If put Then File.Delete(blank)
+        End Try
+    End Sub
+
+    Private Shared Function Printed(ByVal file As String) As Boolean
+        Return IO.File.Exists(file) AndAlso IO.File.ReadAllText(file).Contains("form=")
+    End Function
+
+    <Fact>
+    Public Sub PrintReportShowsTheDataReportWhichPrintsAndExports()
+        Dim dir = AssessmentFolder(), text As String = Nothing
+        Dim steps As New List(Of Func(Of frmMain, Boolean)) From {
+            Function(main) Press(main, main.printReport_button),
+            Function(main) Use("PrintToolStripMenuItem")}
+        Dim exports = {"PDFToolStripMenuItem", "HTMLToolStripMenuItem", "RTFToolStripMenuItem", "TextToolStripMenuItem1", "ExcelToolStripMenuItem"}
+        Dim names = {"report.pdf", "report.htm", "report.rtf", "report.txt", "report.xls"}
+        For i = 0 To 4
+            Dim n = i
+            steps.Add(Function(main) Use(exports(n)))
+            steps.Add(Function(main) FileDialog("Save", dir & names(n)))
+        Next
+        steps.Add(Function(main)
+                      text = ViewerText()
+                      Return text IsNot Nothing
+                  End Function)
+        Dim said = Session(dir, Nothing, steps.ToArray())
+        Assert.Equal({"Error in Print:  No printers are installed."}, said)
+        For Each line In {"DATA REPORT FOR Patient EXAMPLE", "Assessment Reference Date 01/04/2024", "Requested By:                 admin",
+                          "Sex                           Female", "Impairment group              Orthopedic condition",
+                          "Support                       : Family", "Pain in the last week?        Yes",
+                          "Discharged to                 Home", "Remarks                       Walks with a cane"}
+            Assert.Contains(line, text)
+        Next
+        For Each name In names
+            Assert.Contains("Walks with a cane", File.ReadAllText(dir & name))
+        Next
+        Assert.StartsWith("<html><body><pre>", File.ReadAllText(dir & "report.htm"))
+        Directory.Delete(dir, True)
+    End Sub
+
+End Class
