@@ -173,4 +173,32 @@ Public Class ReportTests
         Directory.Delete(dir, True)
     End Sub
 
+    <Fact>
+    Public Sub ViewPrintReportsShowsTheFormHistoryAndPatchReports()
+        Dim dir = AssessmentFolder(), texts As New List(Of String)
+        Sql(dir & "IRFTRACK.MDB", "INSERT INTO PATIENT VALUES ('1', 1, 1, 'admin', '01/02/2024 09:00:00 AM', 'EXAMPLE')")
+        Sql(dir & "IRF.MDB", "INSERT INTO PATCH_HISTORY (VERSION, APPLYSTAMP, TARGET, ACTION, USERACTION) VALUES ('2.5', '10/02/2011 08:00:00', 'IRF.MDB', 'Added the VERSION table', 'N/A')")
+        Dim steps As New List(Of Func(Of frmMain, Boolean))
+        For Each report In {"&Form Report", "Patient", "&Patch History Report"}
+            Dim r = report
+            steps.Add(Function(main) Shown(Of frmAR3Viewer)() Is Nothing AndAlso Press(main, main.ViewPrintReportsBtn))
+            steps.Add(Function(main) Choose(main, r))
+            steps.Add(Function(main)
+                          Dim text = ViewerText()
+                          If text IsNot Nothing Then texts.Add(text)
+                          Return text IsNot Nothing
+                      End Function)
+        Next
+        Assert.Empty(Session(dir, Nothing, steps.ToArray()))
+        For Each line In {"IRF Assessment Form", "Patient: EXAMPLE, JANE   Patient ID: PC0001   SSN: 000000001", "Correction Number: 00",
+                          "Sex", "[ ]  Male", "[X]  Female", "Birth date", "01/01/1950", "GENERAL HOSPITAL"}
+            Assert.Contains(line, texts(0))
+        Next
+        Assert.Contains("IRF Patient History Report", texts(1))
+        Assert.Contains("01/02/2024 09:00:00 AM PAT_ADD admin    1         EXAMPLE", texts(1))
+        Assert.Contains("Version 2.5   Version Date: 10/01/2011   Dictionary Date: 10/01/2011", texts(2))
+        Assert.Contains("10/02/2011 08:00:00 IRF.MDB        Added the VERSION table N/A", texts(2))
+        Directory.Delete(dir, True)
+    End Sub
+
 End Class
