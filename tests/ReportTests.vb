@@ -201,4 +201,26 @@ Public Class ReportTests
         Directory.Delete(dir, True)
     End Sub
 
+    <Fact>
+    Public Sub TheXmlDataReportIsWrittenToTheReportFolder()
+        Dim dir = AssessmentFolder(), heard As New List(Of String)
+        ' The impairment's external list is looked for beside the program (Application.StartupPath), in a test the test
+        ' host's folder: the impairment is left empty.
+        Sql(dir & "IRF.MDB", "UPDATE IRF SET DE_IMPAIR = NULL")
+        Dim said = Session(dir, Function(text)
+                                    heard.Add(text)
+                                    Return Nothing
+                                End Function,
+                           Function(main) Press(main, main.ViewPrintReportsToolStripMenuItem1),
+                           Function(main) Choose(main, "&XML Data Report"),
+                           Function(main) heard.Count > 0)
+        Assert.Equal({"The XML PBP Data Report for 1-1 has been saved to " & dir & "\PBPXMLData_1-1.xml"}, said)
+        Dim xml = File.ReadAllText(dir & "PBPXMLData_1-1.xml")
+        For Each part In {"<FieldName>ABSTDATE</FieldName>", "<ReptDisplayData>01/20/2024   </ReptDisplayData>", "<ReptHeadr>IDENTIFICATION: 1. IDENTIFICATION</ReptHeadr>",
+                          "<FieldName>IRF8</FieldName>", "<ReptDisplayData>Female</ReptDisplayData>", "<ReptRawData>Walks with a cane</ReptRawData>"}
+            Assert.Contains(part, xml)
+        Next
+        Directory.Delete(dir, True)
+    End Sub
+
 End Class

@@ -64,9 +64,9 @@ Module basXMLDataReport
             SelectedQID = n.SelectedQID
             ' Single quotes are doubled so the QID stays one SQL string literal. The same is done
             ' for every value put into a query in this module.
-            tempdyna = Transaction.OpenRecordset("SELECT * FROM pbp WHERE QID = '" & Replace(SelectedQID, "'", "''") & "'", ModuleDataConn)
+            tempdyna = Transaction.OpenRecordset("SELECT * FROM " & ModuleName & " WHERE QID = '" & Replace(SelectedQID, "'", "''") & "'", ModuleDataConn)
 
-            ' Header and sections are produced once per pbp row found for the QID.
+            ' Header and sections are produced once per row found for the QID.
             For i = 0 To tempdyna.Tables("BASE").Rows.Count - 1
                 Dim currentRow As DataRow = tempdyna.Tables("BASE").Rows(i)
                 CurrentCase = currentRow.Item("qid") & Nothing
@@ -771,7 +771,7 @@ ErrorHandler:
                 IRFpathstr = QualifyPath(System.IO.Path.GetDirectoryName(Application.StartupPath))
                 ' fielddata gives the file, table, display column and code column. When the file
                 ' is found in neither folder, no row is written.
-                If Not (InitializeExternalList(fielddata, loc_pcfile, tblName, temptable, locitemcd, IRFpathstr, Application.StartupPath)) Then
+                If Not (InitializeExternalList(fielddata, loc_pcfile, tblName, temptable, locitemcd, IRFpathstr, QualifyPath(Application.StartupPath))) Then
                     Exit Sub
                 End If
 
@@ -1097,8 +1097,8 @@ GetModuleDataErr:
         RptXML.OrderID = locrptorder
         RptXML.ReptHeadr = Nothing
         RptXML.ReptTitle = LJust("Software Version:", 20)
-        RptXML.ReptDisplayData = LJust(CStr(tempdyna.Tables("BASE").Rows(CurrentRow).Item("pbpver") & Nothing), 9)
-        RptXML.ReptRawData = LJust(CStr(tempdyna.Tables("BASE").Rows(CurrentRow).Item("pbpver") & Nothing), 9)
+        RptXML.ReptDisplayData = LJust(CStr(tempdyna.Tables("BASE").Rows(CurrentRow).Item("SFT_VER") & Nothing), 9)
+        RptXML.ReptRawData = LJust(CStr(tempdyna.Tables("BASE").Rows(CurrentRow).Item("SFT_VER") & Nothing), 9)
         RptXML.FieldName = "pbpver"
         RptXML.FieldValues = Nothing
         RptXML.FieldData = Nothing
