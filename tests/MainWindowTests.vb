@@ -79,7 +79,7 @@ Public Class MainWindowTests
                                         busy = 0
                                         stage = steps.Length + 1
                                     End Try
-                                End Sub, answerYes)
+                                End Sub, If(answerYes Is Nothing, Nothing, New Func(Of String, String)(Function(t) If(answerYes(t), "Yes", Nothing))))
         If failure IsNot Nothing Then Throw New Exception("step " & stage & " failed after " & String.Join(" | ", said), failure)
         Return said
     End Function
