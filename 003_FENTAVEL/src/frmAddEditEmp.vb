@@ -427,7 +427,7 @@ Public Class frmAddEditEmp
 
   Private Sub userIDtxt_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles userIDtxt.TextChanged
     changesMade = True
-    userIDtxt.Text = Replace(userIDtxt.Text, ChrW(160), "")
+    userIDtxt.Text = userIDtxt.Text.Replace(ChrW(160), "")
   End Sub
 
   Private Sub pwTxt_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles pwTxt.KeyPress
@@ -439,7 +439,7 @@ Public Class frmAddEditEmp
 
   Private Sub pwTxt_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles pwTxt.TextChanged
     changesMade = True
-    pwTxt.Text = Replace(pwTxt.Text, ChrW(160), "")
+    pwTxt.Text = pwTxt.Text.Replace(ChrW(160), "")
   End Sub
 
   Private Sub titleTxt_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles titleTxt.KeyPress
@@ -450,7 +450,7 @@ Public Class frmAddEditEmp
 
   Private Sub titleTxt_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles titleTxt.TextChanged
     changesMade = True
-    titleTxt.Text = Replace(titleTxt.Text, ChrW(160), "")
+    titleTxt.Text = titleTxt.Text.Replace(ChrW(160), "")
   End Sub
 
   Private Sub firstNametxt_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles firstNametxt.KeyPress
@@ -461,7 +461,7 @@ Public Class frmAddEditEmp
 
   Private Sub firstNametxt_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles firstNametxt.TextChanged
     changesMade = True
-    firstNametxt.Text = Replace(firstNametxt.Text, ChrW(160), "")
+    firstNametxt.Text = firstNametxt.Text.Replace(ChrW(160), "")
   End Sub
 
   Private Sub miTxt_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles miTxt.KeyPress
@@ -472,7 +472,7 @@ Public Class frmAddEditEmp
 
   Private Sub miTxt_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles miTxt.TextChanged
     changesMade = True
-    miTxt.Text = Replace(miTxt.Text, ChrW(160), "")
+    miTxt.Text = miTxt.Text.Replace(ChrW(160), "")
   End Sub
 
   Private Sub allowMLcheckBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles allowMLcheckBox.CheckedChanged

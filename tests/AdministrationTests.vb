@@ -1,0 +1,116 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Mono.Data.Sqlite
+Imports FENTAVEL
+
+' The administration jobs of the main window, from the program's start, through its menus and the forms they open.
+Public Class AdministrationTests
+
+    ' The steps of a session, taken one after the other on RunMain's ticks: each gets the topmost window shown and
+    ' returns True once it has acted (False to wait for the next tick).
+    Private Shared Function Steps(ByVal ParamArray s() As Func(Of Form, Boolean)) As Action(Of frmLogin, frmMain)
+        Dim i As Integer
+        Return Sub(login, main)
+                   Dim top = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
+                   If i < s.Length AndAlso s(i)(top) Then i += 1
+               End Sub
+    End Function
+
+    Private Shared Function SignIn(ByVal user As String, ByVal password As String) As Func(Of Form, Boolean)
+        Return Function(top)
+                   If Not TypeOf top Is frmLogin Then Return False
+                   Ctl(top, "Username").Text = user
+                   Ctl(top, "Password").Text = password
+                   Click(top, Ctl(top, "btnOK"))
+                   Return True
+               End Function
+    End Function
+
+    ' Clicks the control (or tool strip item) of the main window or of the form on top, once a form of type T is on top.
+    Private Shared Function Press(Of T As Form)(ByVal name As String, Optional ByVal act As Action(Of Form) = Nothing) As Func(Of Form, Boolean)
+        Return Function(top)
+                   If Not TypeOf top Is T Then Return False
+                   If act IsNot Nothing Then act(top)
+                   Click(top, If(TypeOf top Is frmMain, CallByName(top, name, CallType.Get), Ctl(top, name)))
+                   Return True
+               End Function
+    End Function
+
+    Private Shared Function Rows(ByVal f As Form, ByVal list As String) As String()
+        Return CType(Ctl(f, list), ListView).Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Skip(1).Select(Function(s) s.Text))).ToArray()
+    End Function
+
+    Private Shared Sub SelectRow(ByVal f As Form, ByVal list As String, ByVal text As String)
+        CType(Ctl(f, list), ListView).Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(1).Text = text).Selected = True
+    End Sub
+
+    Private Shared Function Sql(ByVal file As String, ByVal text As String) As String
+        Using cn As New SqliteConnection("Data Source=" & file)
+            cn.Open()
+            Using cmd = cn.CreateCommand()
+                cmd.CommandText = text
+                Return If(cmd.ExecuteScalar(), "").ToString()
+            End Using
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub EmployeesAreAddedCheckedEditedViewedResetAndDeletedAndTheNewOneSignsIn()
+        Dim dir = DataFolder()
+        Dim warnings As New List(Of String), listed As String() = Nothing, viewed As String = Nothing, signedIn As String = Nothing
+        Dim diag = Function(top As Form)
+                       If Not TypeOf top Is frmDiag Then Return False
+                       warnings.AddRange(CType(Ctl(top, "lstWarnings"), ListBox).Items.Cast(Of Object)().Select(Function(o) o.ToString()))
+                       Click(top, Ctl(top, "OK_Button"))
+                       Return True
+                   End Function
+        Dim said = RunMain(dir, Steps(
+            SignIn("admin", "admin123"),
+            Press(Of frmMain)("maintainEmpDB"),
+            Press(Of frmEmp)("newEmpButton"),
+            Press(Of frmAddEditEmp)("saveBtn"), diag,
+            Press(Of frmAddEditEmp)("saveBtn", Sub(f)
+                                                   Ctl(f, "userIDtxt").Text = "NURSE1"
+                                                   Ctl(f, "pwTxt").Text = "abcdef"
+                                                   CType(Ctl(f, "ChKdataEntryRight"), RadioButton).Checked = True
+                                               End Sub), diag,
+            Press(Of frmAddEditEmp)("saveBtn", Sub(f)
+                                                   Ctl(f, "pwTxt").Text = "abc123"
+                                                   Ctl(f, "LastNameTxt").Text = "Nurse"
+                                               End Sub),
+            Press(Of frmEmp)("Btnclose", Sub(f) listed = Rows(f, "empDBList")),
+            Press(Of frmMain)("logOff"),
+            SignIn("nurse1", "abc123"),
+            Press(Of frmMain)("logOff", Sub(f) signedIn = ModuleField("basFENTAVEL", "CurrentUserName") & If(ModuleField("basFENTAVEL", "DataEntry"), " data entry", "")),
+            SignIn("admin", "admin123"),
+            Press(Of frmMain)("menuEmp"),
+            Press(Of frmEmp)("editEmpButton", Sub(f) SelectRow(f, "empDBList", "NURSE1")),
+            Press(Of frmAddEditEmp)("saveBtn", Sub(f)
+                                                   Ctl(f, "titleTxt").Text = "Charge Nurse"
+                                                   CType(Ctl(f, "ChKclinSuperRight"), RadioButton).Checked = True
+                                               End Sub),
+            Press(Of frmEmp)("viewDetEmpButton", Sub(f) SelectRow(f, "empDBList", "NURSE1")),
+            Press(Of frmAddEditEmp)("cancelBtn", Sub(f) viewed = Ctl(f, "titleTxt").Text & "|" & Ctl(f, "rightsTxt").Text),
+            Press(Of frmEmp)("resetFlagButton", Sub(f)
+                                                    Sql(dir & "IRF.MDB", "UPDATE EMPLOYEE SET ISON = '*' WHERE LOGNAME = 'NURSE1'")
+                                                    SelectRow(f, "empDBList", "NURSE1")
+                                                End Sub),
+            Press(Of frmEmp)("delEmpButton", Sub(f)
+                                                 viewed &= "|" & Sql(dir & "IRF.MDB", "SELECT quote(ISON) FROM EMPLOYEE WHERE LOGNAME = 'NURSE1'")
+                                                 SelectRow(f, "empDBList", "NURSE1")
+                                             End Sub),
+            Press(Of frmEmp)("Btnclose", Sub(f) listed = listed.Concat(Rows(f, "empDBList")).ToArray()),
+            Press(Of frmMain)("logOff"),
+            Press(Of frmLogin)("btnCancel")), yesTo:="delete")
+        Assert.Equal({"Are you sure you wish to delete NURSE1?"}, said)
+        Assert.Equal({"The employee username cannot be blank.", "The employee password cannot be blank.", "The employee has no access rights assigned.",
+                      "The password must be 6 to 8 characters in length.  It must contain either numbers and letters, special characters and letters, or special characters and numbers. Special characters that may be used include : -, ', "", ?, !, @, #, $, %, ^, &, *, (, ), and _."}, warnings)
+        Assert.Equal({"admin", "NURSE1", "admin"}, listed.Select(Function(r) r.Split("|"c)(0)))
+        Assert.Equal("NURSE1|||||||Data Entry|D;", listed(1))
+        Assert.Equal("NURSE1 data entry", signedIn)
+        Assert.Equal("Charge Nurse|Clinical Supervisor|NULL", viewed)
+        Assert.Equal("0", Sql(dir & "IRF.MDB", "SELECT count(*) FROM EMPLOYEE WHERE LOGNAME = 'NURSE1'"))
+        Directory.Delete(dir, True)
+    End Sub
+
+End Class
