@@ -139,4 +139,29 @@ Public Class MainWindowTests
         Directory.Delete(dir, True)
     End Sub
 
+    <Fact>
+    Public Sub SelectAPatientToSeeItsAssessmentsAndAnAssessmentToWorkOn()
+        Dim dir = DataFolder()
+        Exec(dir, "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS, IRFSYSDT, ABSTRAID) VALUES ('1-00001', '00', '2', '01/02/2020', 'admin'), ('1-00002', '01', '3', '01/03/2020', 'admin')")
+        Dim assessments As String = Nothing, current As String = Nothing, spoken As New StringWriter, before = Console.Out
+        Console.SetOut(spoken)
+        SetField("PublicDeclares", "Voice", New SpeechLib.SpVoice)
+        Dim said = Session(dir, Nothing, Nothing,
+                           Sub(main)
+                               CType(ModuleField("basModuleShare", "AccessOptions"), clsAccessibility).UsingSAPI = True
+                               main.patientDBList.Items(0).Selected = True
+                               assessments = Column(main.assDBList, 7) & " " & Column(main.assDBList, 2) & " " & Column(main.assDBList, 4)
+                               main.assDBList.Items(1).Selected = True
+                               current = ModuleField("basModuleShare", "CurrentPatient") & " " & ModuleField("basModuleShare", "CurrentQID") & " " &
+                                         ModuleField("basModuleShare", "CurrentCorrNum") & " " & main.correctAss_button.Enabled & main.CMG_button.Enabled
+                           End Sub)
+        Console.SetOut(before)
+        SetField("PublicDeclares", "Voice", Nothing)
+        Assert.Empty(said)
+        Assert.Equal("1-00001,1-00002 Original,Modification New,Exported", assessments)
+        Assert.Equal("1 1-00002 01 TrueTrue", current)
+        Assert.Contains("Selected patient ANN TESTPATIENT", spoken.ToString())
+        Directory.Delete(dir, True)
+    End Sub
+
 End Class

@@ -66,10 +66,10 @@ Partial Public Class frmMain
         patientDBList.Sort()
     End Sub
 
-    Private Sub patientDBList_ColumnWidthChanging(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnWidthChangingEventArgs) Handles patientDBList.ColumnWidthChanging
+    Private Sub patientDBList_ColumnWidthChanging(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnWidthChangingEventArgs) Handles patientDBList.ColumnWidthChanging, assDBList.ColumnWidthChanging
         ' This is set before the column check, so even an attempt to resize the hidden ID column
-        ' counts as a user change.
-        userChangedPatCol = True
+        ' counts as a user change of that list.
+        If sender Is patientDBList Then userChangedPatCol = True Else userChangedAssCol = True
 
         ' Don't let them change Patient ID column
         Select Case e.ColumnIndex

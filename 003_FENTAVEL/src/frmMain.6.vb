@@ -195,6 +195,7 @@ Partial Public Class frmMain
         End If
         If Not userChangedAssCol Then
             SizeColumns(assDBList, New Single() {0, 0.12, 0.2, 0.06, 0.14, 0.14, 0.08, 0.2})
+            userChangedAssCol = False
         End If
     End Sub
 

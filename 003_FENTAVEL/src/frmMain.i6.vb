@@ -45,4 +45,18 @@ Partial Public Class frmMain
         search_Button_Click(sender, e)
     End Sub
 
+    ''' <summary>
+    ''' The lists' columns follow the window's size (see resizeColumns).
+    ''' </summary>
+    Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+        resizeColumns()
+    End Sub
+
+    ''' <summary>
+    ''' With speech on, the patient chosen in the list is spoken once the lists are loaded.
+    ''' </summary>
+    Private Sub patientNameLabel_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles patientNameLabel.TextChanged
+        If loaded Then Speak("Selected patient " & patientNameLabel.Text)
+    End Sub
+
 End Class
