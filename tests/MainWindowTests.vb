@@ -21,6 +21,11 @@ Public Class MainWindowTests
         Return String.Join(",", list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(index).Text))
     End Function
 
+    ' Selects the row whose column holds text, as a click on it would.
+    Private Shared Sub SelectRow(ByVal list As ListView, ByVal column As Integer, ByVal text As String)
+        list.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(column).Text = text).Selected = True
+    End Sub
+
     ' An action of the user's, run from the message loop; the session's next step waits until it has returned (with
     ' the dialogs it opened closed).
     Private Shared busy As Integer
@@ -161,6 +166,69 @@ Public Class MainWindowTests
         Assert.Equal("1-00001,1-00002 Original,Modification New,Exported", assessments)
         Assert.Equal("1 1-00002 01 TrueTrue", current)
         Assert.Contains("Selected patient ANN TESTPATIENT", spoken.ToString())
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub AddDeleteHideAndDisplayAssessments()
+        Dim dir = DataFolder()
+        Exec(dir, "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS, IRFSYSDT) VALUES ('1-00001', '00', '2', '01/02/2020'), ('1-00002', '00', '3', '01/03/2020'), ('1-00003', '00', '6', '01/04/2020');" &
+             "UPDATE PATIENTS SET LAST_ASMT_ID = 3")
+        Dim lists As New List(Of String)
+        Dim look = Sub(main As frmMain) lists.Add(Column(main.assDBList, 7) & " " & Column(main.assDBList, 4))
+        Dim said = Session(dir, Nothing, Function(text) text.StartsWith("Delete the"),
+                           Sub(main)
+                               main.patientDBList.Items(0).Selected = True
+                               Press(main, main.addAss_button)
+                           End Sub,
+                           Sub(main)
+                               look(main)
+                               Exec(dir, "UPDATE FACILITY SET FAC_NAME = NULL")
+                               Press(main, main.addAss_button)
+                           End Sub,
+                           Sub(main)
+                               SetField("basFENTAVEL", "ClinicalSupervisor", True)
+                               SelectRow(main.assDBList, 7, "1-00001")
+                               main.menuDeleteAss.PerformClick()
+                               SetField("basFENTAVEL", "ClinicalSupervisor", False)
+                               look(main)
+                               Press(main, main.menuDeleteAss)
+                           End Sub,
+                           Sub(main)
+                               SelectRow(main.assDBList, 7, "1-00002")
+                               Press(main, main.menuDeleteAss)
+                           End Sub,
+                           Sub(main)
+                               look(main)
+                               Press(main, main.menuHideDisplayAss)
+                           End Sub,
+                           Sub(main)
+                               look(main)
+                               main.hiddenAssCheckbox.Checked = True
+                               SelectRow(main.assDBList, 7, "1-00002")
+                               look(main)
+                               Press(main, main.menuHideDisplayAss)
+                           End Sub,
+                           Sub(main)
+                               main.hiddenAssCheckbox.Checked = False
+                               Press(main, main.menuHideAllAss)
+                           End Sub,
+                           Sub(main)
+                               look(main)
+                               Press(main, main.menuHideAllAss)
+                           End Sub)
+        Assert.Equal({"The new assessment for patient TESTPATIENT was successfully added.",
+                      "Please enter facility information prior to adding an assessment.",
+                      "Delete the 01/02/2020 assessment for patient ?", "The assessment was successfully deleted.",
+                      "Exported, Completed, and Hidden assessments cannot be deleted.",
+                      "The selected assessment was successfully hidden.", "The selected assessment was successfully unhidden.",
+                      "No Exported or Completed assessments were found for the currently selected patient."}, said)
+        Assert.Equal({"1-00001,1-00002,1-00003,1-00004 New,Exported,Completed,New",
+                      "1-00001,1-00002,1-00003,1-00004 New,Exported,Completed,New",
+                      "1-00002,1-00003,1-00004 Exported,Completed,New",
+                      "1-00003,1-00004 Completed,New",
+                      "1-00002,1-00003,1-00004 Hidden,Completed,New",
+                      "1-00004 New"}, lists)
         Directory.Delete(dir, True)
     End Sub
 

@@ -59,4 +59,29 @@ Partial Public Class frmMain
         If loaded Then Speak("Selected patient " & patientNameLabel.Text)
     End Sub
 
+    ''' <summary>
+    ''' Hide / Display Assessment (tool button and menu): hides the selected exported or completed
+    ''' assessment, or displays it again when it is hidden (basAssessment.HideDispAss).
+    ''' </summary>
+    Private Sub HideDisplayAss_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles HideDisplayAss.Click, menuHideDisplayAss.Click
+        If HideDispAss(CurrentQID) Then
+            RefreshAssessmentList(CurrentQID)
+            EnableDisableAssUI()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Hide All Assessments (tool button and menu): hides the selected patient's exported and
+    ''' completed assessments (basPatient.HideAllAssessments), or says why none was hidden.
+    ''' </summary>
+    Private Sub HideAllAss_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles HideAllAss.Click, menuHideAllAss.Click
+        Dim aMsg As String = Nothing
+        If HideAllAssessments(CurrentPatient, aMsg) Then
+            RefreshAssessmentList(CurrentQID)
+            EnableDisableAssUI()
+        ElseIf aMsg <> vbNullString Then
+            Share.MsgBox(aMsg, System.Windows.Forms.MessageBoxIcon.Hand)
+        End If
+    End Sub
+
 End Class
