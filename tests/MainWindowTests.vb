@@ -232,4 +232,39 @@ Public Class MainWindowTests
         Directory.Delete(dir, True)
     End Sub
 
+    <Fact>
+    Public Sub CorrectAnAssessmentByModificationInactivationAndFromAnInactivation()
+        Dim dir = DataFolder()
+        Exec(dir, "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS, IRFSYSDT, IRF5A, IRFEXPRT) VALUES ('1-00001', '00', '6', '01/02/2020', 'TESTPATIENT', 'B2 RECORD');" &
+             "UPDATE PATIENTS SET LAST_ASMT_ID = 1")
+        Dim lists As New List(Of String), corrections As Integer
+        Dim look = Sub(main As frmMain) lists.Add(Column(main.assDBList, 7) & " " & Column(main.assDBList, 3) & " " & Column(main.assDBList, 4) & " " &
+                                                  CStr(ModuleField("basModuleShare", "CurrentQID")))
+        Dim said = Session(dir, Sub(dialog)
+                                    corrections += 1
+                                    CType(Ctl(dialog, If(corrections = 1, "RBReclassification", "RBProviderError")), RadioButton).Checked = True
+                                    Press(dialog, Ctl(dialog, "ButtonOK"))
+                                End Sub, Nothing,
+                           Sub(main)
+                               main.patientDBList.Items(0).Selected = True
+                               SelectRow(main.assDBList, 7, "1-00001")
+                               Press(main, main.correctAss_button)
+                           End Sub,
+                           Sub(main)
+                               look(main)
+                               Press(main, main.correctAss_button)
+                           End Sub,
+                           Sub(main)
+                               look(main)
+                               Press(main, main.correctAss_button)
+                           End Sub,
+                           Sub(main) look(main))
+        Assert.Equal({"The correction assessment was successfully added.", "The correction assessment was successfully added.",
+                      "Create a new assessment containing data from the inactivated assessment?"}, said)
+        Assert.Equal({"1-00001,1-00002 00,01 Completed,New 1-00002",
+                      "1-00001,1-00002,1-00003 00,01,99 Completed,New,Export Ready 1-00003",
+                      "1-00001,1-00002,1-00003,1-00004 00,01,99,00 Completed,New,Export Ready,New 1-00004"}, lists)
+        Directory.Delete(dir, True)
+    End Sub
+
 End Class
