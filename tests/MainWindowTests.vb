@@ -267,4 +267,23 @@ Public Class MainWindowTests
         Directory.Delete(dir, True)
     End Sub
 
+    <Fact>
+    Public Sub CmgShowsWhatTheGrouperComputedFromTheRecord()
+        Dim dir = DataFolder()
+        Exec(dir, "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS, IRFSYSDT, IRFEXPRT) VALUES ('1-00001', '00', '6', '01/02/2024', '" & DataRecord() & "')")
+        Dim shown As String = Nothing
+        Dim said = Session(dir, Sub(dialog)
+                                    shown = String.Join(" ", {"txtCMG", "txtCMGVer", "txtCMGErrorcode", "txtMotor", "txtCognitive", "txtAge", "txtDLLVer"}.Select(Function(n) Ctl(dialog, n).Text))
+                                    Press(dialog, Ctl(dialog, "ButtonOK"))
+                                End Sub, Nothing,
+                           Sub(main)
+                               main.patientDBList.Items(0).Selected = True
+                               main.assDBList.Items(0).Selected = True
+                               Press(main, main.CMG_button)
+                           End Sub)
+        Assert.Empty(said)
+        Assert.Equal("B1001 STUB 2.60 0 10 1 74 CMG stand-in 2.60", shown)
+        Directory.Delete(dir, True)
+    End Sub
+
 End Class

@@ -36,7 +36,7 @@ Module IRF_PAI_CMG
                 ' Cases are tested top to bottom and the first cutoff later than the date wins.
                 ' Each branch therefore covers October 1 to September 30, and the cutoffs must
                 ' stay in ascending order.
-                Select Case UTMPTHREEYEARS
+                Select Case CDate(UTMPTHREEYEARS)
                     Case Is < CDate("10/01/2005")
                         CmgCalc = New CmgDll.CMG_100Class
                         CmgCalc.IrfPaiRecord = (sStringIn)
