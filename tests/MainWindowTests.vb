@@ -45,6 +45,14 @@ Public Class MainWindowTests
         Act(f, Sub() button.PerformClick())
     End Sub
 
+    ' A step that records what the window shows, then presses a button.
+    Private Shared Function LookAndPress(ByVal look As Action(Of frmMain), ByVal button As Func(Of frmMain, Object)) As Action(Of frmMain)
+        Return Sub(main)
+                   look(main)
+                   Press(main, button(main))
+               End Sub
+    End Function
+
     ' Raises a control's event (On<name>), as the user's mouse or key would.
     Private Shared Sub Raise(ByVal f As Form, ByVal ctl As Control, ByVal name As String, ByVal e As EventArgs)
         Act(f, Sub() GetType(Control).GetMethod("On" & name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {e}))
@@ -52,7 +60,7 @@ Public Class MainWindowTests
 
     ' Signs in as admin and takes each step on the main window, one a tick (after the last action); a dialog the program shows modally is given
     ' to onDialog once. Then logs off and closes the login window. Returns the message boxes' texts; a step's failure
-    ' ends the steps and is thrown.
+    ' ends the session and is thrown.
     Private Shared Function Session(ByVal dir As String, ByVal onDialog As Action(Of Form), ByVal answerYes As Func(Of String, Boolean),
                                     ByVal ParamArray steps() As Action(Of frmMain)) As List(Of String)
         Dim stage As Integer, seen As New HashSet(Of Form), failure As Exception = Nothing
@@ -82,7 +90,9 @@ Public Class MainWindowTests
                                     Catch ex As Exception
                                         failure = ex
                                         busy = 0
-                                        stage = steps.Length + 1
+                                        stage = steps.Length + 3
+                                        ' Closing the main window (and its dialogs) ends the login window's run.
+                                        Application.OpenForms.Cast(Of Form)().Where(Function(f) Not TypeOf f Is frmLogin).ToList().ForEach(Sub(f) f.Dispose())
                                     End Try
                                 End Sub, answerYes)
         If failure IsNot Nothing Then Throw New Exception("step " & stage & " failed after " & String.Join(" | ", said), failure)
@@ -198,10 +208,7 @@ Public Class MainWindowTests
                                SelectRow(main.assDBList, 7, "1-00002")
                                Press(main, main.menuDeleteAss)
                            End Sub,
-                           Sub(main)
-                               look(main)
-                               Press(main, main.menuHideDisplayAss)
-                           End Sub,
+                           LookAndPress(look, Function(m) m.menuHideDisplayAss),
                            Sub(main)
                                look(main)
                                main.hiddenAssCheckbox.Checked = True
@@ -213,10 +220,7 @@ Public Class MainWindowTests
                                main.hiddenAssCheckbox.Checked = False
                                Press(main, main.menuHideAllAss)
                            End Sub,
-                           Sub(main)
-                               look(main)
-                               Press(main, main.menuHideAllAss)
-                           End Sub)
+                           LookAndPress(look, Function(m) m.menuHideAllAss))
         Assert.Equal({"The new assessment for patient TESTPATIENT was successfully added.",
                       "Please enter facility information prior to adding an assessment.",
                       "Delete the 01/02/2020 assessment for patient ?", "The assessment was successfully deleted.",
@@ -250,14 +254,8 @@ Public Class MainWindowTests
                                SelectRow(main.assDBList, 7, "1-00001")
                                Press(main, main.correctAss_button)
                            End Sub,
-                           Sub(main)
-                               look(main)
-                               Press(main, main.correctAss_button)
-                           End Sub,
-                           Sub(main)
-                               look(main)
-                               Press(main, main.correctAss_button)
-                           End Sub,
+                           LookAndPress(look, Function(m) m.correctAss_button),
+                           LookAndPress(look, Function(m) m.correctAss_button),
                            Sub(main) look(main))
         Assert.Equal({"The correction assessment was successfully added.", "The correction assessment was successfully added.",
                       "Create a new assessment containing data from the inactivated assessment?"}, said)
@@ -283,6 +281,51 @@ Public Class MainWindowTests
                            End Sub)
         Assert.Empty(said)
         Assert.Equal("B1001 STUB 2.60 0 10 1 74 CMG stand-in 2.60", shown)
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub ReadOnlyModeAndArchivingAPatientAndRestoringItThroughTheArchive()
+        Dim dir = DataFolder()
+        Exec(dir, "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS) VALUES ('1-00001', '00', '3'), ('1-00002', '00', '6'), ('2-00001', '00', '2');" &
+             "INSERT INTO PATIENTS (FU_PATID, IRF4, IRF5A, IRF6) VALUES ('2', 'BOB', 'OTHERMAN', '02/02/1940')")
+        Dim seen As New List(Of String)
+        Dim look = Sub(main As frmMain) seen.Add(main.Text & ": " & Column(main.patientDBList, 1) & " / " & main.patientNameLabel.Text & " / " & main.archPatient_button.Text)
+        Dim controls = Sub(main As frmMain) seen.Add(String.Join(",", {main.addPatient_Button, main.addAss_button, main.correctAss_button, main.archPatient_button}.Select(Function(c) c.Visible)) &
+                                                     " " & main.AdministrationToolStripMenuItem1.Visible & " " & main.EnterData_Button.Text)
+        Dim said = Session(dir, Nothing, Nothing,
+                           Sub(main)
+                               main.readOnlyCheckbox.Checked = True
+                               controls(main)
+                               main.readOnlyCheckbox.Checked = False
+                               controls(main)
+                               SelectRow(main.patientDBList, 10, "2")
+                               Press(main, main.archPatient_button)
+                           End Sub,
+                           Sub(main)
+                               SelectRow(main.patientDBList, 10, "1")
+                               Press(main, main.archPatient_button)
+                           End Sub,
+                           LookAndPress(look, Function(m) m.menuOpenArchive),
+                           Sub(main)
+                               look(main)
+                               main.patientDBList.Items(0).Selected = True
+                               look(main)
+                               Press(main, main.archPatient_button)
+                           End Sub,
+                           LookAndPress(look, Function(m) m.menuOpenArchive),
+                           Sub(main)
+                               SelectRow(main.patientDBList, 10, "1")
+                               look(main)
+                               seen.Add(Column(main.assDBList, 7))
+                           End Sub)
+        Assert.Equal({"This patient either has no assessments or has assessments that are not Exported.  Therefore, the patient cannot be archived."}, said)
+        Assert.Equal({"False,False,False,False False Vi&ew Data", "True,True,True,True True &Enter Data",
+                      "FENTAVEL Management: OTHERMAN / None / Arch&ive Patient",
+                      "FENTAVEL Management - Archive - " & dir & "IRFARCH.MDB: TESTPATIENT / None / Res&tore Patient",
+                      "FENTAVEL Management - Archive - " & dir & "IRFARCH.MDB: TESTPATIENT / ANN TESTPATIENT / Res&tore Patient",
+                      "FENTAVEL Management - Archive - " & dir & "IRFARCH.MDB:  / None / Res&tore Patient",
+                      "FENTAVEL Management: OTHERMAN,TESTPATIENT / ANN TESTPATIENT / Arch&ive Patient", "1-00001,1-00002"}, seen)
         Directory.Delete(dir, True)
     End Sub
 

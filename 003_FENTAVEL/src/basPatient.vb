@@ -87,7 +87,7 @@ ErrProcError:
         ' The archive file is created from the empty template first, because the INSERT ... IN
         ' statements below need it to exist.
         If Not My.Computer.FileSystem.FileExists(My.Settings.archiveInf) Then
-            System.IO.File.Copy(My.Settings.DataPath & "IRFempty.MDB", My.Settings.archiveInf)
+            System.IO.File.Copy(QualifyPath(Application.StartupPath) & ModuleName & "empty.mdb", My.Settings.archiveInf)
             MsgBox("A new archive MDB was created:  " & My.Settings.archiveInf, MessageBoxIcon.Hand)
         End If
 

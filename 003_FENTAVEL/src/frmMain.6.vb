@@ -66,6 +66,9 @@ Partial Public Class frmMain
                 lv.EnsureVisible()
             End If
         Next
+        ' Emptying the list raises no SelectedIndexChanged: without a row selected again,
+        ' checkForPats clears the name and buttons of the patient shown before.
+        If patientDBList.SelectedItems.Count = 0 Then checkForPats()
         ShowDatabaseStatus()
         Cursor.Current = Cursors.Default
     End Sub

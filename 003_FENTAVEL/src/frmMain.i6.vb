@@ -84,4 +84,16 @@ Partial Public Class frmMain
         End If
     End Sub
 
+    ''' <summary>
+    ''' Archive Patient (Restore Patient while the archive is open) moves the selected patient and
+    ''' the assessments to the archive file, or back (basPatient.ArchiveRestorePatient); the lists
+    ''' are read again.
+    ''' </summary>
+    Private Sub archPatient_button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles archPatient_button.Click
+        ArchiveRestorePatient(CurrentQID, CurrentPatient)
+        RefreshPatientList(CurrentPatient, Nothing)
+        RefreshAssessmentList(CurrentQID)
+        EnableDisableAssUI()
+    End Sub
+
 End Class
