@@ -329,4 +329,36 @@ Public Class MainWindowTests
         Directory.Delete(dir, True)
     End Sub
 
+    <Fact>
+    Public Sub LogOffAndOnAsEachRoleShowsWhatTheRoleMayUse()
+        Dim dir = DataFolder()
+        Exec(dir, "INSERT INTO EMPLOYEE (LOGNAME, PASSWORD, TAG) VALUES ('super', 'pw1', 'A;'), ('entry', 'pw2', 'D;'), ('viewer', 'pw3', 'V;')")
+        Dim users = {"admin admin123", "super pw1", "entry pw2", "viewer pw3"}, signedIn As Integer, shown As New List(Of String)
+        Dim said = RunMain(dir, Sub(login, main)
+                                    If main IsNot Nothing AndAlso signedIn > shown.Count Then
+                                        shown.Add(ModuleField("basFENTAVEL", "CurrentUserName") & ": " &
+                                                  String.Join("", {main.addPatient_Button, main.archPatient_button, main.addAss_button, main.correctAss_button,
+                                                                   main.readOnlyCheckbox, main.hiddenAssCheckbox}.Select(Function(c) If(c.Visible, "1", "0"))) & " " &
+                                                  String.Join("", {main.deleteAss, main.HideAllAss, main.ImportBtn, main.maintainPatient, main.maintainEmpDB, main.logOff,
+                                                                   main.AdministrationToolStripMenuItem1, main.menuOpenArchive, main.menuReset, main.menuPref,
+                                                                   main.menuEmp, main.ArchiveSetupToolStripMenuItem1}.Select(Function(c) If(c.Available, "1", "0"))) & " " &
+                                                  main.EnterData_Button.Text)
+                                        Click(main, main.logOff)
+                                    ElseIf login IsNot Nothing AndAlso main Is Nothing AndAlso signedIn = shown.Count Then
+                                        signedIn += 1
+                                        If signedIn > users.Length Then
+                                            Click(login, Ctl(login, "btnCancel"))
+                                        Else
+                                            Ctl(login, "Username").Text = users(signedIn - 1).Split(" "c)(0)
+                                            Ctl(login, "Password").Text = users(signedIn - 1).Split(" "c)(1)
+                                            Click(login, Ctl(login, "btnOK"))
+                                        End If
+                                    End If
+                                End Sub)
+        Assert.Empty(said)
+        Assert.Equal({"admin: 111111 111111111111 &Enter Data", "super: 101111 000111101010 &Enter Data",
+                      "entry: 001100 000011000011 &Enter Data", "viewer: 000000 000011100010 Vi&ew Data"}, shown)
+        Directory.Delete(dir, True)
+    End Sub
+
 End Class
