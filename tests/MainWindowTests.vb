@@ -361,4 +361,27 @@ Public Class MainWindowTests
         Directory.Delete(dir, True)
     End Sub
 
+    <Fact>
+    Public Sub PreferencesTurnOnSection508MessagesThatTheHiddenAssessmentsBoxThenGives()
+        Dim dir = DataFolder()
+        Exec(dir, "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS) VALUES ('1-00001', '00', '4'), ('1-00002', '00', '2')")
+        Try
+            Dim said = Session(dir, Sub(dialog)
+                                        CType(Ctl(dialog, "chk508"), CheckBox).Checked = True
+                                        Press(dialog, Ctl(dialog, "btnOK"))
+                                    End Sub, Nothing,
+                               Sub(main) Press(main, main.menuPref),
+                               Sub(main)
+                                   main.patientDBList.Items(0).Selected = True
+                                   Act(main, Sub() main.hiddenAssCheckbox.Checked = True)
+                               End Sub)
+            Assert.Equal({"One hidden assessment found."}, said)
+            Assert.True(CBool(Settings.Item("comp508")))
+        Finally
+            Settings.Item("comp508") = False
+            Settings.Save()
+        End Try
+        Directory.Delete(dir, True)
+    End Sub
+
 End Class

@@ -188,9 +188,9 @@ Partial Public Class frmMain
         RefreshAssessmentList(CurrentQID)
         EnableDisableAssUI()
 
-        iDiff = iOrigCount - assDBList.Items.Count
+        iDiff = assDBList.Items.Count - iOrigCount
         ' The count is only announced when the comp508 setting is on and hidden assessments have
-        ' just been turned on. A negative iDiff matches no Case and shows nothing.
+        ' just been turned on: the rows the list gained are the hidden ones.
         If My.Settings.comp508 = True And hiddenAssCheckbox.Checked = True Then
             Select Case iDiff
                 Case Is = 0
