@@ -21,6 +21,11 @@ Public Class MainWindowTests
         Return String.Join(",", list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(index).Text))
     End Function
 
+    ' Selects the row whose column holds text, as a click on it would.
+    Private Shared Sub SelectRow(ByVal list As ListView, ByVal column As Integer, ByVal text As String)
+        list.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(column).Text = text).Selected = True
+    End Sub
+
     ' An action of the user's, run from the message loop; the session's next step waits until it has returned (with
     ' the dialogs it opened closed).
     Private Shared busy As Integer
@@ -40,6 +45,14 @@ Public Class MainWindowTests
         Act(f, Sub() button.PerformClick())
     End Sub
 
+    ' A step that records what the window shows, then presses a button.
+    Private Shared Function LookAndPress(ByVal look As Action(Of frmMain), ByVal button As Func(Of frmMain, Object)) As Action(Of frmMain)
+        Return Sub(main)
+                   look(main)
+                   Press(main, button(main))
+               End Sub
+    End Function
+
     ' Raises a control's event (On<name>), as the user's mouse or key would.
     Private Shared Sub Raise(ByVal f As Form, ByVal ctl As Control, ByVal name As String, ByVal e As EventArgs)
         Act(f, Sub() GetType(Control).GetMethod("On" & name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {e}))
@@ -47,7 +60,7 @@ Public Class MainWindowTests
 
     ' Signs in as admin and takes each step on the main window, one a tick (after the last action); a dialog the program shows modally is given
     ' to onDialog once. Then logs off and closes the login window. Returns the message boxes' texts; a step's failure
-    ' ends the steps and is thrown.
+    ' ends the session and is thrown.
     Private Shared Function Session(ByVal dir As String, ByVal onDialog As Action(Of Form), ByVal answerYes As Func(Of String, Boolean),
                                     ByVal ParamArray steps() As Action(Of frmMain)) As List(Of String)
         Dim stage As Integer, seen As New HashSet(Of Form), failure As Exception = Nothing
@@ -77,7 +90,9 @@ Public Class MainWindowTests
                                     Catch ex As Exception
                                         failure = ex
                                         busy = 0
-                                        stage = steps.Length + 1
+                                        stage = steps.Length + 3
+                                        ' Closing the main window (and its dialogs) ends the login window's run.
+                                        Application.OpenForms.Cast(Of Form)().Where(Function(f) Not TypeOf f Is frmLogin).ToList().ForEach(Sub(f) f.Dispose())
                                     End Try
                                 End Sub, If(answerYes Is Nothing, Nothing, New Func(Of String, String)(Function(t) If(answerYes(t), "Yes", Nothing))))
         If failure IsNot Nothing Then Throw New Exception("step " & stage & " failed after " & String.Join(" | ", said), failure)
@@ -136,6 +151,236 @@ Public Class MainWindowTests
         Assert.Equal("JOHN NEWMAN", shownName)
         Assert.Equal("View Patient: NEWMAN 03/04/1945", viewed)
         Assert.True(viewReadOnly)
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub SelectAPatientToSeeItsAssessmentsAndAnAssessmentToWorkOn()
+        Dim dir = DataFolder()
+        Exec(dir, "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS, IRFSYSDT, ABSTRAID) VALUES ('1-00001', '00', '2', '01/02/2020', 'admin'), ('1-00002', '01', '3', '01/03/2020', 'admin')")
+        Dim assessments As String = Nothing, current As String = Nothing, spoken As New StringWriter, before = Console.Out
+        Console.SetOut(spoken)
+        SetField("PublicDeclares", "Voice", New SpeechLib.SpVoice)
+        Dim said = Session(dir, Nothing, Nothing,
+                           Sub(main)
+                               CType(ModuleField("basModuleShare", "AccessOptions"), clsAccessibility).UsingSAPI = True
+                               main.patientDBList.Items(0).Selected = True
+                               assessments = Column(main.assDBList, 7) & " " & Column(main.assDBList, 2) & " " & Column(main.assDBList, 4)
+                               main.assDBList.Items(1).Selected = True
+                               current = ModuleField("basModuleShare", "CurrentPatient") & " " & ModuleField("basModuleShare", "CurrentQID") & " " &
+                                         ModuleField("basModuleShare", "CurrentCorrNum") & " " & main.correctAss_button.Enabled & main.CMG_button.Enabled
+                           End Sub)
+        Console.SetOut(before)
+        SetField("PublicDeclares", "Voice", Nothing)
+        Assert.Empty(said)
+        Assert.Equal("1-00001,1-00002 Original,Modification New,Exported", assessments)
+        Assert.Equal("1 1-00002 01 TrueTrue", current)
+        Assert.Contains("Selected patient ANN TESTPATIENT", spoken.ToString())
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub AddDeleteHideAndDisplayAssessments()
+        Dim dir = DataFolder()
+        Exec(dir, "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS, IRFSYSDT) VALUES ('1-00001', '00', '2', '01/02/2020'), ('1-00002', '00', '3', '01/03/2020'), ('1-00003', '00', '6', '01/04/2020');" &
+             "UPDATE PATIENTS SET LAST_ASMT_ID = 3")
+        Dim lists As New List(Of String)
+        Dim look = Sub(main As frmMain) lists.Add(Column(main.assDBList, 7) & " " & Column(main.assDBList, 4))
+        Dim said = Session(dir, Nothing, Function(text) text.StartsWith("Delete the"),
+                           Sub(main)
+                               main.patientDBList.Items(0).Selected = True
+                               Press(main, main.addAss_button)
+                           End Sub,
+                           Sub(main)
+                               look(main)
+                               Exec(dir, "UPDATE FACILITY SET FAC_NAME = NULL")
+                               Press(main, main.addAss_button)
+                           End Sub,
+                           Sub(main)
+                               SetField("basFENTAVEL", "ClinicalSupervisor", True)
+                               SelectRow(main.assDBList, 7, "1-00001")
+                               main.menuDeleteAss.PerformClick()
+                               SetField("basFENTAVEL", "ClinicalSupervisor", False)
+                               look(main)
+                               Press(main, main.menuDeleteAss)
+                           End Sub,
+                           Sub(main)
+                               SelectRow(main.assDBList, 7, "1-00002")
+                               Press(main, main.menuDeleteAss)
+                           End Sub,
+                           LookAndPress(look, Function(m) m.menuHideDisplayAss),
+                           Sub(main)
+                               look(main)
+                               main.hiddenAssCheckbox.Checked = True
+                               SelectRow(main.assDBList, 7, "1-00002")
+                               look(main)
+                               Press(main, main.menuHideDisplayAss)
+                           End Sub,
+                           Sub(main)
+                               main.hiddenAssCheckbox.Checked = False
+                               Press(main, main.menuHideAllAss)
+                           End Sub,
+                           LookAndPress(look, Function(m) m.menuHideAllAss))
+        Assert.Equal({"The new assessment for patient TESTPATIENT was successfully added.",
+                      "Please enter facility information prior to adding an assessment.",
+                      "Delete the 01/02/2020 assessment for patient ?", "The assessment was successfully deleted.",
+                      "Exported, Completed, and Hidden assessments cannot be deleted.",
+                      "The selected assessment was successfully hidden.", "The selected assessment was successfully unhidden.",
+                      "No Exported or Completed assessments were found for the currently selected patient."}, said)
+        Assert.Equal({"1-00001,1-00002,1-00003,1-00004 New,Exported,Completed,New",
+                      "1-00001,1-00002,1-00003,1-00004 New,Exported,Completed,New",
+                      "1-00002,1-00003,1-00004 Exported,Completed,New",
+                      "1-00003,1-00004 Completed,New",
+                      "1-00002,1-00003,1-00004 Hidden,Completed,New",
+                      "1-00004 New"}, lists)
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub CorrectAnAssessmentByModificationInactivationAndFromAnInactivation()
+        Dim dir = DataFolder()
+        Exec(dir, "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS, IRFSYSDT, IRF5A, IRFEXPRT) VALUES ('1-00001', '00', '6', '01/02/2020', 'TESTPATIENT', 'B2 RECORD');" &
+             "UPDATE PATIENTS SET LAST_ASMT_ID = 1")
+        Dim lists As New List(Of String), corrections As Integer
+        Dim look = Sub(main As frmMain) lists.Add(Column(main.assDBList, 7) & " " & Column(main.assDBList, 3) & " " & Column(main.assDBList, 4) & " " &
+                                                  CStr(ModuleField("basModuleShare", "CurrentQID")))
+        Dim said = Session(dir, Sub(dialog)
+                                    corrections += 1
+                                    CType(Ctl(dialog, If(corrections = 1, "RBReclassification", "RBProviderError")), RadioButton).Checked = True
+                                    Press(dialog, Ctl(dialog, "ButtonOK"))
+                                End Sub, Nothing,
+                           Sub(main)
+                               main.patientDBList.Items(0).Selected = True
+                               SelectRow(main.assDBList, 7, "1-00001")
+                               Press(main, main.correctAss_button)
+                           End Sub,
+                           LookAndPress(look, Function(m) m.correctAss_button),
+                           LookAndPress(look, Function(m) m.correctAss_button),
+                           Sub(main) look(main))
+        Assert.Equal({"The correction assessment was successfully added.", "The correction assessment was successfully added.",
+                      "Create a new assessment containing data from the inactivated assessment?"}, said)
+        Assert.Equal({"1-00001,1-00002 00,01 Completed,New 1-00002",
+                      "1-00001,1-00002,1-00003 00,01,99 Completed,New,Export Ready 1-00003",
+                      "1-00001,1-00002,1-00003,1-00004 00,01,99,00 Completed,New,Export Ready,New 1-00004"}, lists)
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub CmgShowsWhatTheGrouperComputedFromTheRecord()
+        Dim dir = DataFolder()
+        Exec(dir, "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS, IRFSYSDT, IRFEXPRT) VALUES ('1-00001', '00', '6', '01/02/2024', '" & DataRecord() & "')")
+        Dim shown As String = Nothing
+        Dim said = Session(dir, Sub(dialog)
+                                    shown = String.Join(" ", {"txtCMG", "txtCMGVer", "txtCMGErrorcode", "txtMotor", "txtCognitive", "txtAge", "txtDLLVer"}.Select(Function(n) Ctl(dialog, n).Text))
+                                    Press(dialog, Ctl(dialog, "ButtonOK"))
+                                End Sub, Nothing,
+                           Sub(main)
+                               main.patientDBList.Items(0).Selected = True
+                               main.assDBList.Items(0).Selected = True
+                               Press(main, main.CMG_button)
+                           End Sub)
+        Assert.Empty(said)
+        Assert.Equal("B1001 STUB 2.60 0 10 1 74 CMG stand-in 2.60", shown)
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub ReadOnlyModeAndArchivingAPatientAndRestoringItThroughTheArchive()
+        Dim dir = DataFolder()
+        Exec(dir, "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS) VALUES ('1-00001', '00', '3'), ('1-00002', '00', '6'), ('2-00001', '00', '2');" &
+             "INSERT INTO PATIENTS (FU_PATID, IRF4, IRF5A, IRF6) VALUES ('2', 'BOB', 'OTHERMAN', '02/02/1940')")
+        Dim seen As New List(Of String)
+        Dim look = Sub(main As frmMain) seen.Add(main.Text & ": " & Column(main.patientDBList, 1) & " / " & main.patientNameLabel.Text & " / " & main.archPatient_button.Text)
+        Dim controls = Sub(main As frmMain) seen.Add(String.Join(",", {main.addPatient_Button, main.addAss_button, main.correctAss_button, main.archPatient_button}.Select(Function(c) c.Visible)) &
+                                                     " " & main.AdministrationToolStripMenuItem1.Visible & " " & main.EnterData_Button.Text)
+        Dim said = Session(dir, Nothing, Nothing,
+                           Sub(main)
+                               main.readOnlyCheckbox.Checked = True
+                               controls(main)
+                               main.readOnlyCheckbox.Checked = False
+                               controls(main)
+                               SelectRow(main.patientDBList, 10, "2")
+                               Press(main, main.archPatient_button)
+                           End Sub,
+                           Sub(main)
+                               SelectRow(main.patientDBList, 10, "1")
+                               Press(main, main.archPatient_button)
+                           End Sub,
+                           LookAndPress(look, Function(m) m.menuOpenArchive),
+                           Sub(main)
+                               look(main)
+                               main.patientDBList.Items(0).Selected = True
+                               look(main)
+                               Press(main, main.archPatient_button)
+                           End Sub,
+                           LookAndPress(look, Function(m) m.menuOpenArchive),
+                           Sub(main)
+                               SelectRow(main.patientDBList, 10, "1")
+                               look(main)
+                               seen.Add(Column(main.assDBList, 7))
+                           End Sub)
+        Assert.Equal({"This patient either has no assessments or has assessments that are not Exported.  Therefore, the patient cannot be archived."}, said)
+        Assert.Equal({"False,False,False,False False Vi&ew Data", "True,True,True,True True &Enter Data",
+                      "FENTAVEL Management: OTHERMAN / None / Arch&ive Patient",
+                      "FENTAVEL Management - Archive - " & dir & "IRFARCH.MDB: TESTPATIENT / None / Res&tore Patient",
+                      "FENTAVEL Management - Archive - " & dir & "IRFARCH.MDB: TESTPATIENT / ANN TESTPATIENT / Res&tore Patient",
+                      "FENTAVEL Management - Archive - " & dir & "IRFARCH.MDB:  / None / Res&tore Patient",
+                      "FENTAVEL Management: OTHERMAN,TESTPATIENT / ANN TESTPATIENT / Arch&ive Patient", "1-00001,1-00002"}, seen)
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub LogOffAndOnAsEachRoleShowsWhatTheRoleMayUse()
+        Dim dir = DataFolder()
+        Exec(dir, "INSERT INTO EMPLOYEE (LOGNAME, PASSWORD, TAG) VALUES ('super', 'pw1', 'A;'), ('entry', 'pw2', 'D;'), ('viewer', 'pw3', 'V;')")
+        Dim users = {"admin admin123", "super pw1", "entry pw2", "viewer pw3"}, signedIn As Integer, shown As New List(Of String)
+        Dim said = RunMain(dir, Sub(login, main)
+                                    If main IsNot Nothing AndAlso signedIn > shown.Count Then
+                                        shown.Add(ModuleField("basFENTAVEL", "CurrentUserName") & ": " &
+                                                  String.Join("", {main.addPatient_Button, main.archPatient_button, main.addAss_button, main.correctAss_button,
+                                                                   main.readOnlyCheckbox, main.hiddenAssCheckbox}.Select(Function(c) If(c.Visible, "1", "0"))) & " " &
+                                                  String.Join("", {main.deleteAss, main.HideAllAss, main.ImportBtn, main.maintainPatient, main.maintainEmpDB, main.logOff,
+                                                                   main.AdministrationToolStripMenuItem1, main.menuOpenArchive, main.menuReset, main.menuPref,
+                                                                   main.menuEmp, main.ArchiveSetupToolStripMenuItem1}.Select(Function(c) If(c.Available, "1", "0"))) & " " &
+                                                  main.EnterData_Button.Text)
+                                        Click(main, main.logOff)
+                                    ElseIf login IsNot Nothing AndAlso main Is Nothing AndAlso signedIn = shown.Count Then
+                                        signedIn += 1
+                                        If signedIn > users.Length Then
+                                            Click(login, Ctl(login, "btnCancel"))
+                                        Else
+                                            Ctl(login, "Username").Text = users(signedIn - 1).Split(" "c)(0)
+                                            Ctl(login, "Password").Text = users(signedIn - 1).Split(" "c)(1)
+                                            Click(login, Ctl(login, "btnOK"))
+                                        End If
+                                    End If
+                                End Sub)
+        Assert.Empty(said)
+        Assert.Equal({"admin: 111111 111111111111 &Enter Data", "super: 101111 000111101010 &Enter Data",
+                      "entry: 001100 000011000011 &Enter Data", "viewer: 000000 000011100010 Vi&ew Data"}, shown)
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub PreferencesTurnOnSection508MessagesThatTheHiddenAssessmentsBoxThenGives()
+        Dim dir = DataFolder()
+        Exec(dir, "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS) VALUES ('1-00001', '00', '4'), ('1-00002', '00', '2')")
+        Try
+            Dim said = Session(dir, Sub(dialog)
+                                        CType(Ctl(dialog, "chk508"), CheckBox).Checked = True
+                                        Press(dialog, Ctl(dialog, "btnOK"))
+                                    End Sub, Nothing,
+                               Sub(main) Press(main, main.menuPref),
+                               Sub(main)
+                                   main.patientDBList.Items(0).Selected = True
+                                   Act(main, Sub() main.hiddenAssCheckbox.Checked = True)
+                               End Sub)
+            Assert.Equal({"One hidden assessment found."}, said)
+            Assert.True(CBool(Settings.Item("comp508")))
+        Finally
+            Settings.Item("comp508") = False
+            Settings.Save()
+        End Try
         Directory.Delete(dir, True)
     End Sub
 

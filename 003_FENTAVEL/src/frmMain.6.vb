@@ -66,6 +66,9 @@ Partial Public Class frmMain
                 lv.EnsureVisible()
             End If
         Next
+        ' Emptying the list raises no SelectedIndexChanged: without a row selected again,
+        ' checkForPats clears the name and buttons of the patient shown before.
+        If patientDBList.SelectedItems.Count = 0 Then checkForPats()
         ShowDatabaseStatus()
         Cursor.Current = Cursors.Default
     End Sub
@@ -195,6 +198,7 @@ Partial Public Class frmMain
         End If
         If Not userChangedAssCol Then
             SizeColumns(assDBList, New Single() {0, 0.12, 0.2, 0.06, 0.14, 0.14, 0.08, 0.2})
+            userChangedAssCol = False
         End If
     End Sub
 

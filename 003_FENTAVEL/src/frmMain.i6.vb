@@ -45,4 +45,55 @@ Partial Public Class frmMain
         search_Button_Click(sender, e)
     End Sub
 
+    ''' <summary>
+    ''' The lists' columns follow the window's size (see resizeColumns).
+    ''' </summary>
+    Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+        resizeColumns()
+    End Sub
+
+    ''' <summary>
+    ''' With speech on, the patient chosen in the list is spoken once the lists are loaded.
+    ''' </summary>
+    Private Sub patientNameLabel_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles patientNameLabel.TextChanged
+        If loaded Then Speak("Selected patient " & patientNameLabel.Text)
+    End Sub
+
+    ''' <summary>
+    ''' Hide / Display Assessment (tool button and menu): hides the selected exported or completed
+    ''' assessment, or displays it again when it is hidden (basAssessment.HideDispAss).
+    ''' </summary>
+    Private Sub HideDisplayAss_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles HideDisplayAss.Click, menuHideDisplayAss.Click
+        If HideDispAss(CurrentQID) Then
+            RefreshAssessmentList(CurrentQID)
+            EnableDisableAssUI()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Hide All Assessments (tool button and menu): hides the selected patient's exported and
+    ''' completed assessments (basPatient.HideAllAssessments), or says why none was hidden.
+    ''' </summary>
+    Private Sub HideAllAss_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles HideAllAss.Click, menuHideAllAss.Click
+        Dim aMsg As String = Nothing
+        If HideAllAssessments(CurrentPatient, aMsg) Then
+            RefreshAssessmentList(CurrentQID)
+            EnableDisableAssUI()
+        ElseIf aMsg <> vbNullString Then
+            Share.MsgBox(aMsg, System.Windows.Forms.MessageBoxIcon.Hand)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Archive Patient (Restore Patient while the archive is open) moves the selected patient and
+    ''' the assessments to the archive file, or back (basPatient.ArchiveRestorePatient); the lists
+    ''' are read again.
+    ''' </summary>
+    Private Sub archPatient_button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles archPatient_button.Click
+        ArchiveRestorePatient(CurrentQID, CurrentPatient)
+        RefreshPatientList(CurrentPatient, Nothing)
+        RefreshAssessmentList(CurrentQID)
+        EnableDisableAssUI()
+    End Sub
+
 End Class
