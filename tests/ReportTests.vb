@@ -115,7 +115,7 @@ Public Class ReportTests
     End Function
 
     ' Sets the program's Acrobat Reader location to a folder holding the Acrobat stand-in under the names the program
-    ' uses, its output added to the file printed.
+    ' uses, its output added to the file printed, and printing with the reader shown.
     Private Shared Sub UseReader(ByVal dir As String, ByVal printed As String)
         Dim folder = Directory.CreateDirectory(dir & "Acrobat").FullName & "/"
         For Each name In {"ACRORD32.EXE", "AcroRd32.EXE"}
@@ -123,6 +123,7 @@ Public Class ReportTests
             Process.Start("chmod", "+x " & folder & name).WaitForExit()
         Next
         Settings.Item("adobeLocation") = folder
+        Settings.Item("silentPrinting") = "False"
     End Sub
 
     ' The forms are printed from the blank form in Application.StartupPath, in a test the test host's folder: it is put
@@ -137,7 +138,7 @@ Public Class ReportTests
         End Try
     End Sub
 
-    Private Shared Function Printed(ByVal file As String) As Boolean
+    Private Shared Function ReaderDone(ByVal file As String) As Boolean
         Return IO.File.Exists(file) AndAlso IO.File.ReadAllText(file).Contains("form=")
     End Function
 
@@ -220,6 +221,24 @@ Public Class ReportTests
                           "<FieldName>IRF8</FieldName>", "<ReptDisplayData>Female</ReptDisplayData>", "<ReptRawData>Walks with a cane</ReptRawData>"}
             Assert.Contains(part, xml)
         Next
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub PrintFormsHandsTheAssessmentsFdfToTheReader()
+        Dim dir = AssessmentFolder(), printed = dir & "printed.txt", said As List(Of String) = Nothing
+        UseReader(dir, printed)
+        WithBlankForm(Sub() said = Session(dir, Nothing, Function(main) Press(main, main.PrintForms_button), Function(main) ReaderDone(printed)))
+        Assert.Empty(said)
+        Dim fdf = File.ReadAllLines(dir & "Temp/ACROIRF.FDF")
+        Assert.Equal({"%FDF-1.2", "1 0 obj", "<<", "/FDF << /Fields [ ", "<< /T (1A)/V (", "GENERAL HOSPITAL         ) >> "}, fdf.Take(6))
+        Assert.Equal(" ] /F (IRFPAIFORM.PDF) >>", fdf(fdf.Length - 10))
+        Dim lines = File.ReadAllLines(printed)
+        Assert.Equal("Acrobat Reader stand-in: /p " & dir & "/Temp/ACROIRF.FDF", lines(0))
+        For Each field In {"4=JANE        ", "5A=EXAMPLE           ", "5B=PC0001", "8=2", "22A=x", "22B= ", "20A_SS1=0", "20A_SS2=1", "30=10", "form=IRFPAIFORM.PDF"}
+            Assert.Contains(field, lines)
+        Next
+        Assert.Equal(File.ReadAllBytes(Path.Combine(BinFolder, "IRFPAIFORM.PDF")), File.ReadAllBytes(dir & "Temp/IRFPAIFORM.PDF"))
         Directory.Delete(dir, True)
     End Sub
 

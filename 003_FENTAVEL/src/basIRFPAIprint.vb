@@ -88,7 +88,8 @@ Module basIRFPAIprint
         Dim fileOfIrfpaiBlank As String
         fileOfIrfpaiBlank = Share.QualifyPath(System.Windows.Forms.Application.StartupPath) & form_mdbfile
 
-        ctemppath = Share.QualifyPath(ctemppath)
+        ' In this system's separators: the reader's start folder and arguments are not mapped as file paths are.
+        ctemppath = Replace(Share.QualifyPath(ctemppath), "\", IO.Path.DirectorySeparatorChar)
 
         If (Not My.Computer.FileSystem.DirectoryExists(ctemppath)) Then
             My.Computer.FileSystem.CreateDirectory(ctemppath)
