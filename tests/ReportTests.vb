@@ -242,4 +242,25 @@ Public Class ReportTests
         Directory.Delete(dir, True)
     End Sub
 
+    <Fact>
+    Public Sub PrintFromFileAsksForEachAssessmentAndCancelStops()
+        Dim dir = AssessmentFolder(), printed = dir & "printed.txt", submission = dir & "submission.txt", said As List(Of String) = Nothing
+        File.WriteAllLines(submission, {HeaderRecord(), DataRecord(), DataRecord("CORRECTION_NUM=01", "5A=SECOND"), DataRecord("5A=THIRD"), TrailerRecord(3)})
+        UseReader(dir, printed)
+        WithBlankForm(Sub() said = Session(dir, Function(text) If(text.Contains("SECOND"), "Cancel", If(text.StartsWith("Print the"), "Yes", Nothing)),
+                                           Function(main) Press(main, main.printAssessments),
+                                           Function(main) Shown(Of frmPrintFromFile)() IsNot Nothing AndAlso Press(main, Ctl(Shown(Of frmPrintFromFile)(), "browseButton")),
+                                           Function(main) FileDialog("Open", submission),
+                                           Function(main) Press(main, Ctl(Shown(Of frmPrintFromFile)(), "ButtonPrint")),
+                                           Function(main) ReaderDone(printed) AndAlso Ctl(Shown(Of frmPrintFromFile)(), "ButtonClose").Enabled AndAlso
+                                               Press(main, Ctl(Shown(Of frmPrintFromFile)(), "ButtonClose")),
+                                           Function(main) Shown(Of frmPrintFromFile)() Is Nothing))
+        Assert.Equal({"Print the Original assessment for EXAMPLE at line 2?", "Print the Modification assessment for SECOND at line 3?",
+                      "The print from file process has been cancelled."}, said)
+        Dim lines = File.ReadAllLines(printed)
+        Assert.Equal({"5A=EXAMPLE           "}, lines.Where(Function(l) l.StartsWith("5A=")))
+        Assert.Contains("5B=", lines)
+        Directory.Delete(dir, True)
+    End Sub
+
 End Class
