@@ -263,4 +263,28 @@ Public Class ReportTests
         Directory.Delete(dir, True)
     End Sub
 
+    <Fact>
+    Public Sub With508TheReportIsSavedAsPdfWhereFrmSpeakPathSays()
+        Dim dir = AssessmentFolder(), pdf As String = Nothing, said As List(Of String)
+        Settings.Item("comp508") = True
+        Try
+            said = Session(dir, Nothing, Function(main) Press(main, main.printReport_button),
+                           Function(main)
+                               Dim ask = Shown(Of frmSpeakPath)()
+                               If ask Is Nothing Then Return False
+                               pdf = Ctl(ask, "txtPath").Text
+                               Return Press(ask, Ctl(ask, "btnSave"))
+                           End Function,
+                           Function(main) File.Exists(pdf))
+        Finally
+            Settings.Item("comp508") = False
+            Settings.Save()
+        End Try
+        Assert.Empty(said)
+        Assert.Matches("^" & dir & "\\IRF_data_report_[-0-9_APM]+\.pdf$", pdf)
+        Assert.Contains("DATA REPORT FOR Patient EXAMPLE", File.ReadAllText(pdf))
+        Assert.Empty(Application.OpenForms.OfType(Of frmAR3Viewer)())
+        Directory.Delete(dir, True)
+    End Sub
+
 End Class
