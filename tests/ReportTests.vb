@@ -287,4 +287,27 @@ Public Class ReportTests
         Directory.Delete(dir, True)
     End Sub
 
+    <Fact>
+    Public Sub ExportAndFormPrintingSayWhatTheyCannotDo()
+        Dim dir = AssessmentFolder(), heard As New List(Of String)
+        Sql(dir & "IRF.MDB", "UPDATE IRF SET ACTIONRS = '1'")
+        Settings.Item("adobeLocation") = ""
+        Dim said = Session(dir, Function(text)
+                                    heard.Add(text)
+                                    Return Nothing
+                                End Function,
+                           Function(main) Press(main, main.printReport_button),
+                           Function(main) Use("TextToolStripMenuItem1"),
+                           Function(main) FileDialog("Save", dir & "report.doc"),
+                           Function(main) heard.Count = 1 AndAlso Use("ExitToolStripMenuItem"),
+                           Function(main) Shown(Of frmAR3Viewer)() Is Nothing AndAlso Press(main, main.PrintForms_button),
+                           Function(main) heard.Count = 3)
+        Assert.Equal({"You can only save the file in TXT format.  The file must have an extension of TXT.",
+                      "Assessment is not complete, printing will proceed with incomplete data.",
+                      "Printing disabled; the location of the Acrobat Reader must be specified by the Systems Administrator."}, said)
+        Assert.False(File.Exists(dir & "report.doc"))
+        Assert.False(Directory.Exists(dir & "Temp"))
+        Directory.Delete(dir, True)
+    End Sub
+
 End Class
