@@ -115,7 +115,7 @@ Public Class ReportTests
     End Function
 
     ' Sets the program's Acrobat Reader location to a folder holding the Acrobat stand-in under the names the program
-    ' uses, its output added to the file printed.
+    ' uses, its output added to the file printed, and printing with the reader shown.
     Private Shared Sub UseReader(ByVal dir As String, ByVal printed As String)
         Dim folder = Directory.CreateDirectory(dir & "Acrobat").FullName & "/"
         For Each name In {"ACRORD32.EXE", "AcroRd32.EXE"}
@@ -123,6 +123,7 @@ Public Class ReportTests
             Process.Start("chmod", "+x " & folder & name).WaitForExit()
         Next
         Settings.Item("adobeLocation") = folder
+        Settings.Item("silentPrinting") = "False"
     End Sub
 
     ' The forms are printed from the blank form in Application.StartupPath, in a test the test host's folder: it is put
@@ -137,7 +138,7 @@ Public Class ReportTests
         End Try
     End Sub
 
-    Private Shared Function Printed(ByVal file As String) As Boolean
+    Private Shared Function ReaderDone(ByVal file As String) As Boolean
         Return IO.File.Exists(file) AndAlso IO.File.ReadAllText(file).Contains("form=")
     End Function
 
@@ -220,6 +221,92 @@ Public Class ReportTests
                           "<FieldName>IRF8</FieldName>", "<ReptDisplayData>Female</ReptDisplayData>", "<ReptRawData>Walks with a cane</ReptRawData>"}
             Assert.Contains(part, xml)
         Next
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub PrintFormsHandsTheAssessmentsFdfToTheReader()
+        Dim dir = AssessmentFolder(), printed = dir & "printed.txt", said As List(Of String) = Nothing
+        UseReader(dir, printed)
+        WithBlankForm(Sub() said = Session(dir, Nothing, Function(main) Press(main, main.PrintForms_button), Function(main) ReaderDone(printed)))
+        Assert.Empty(said)
+        Dim fdf = File.ReadAllLines(dir & "Temp/ACROIRF.FDF")
+        Assert.Equal({"%FDF-1.2", "1 0 obj", "<<", "/FDF << /Fields [ ", "<< /T (1A)/V (", "GENERAL HOSPITAL         ) >> "}, fdf.Take(6))
+        Assert.Equal(" ] /F (IRFPAIFORM.PDF) >>", fdf(fdf.Length - 10))
+        Dim lines = File.ReadAllLines(printed)
+        Assert.Equal("Acrobat Reader stand-in: /p " & dir & "/Temp/ACROIRF.FDF", lines(0))
+        For Each field In {"4=JANE        ", "5A=EXAMPLE           ", "5B=PC0001", "8=2", "22A=x", "22B= ", "20A_SS1=0", "20A_SS2=1", "30=10", "form=IRFPAIFORM.PDF"}
+            Assert.Contains(field, lines)
+        Next
+        Assert.Equal(File.ReadAllBytes(Path.Combine(BinFolder, "IRFPAIFORM.PDF")), File.ReadAllBytes(dir & "Temp/IRFPAIFORM.PDF"))
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub PrintFromFileAsksForEachAssessmentAndCancelStops()
+        Dim dir = AssessmentFolder(), printed = dir & "printed.txt", submission = dir & "submission.txt", said As List(Of String) = Nothing
+        File.WriteAllLines(submission, {HeaderRecord(), DataRecord(), DataRecord("CORRECTION_NUM=01", "5A=SECOND"), DataRecord("5A=THIRD"), TrailerRecord(3)})
+        UseReader(dir, printed)
+        WithBlankForm(Sub() said = Session(dir, Function(text) If(text.Contains("SECOND"), "Cancel", If(text.StartsWith("Print the"), "Yes", Nothing)),
+                                           Function(main) Press(main, main.printAssessments),
+                                           Function(main) Shown(Of frmPrintFromFile)() IsNot Nothing AndAlso Press(main, Ctl(Shown(Of frmPrintFromFile)(), "browseButton")),
+                                           Function(main) FileDialog("Open", submission),
+                                           Function(main) Press(main, Ctl(Shown(Of frmPrintFromFile)(), "ButtonPrint")),
+                                           Function(main) ReaderDone(printed) AndAlso Ctl(Shown(Of frmPrintFromFile)(), "ButtonClose").Enabled AndAlso
+                                               Press(main, Ctl(Shown(Of frmPrintFromFile)(), "ButtonClose")),
+                                           Function(main) Shown(Of frmPrintFromFile)() Is Nothing))
+        Assert.Equal({"Print the Original assessment for EXAMPLE at line 2?", "Print the Modification assessment for SECOND at line 3?",
+                      "The print from file process has been cancelled."}, said)
+        Dim lines = File.ReadAllLines(printed)
+        Assert.Equal({"5A=EXAMPLE           "}, lines.Where(Function(l) l.StartsWith("5A=")))
+        Assert.Contains("5B=", lines)
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub With508TheReportIsSavedAsPdfWhereFrmSpeakPathSays()
+        Dim dir = AssessmentFolder(), pdf As String = Nothing, said As List(Of String)
+        Settings.Item("comp508") = True
+        Try
+            said = Session(dir, Nothing, Function(main) Press(main, main.printReport_button),
+                           Function(main)
+                               Dim ask = Shown(Of frmSpeakPath)()
+                               If ask Is Nothing Then Return False
+                               pdf = Ctl(ask, "txtPath").Text
+                               Return Press(ask, Ctl(ask, "btnSave"))
+                           End Function,
+                           Function(main) File.Exists(pdf))
+        Finally
+            Settings.Item("comp508") = False
+            Settings.Save()
+        End Try
+        Assert.Empty(said)
+        Assert.Matches("^" & dir & "\\IRF_data_report_[-0-9_APM]+\.pdf$", pdf)
+        Assert.Contains("DATA REPORT FOR Patient EXAMPLE", File.ReadAllText(pdf))
+        Assert.Empty(Application.OpenForms.OfType(Of frmAR3Viewer)())
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub ExportAndFormPrintingSayWhatTheyCannotDo()
+        Dim dir = AssessmentFolder(), heard As New List(Of String)
+        Sql(dir & "IRF.MDB", "UPDATE IRF SET ACTIONRS = '1'")
+        Settings.Item("adobeLocation") = ""
+        Dim said = Session(dir, Function(text)
+                                    heard.Add(text)
+                                    Return Nothing
+                                End Function,
+                           Function(main) Press(main, main.printReport_button),
+                           Function(main) Use("TextToolStripMenuItem1"),
+                           Function(main) FileDialog("Save", dir & "report.doc"),
+                           Function(main) heard.Count = 1 AndAlso Use("ExitToolStripMenuItem"),
+                           Function(main) Shown(Of frmAR3Viewer)() Is Nothing AndAlso Press(main, main.PrintForms_button),
+                           Function(main) heard.Count = 3)
+        Assert.Equal({"You can only save the file in TXT format.  The file must have an extension of TXT.",
+                      "Assessment is not complete, printing will proceed with incomplete data.",
+                      "Printing disabled; the location of the Acrobat Reader must be specified by the Systems Administrator."}, said)
+        Assert.False(File.Exists(dir & "report.doc"))
+        Assert.False(Directory.Exists(dir & "Temp"))
         Directory.Delete(dir, True)
     End Sub
 
