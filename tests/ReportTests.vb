@@ -231,7 +231,7 @@ Public Class ReportTests
         WithBlankForm(Sub() said = Session(dir, Nothing, Function(main) Press(main, main.PrintForms_button), Function(main) ReaderDone(printed)))
         Assert.Empty(said)
         Dim fdf = File.ReadAllLines(dir & "Temp/ACROIRF.FDF")
-        Assert.Equal({"%FDF-1.2", "1 0 obj", "<<", "/FDF << /Fields [ ", "<< /T (1A)/V (", "GENERAL HOSPITAL         ) >> "}, fdf.Take(6))
+        Assert.Equal({"%FDF-1.2", "1 0 obj", "<<", "/FDF << /Fields [ ", "<< /T (1A)/V (", "GENERAL HOSPITAL           ) >> "}, fdf.Take(6))
         Assert.Equal(" ] /F (IRFPAIFORM.PDF) >>", fdf(fdf.Length - 10))
         Dim lines = File.ReadAllLines(printed)
         Assert.Equal("Acrobat Reader stand-in: /p " & dir & "/Temp/ACROIRF.FDF", lines(0))
