@@ -1,3 +1,4 @@
+Imports System.Diagnostics
 Imports System.IO
 Imports System.Reflection
 Imports System.Windows.Forms
@@ -381,6 +382,85 @@ Public Class MainWindowTests
             Settings.Item("comp508") = False
             Settings.Save()
         End Try
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub AboutNamesTheProgramTheLogoShowsUtilitiesAndExitAsks()
+        Dim dir = DataFolder()
+        Dim utilities As Boolean, stillOpen As Boolean
+        Dim said = Session(dir, Nothing, Nothing,
+                           Sub(main) Press(main, main.AboutToolStripMenuItem1),
+                           Sub(main)
+                               Raise(main, main.PictureBox1, "DoubleClick", EventArgs.Empty)
+                               Press(main, main.Exit_button)
+                           End Sub,
+                           Sub(main)
+                               Dim menu = CType(Ctl(main, "MenuStrip1"), MenuStrip).Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = "&Utilities")
+                               utilities = menu.Available AndAlso menu.Enabled
+                               stillOpen = main.Visible
+                           End Sub)
+        Assert.Equal({"FENTAVEL version 2.5 (10/01/2011)", "Are you sure you would like to exit FENTAVEL?"}, said)
+        Assert.True(utilities)
+        Assert.True(stillOpen)
+        Directory.Delete(dir, True)
+    End Sub
+
+    ' Runs xdotool (on the test's display) and returns what it printed; a window it waits for must come within 30 s.
+    Private Shared Function XDo(ByVal args As String) As String
+        Using p = Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim output = p.StandardOutput.ReadToEndAsync()
+            If Not p.WaitForExit(30000) Then
+                p.Kill()
+                Throw New TimeoutException("xdotool " & args)
+            End If
+            Return output.Result.Trim()
+        End Using
+    End Function
+
+    ' Waits for the program's window titled title (the test's own closed windows may still show with that title) and
+    ' does there with the keyboard what the user does.
+    Private Shared Sub UserAt(ByVal ours As HashSet(Of String), ByVal title As String, ByVal ParamArray actions() As String)
+        Dim window As String = Nothing, waited = Stopwatch.StartNew()
+        Do While window Is Nothing
+            If waited.Elapsed.TotalSeconds > 30 Then Throw New TimeoutException(title)
+            window = XDo("search --onlyvisible --name ""^" & title & "$""").Split(CChar(vbLf)).FirstOrDefault(Function(w) w <> "" AndAlso Not ours.Contains(w))
+        Loop
+        XDo("windowfocus --sync " & window & " sleep 0.5")
+        For Each action In actions
+            XDo(action)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub AsTheUserStartsItF1ShowsHelpAndExitAsksBacksUpAndEndsTheProgram()
+        ' A copy of the program's folder, with its shipped data files, and settings of its own: the first start.
+        Dim dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "program_" & Guid.NewGuid().ToString("N"))).FullName
+        For Each f In Directory.GetFiles(Path.Combine(BinFolder, "../../../../003_FENTAVEL/src/bin/Debug/net48"))
+            File.Copy(f, Path.Combine(dir, Path.GetFileName(f)))
+        Next
+        Dim backup = Directory.CreateDirectory(Path.Combine(dir, "backup")).FullName
+        Dim info As New ProcessStartInfo("mono", "FENTAVEL.exe") With {.WorkingDirectory = dir, .UseShellExecute = False, .RedirectStandardOutput = True}
+        info.EnvironmentVariables("MONO_IOMAP") = "all"
+        info.EnvironmentVariables("XDG_DATA_HOME") = Path.Combine(dir, "settings")
+        Dim ours As New HashSet(Of String)(XDo("search --onlyvisible --name .").Split(CChar(vbLf)))
+        Using program = Process.Start(info)
+            Try
+                UserAt(ours, "FENTAVEL Login", "type admin", "key Tab", "type admin123", "key Return")
+                UserAt(ours, "Missing Path", "key Return")
+                UserAt(ours, "Preferences", "key alt+b", "type " & backup, "key Return")
+                UserAt(ours, "FENTAVEL Management", "key F1", "key alt+x")
+                UserAt(ours, "Exit FENTAVEL\?", "key Return")
+                Assert.True(program.WaitForExit(30000))
+            Finally
+                If Not program.HasExited Then program.Kill()
+            End Try
+            Assert.Equal(0, program.ExitCode)
+            Assert.Equal("Help: " & dir & "\IRFHELP32.CHM, topic 41", program.StandardOutput.ReadToEnd().Trim())
+        End Using
+        Dim zip = Directory.GetFiles(backup, "IRF_backup_*.zip").Single()
+        Assert.Contains("IRF.MDB", Text.Encoding.ASCII.GetString(File.ReadAllBytes(zip)))
+        Assert.Equal(" ", Employee(dir & "/", "ISON"))
         Directory.Delete(dir, True)
     End Sub
 

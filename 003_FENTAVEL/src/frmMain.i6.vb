@@ -96,4 +96,36 @@ Partial Public Class frmMain
         EnableDisableAssUI()
     End Sub
 
+    ''' <summary>
+    ''' Get Help (F1) and the Help tool button open the help file at the management screen's
+    ''' topic.
+    ''' </summary>
+    Private Sub GetHelpToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles GetHelpToolStripMenuItem.Click, helpToolButton.Click
+        GetGeneralHelp(Me.Handle.ToInt32, IDH_irvenmanagementscreen)
+    End Sub
+
+    ''' <summary>
+    ''' About (F2) names the program and its version.
+    ''' </summary>
+    Private Sub AboutToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem1.Click
+        MessageBox.Show(ProgramName & " version " & Version_ID & " (" & Version_Date & ")", "About " & ProgramName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
+    ''' <summary>
+    ''' A double-click on the logo brings out the Utilities menu (the Access database converter),
+    ''' which the window keeps hidden.
+    ''' </summary>
+    Private Sub PictureBox1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.DoubleClick
+        UtilitiesToolStripMenuItem.Visible = True
+        UtilitiesToolStripMenuItem.Enabled = True
+    End Sub
+
+    ''' <summary>
+    ''' Exit (the button, the tool button and File > Exit) closes the window: frmMain_FormClosing
+    ''' asks, backs the data files up and ends the program.
+    ''' </summary>
+    Private Sub Exit_button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Exit_button.Click, exitToolButton.Click, ExitToolStripMenuItem1.Click
+        Me.Close()
+    End Sub
+
 End Class
