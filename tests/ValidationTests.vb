@@ -11,7 +11,7 @@ Public Class ValidationTests
     <Fact>
     Public Sub LoadCollectionsFillsTheThreeLayouts()
         Dim dict As clsIRFPAIValidate = LoadedDictionary()
-        Assert.Equal(40, dict.IRFPAIVars.Count)
+        Assert.Equal(49, dict.IRFPAIVars.Count)
         Assert.Equal(307, dict.IRFPAIVars("12").StartPos)
         Assert.Equal("IRF12", dict.IRFPAIVars("12").fieldname)
         Assert.Equal(7, dict.IRFPAIVars("CORRECTION_NUM").edittype)
@@ -181,7 +181,7 @@ Public Class ValidationTests
         Next
         table.Columns.Add("qid")
         row("REC_ID") = "B2" : row("CORR_NUM") = "0" : row("IRF2") = "pc0001" : row("IRF12") = "01/02/2024"
-        row("IRF22") = "001" : row("IRF21") = "123.4" : row("IRF30") = "10" : row("IRF5A") = "-"
+        row("IRF22") = "010" : row("IRF21") = "123.4" : row("IRF30") = "10" : row("IRF5A") = "-"
         table.Rows.Add(row)
         Dim record As String = ""
         Dim msg As String = Nothing
