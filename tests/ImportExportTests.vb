@@ -156,4 +156,62 @@ Public Class ImportExportTests
         Directory.Delete(dir, True)
     End Sub
 
+    ' Job 2: a file is checked (the report lists its bad record) and a good one imported: the patient and the assessment
+    ' are made and the facility, named otherwise in the header, is updated; a file with a bad record, a line that is no
+    ' record and the assessment already imported takes the code's error paths.
+    <Fact>
+    Public Sub ImportChecksAndImportsAFile()
+        Dim dir = DataFolder()
+        Settings.Item("trackingEnabled") = "False"
+        Settings.Item("ImportPath") = dir
+        Settings.Item("showWarningMessages") = "False"
+        File.WriteAllLines(dir & "good.txt", {HeaderRecord("FAC_NAME=NEW NAME HOSPITAL"), DataRecord(), TrailerRecord(3)})
+        File.WriteAllLines(dir & "bad.txt", {HeaderRecord("FAC_NAME=NEW NAME HOSPITAL"), DataRecord("4=BOB", "8=7"), "B2 short", DataRecord(), TrailerRecord(5)})
+        Dim stage As Integer, report As String() = Nothing
+        Dim said = Session(dir, Function(main, top)
+                                    Select Case stage
+                                        Case 0
+                                            stage = 1
+                                            Click(main, main.ImportBtn)
+                                        Case 1
+                                            If TypeOf top IsNot frmImport Then Return False
+                                            Ctl(top, "txtLocation").Text = dir & "bad.txt"
+                                            Click(top, Ctl(top, "ButtonErrChk"))
+                                            stage = 2
+                                        Case 2
+                                            If TypeOf top IsNot frmDiag Then Return False
+                                            report = CType(Ctl(top, "lstWarnings"), ListBox).Items.Cast(Of Object)().Select(Function(i) i.ToString()).ToArray()
+                                            top.Close()
+                                            stage = 3
+                                        Case 3, 4, 5
+                                            If TypeOf top IsNot frmImport OrElse FormField(top, "_BackgroundWorker1").IsBusy OrElse Not Ctl(top, "ButtonClose").Enabled Then Return False
+                                            If stage = 5 Then
+                                                top.Close()
+                                            Else
+                                                Ctl(top, "txtLocation").Text = dir & If(stage = 3, "good.txt", "bad.txt")
+                                                Click(top, Ctl(top, "ButtonImport"))
+                                            End If
+                                            stage += 1
+                                        Case 6
+                                            Return top Is Nothing
+                                    End Select
+                                    Return False
+                                End Function, Function(t) t.StartsWith("Facility data is different") OrElse t.EndsWith("Continue?"))
+        Assert.Equal({"Facility data is different than that currently in facility database, update facility database?",
+                      "Import complete." & vbCrLf & "Records processed:  3" & vbCrLf & "Records imported:  1",
+                      "The data on line 3 is not 1260 in length.  Ignoring.Continue?",
+                      "The assessment could not be imported because it is a duplicate assessment.",
+                      "Import complete." & vbCrLf & "Records processed:  5" & vbCrLf & "Records imported:  1"}, said)
+        Assert.Equal({"Error(s) occurred for an assessment record - Original assessment for EXAMPLE" & Space(11) & " at line 2:",
+                      "ERROR:  The value is out of range. (7) (8.Sex)", "Error check complete.  Records checked:  5"}, report)
+        Assert.Equal("NEW NAME HOSPITAL", Sql(dir, "SELECT FAC_NAME FROM FACILITY"))
+        ' the new patients, each with the assessment of its record: as imported, or with status 0 for the one in error
+        Assert.Equal("JANE EXAMPLE 2 01/01/1950 000000001;BOB EXAMPLE 7 01/01/1950 000000001",
+                     Sql(dir, "SELECT group_concat(IRF4 || ' ' || IRF5A || ' ' || IRF8 || ' ' || IRF6 || ' ' || IRF7, ';') FROM PATIENTS WHERE FU_PATID > '1'"))
+        Assert.Equal("2-00001 00 5 01/02/2024 01/04/2024 010 10;3-00001 00 0 01/02/2024 01/04/2024 010 10",
+                     Sql(dir, "SELECT group_concat(QID || ' ' || CORR_NUM || ' ' || ACTIONRS || ' ' || IRF12 || ' ' || IRFSYSDT || ' ' || IRF22 || ' ' || IRF30, ';') FROM IRF"))
+        Assert.Equal(DataRecord() & vbCrLf, Sql(dir, "SELECT IRFEXPRT FROM IRF WHERE QID = '2-00001'"))
+        Directory.Delete(dir, True)
+    End Sub
+
 End Class
