@@ -58,6 +58,12 @@ Public Class ImportExportTests
         Return CType(list, ListView).Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text))).ToArray()
     End Function
 
+    ' The lines of the error list (frmDiag) on top, which is then closed.
+    Private Shared Function Closed(ByVal diag As Form) As String()
+        Closed = CType(Ctl(diag, "lstWarnings"), ListBox).Items.Cast(Of Object)().Select(Function(i) i.ToString()).ToArray()
+        diag.Close()
+    End Function
+
     ' The controls of type T within c, at any depth.
     Private Shared Function Inner(Of T As Control)(ByVal c As Control) As IEnumerable(Of T)
         Return c.Controls.OfType(Of T)().Concat(c.Controls.Cast(Of Control)().SelectMany(Function(x) Inner(Of T)(x)))
@@ -103,8 +109,7 @@ Public Class ImportExportTests
                                             stage = 2
                                         Case 2
                                             If TypeOf top IsNot frmDiag Then Return False
-                                            checkShown = CType(Ctl(top, "lstWarnings"), ListBox).Items.Cast(Of Object)().Select(Function(i) i.ToString()).ToArray()
-                                            top.Close()
+                                            checkShown = Closed(top)
                                             stage = 3
                                         Case 3
                                             If TypeOf top IsNot frmExport Then Return False
@@ -179,10 +184,7 @@ Public Class ImportExportTests
                                             Click(top, Ctl(top, "ButtonErrChk"))
                                             stage = 2
                                         Case 2
-                                            If TypeOf top IsNot frmDiag Then Return False
-                                            report = CType(Ctl(top, "lstWarnings"), ListBox).Items.Cast(Of Object)().Select(Function(i) i.ToString()).ToArray()
-                                            top.Close()
-                                            stage = 3
+                                            If TypeOf top Is frmDiag Then report = Closed(top) : stage = 3
                                         Case 3, 4, 5
                                             If TypeOf top IsNot frmImport OrElse FormField(top, "_BackgroundWorker1").IsBusy OrElse Not Ctl(top, "ButtonClose").Enabled Then Return False
                                             If stage = 5 Then
