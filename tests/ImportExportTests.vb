@@ -7,19 +7,32 @@ Imports FENTAVEL
 ' Import and export of assessment files from the main window, through frmImport and frmExport as a user opens them.
 Public Class ImportExportTests
 
-    ' Signs in as the administrator, then calls act with the main window and the open dialog on top (Nothing when none) on
-    ' every tick until act returns True; then logs off and closes the login window. Message boxes are answered as RunMain
-    ' does (Yes where answerYes says so). Returns their texts; an exception in act ends the session and is thrown.
-    Private Shared Function Session(ByVal dir As String, ByVal act As Func(Of frmMain, Form, Boolean), Optional ByVal answerYes As Func(Of String, Boolean) = Nothing) As List(Of String)
-        Dim stage As Integer, failure As Exception = Nothing
+    ' Signs in as the administrator, then takes the steps in turn: a step gets the main window and the dialog on top
+    ' (Nothing when none) on every tick until it returns True. When all are taken and no dialog is open, logs off and
+    ' closes the login window. Message boxes are answered as RunMain does (Yes where answerYes says so); their texts are
+    ' returned. An exception in a step ends the session and is thrown. Tracking is off; the list of exports is a copy in
+    ' the data folder.
+    Private Shared Function Session(ByVal dir As String, ByVal answerYes As Func(Of String, Boolean), ByVal ParamArray steps() As Func(Of frmMain, Form, Boolean)) As List(Of String)
+        Dim stage As Integer, done As Integer, failure As Exception = Nothing
+        Settings.Item("trackingEnabled") = "False"
         Dim said = RunMain(dir, Sub(login, main)
                                     If stage = 0 AndAlso login IsNot Nothing Then ' sign in
                                         stage = 1
                                         Ctl(login, "Username").Text = "admin" : Ctl(login, "Password").Text = "admin123" : Click(login, Ctl(login, "btnOK"))
                                     ElseIf stage = 1 AndAlso main IsNot Nothing Then
+                                        If Not File.Exists(dir & "export.mdb") Then
+                                            File.Copy(Path.Combine(BinFolder, "export.mdb"), dir & "export.mdb")
+                                            SetField("basModuleShare", "ModuleExportConn", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & dir & "export.mdb")
+                                        End If
                                         Dim top = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
+                                        If top Is main Then top = Nothing
                                         Try
-                                            If Not act(main, If(top Is main, Nothing, top)) Then Return
+                                            If done < steps.Length Then
+                                                If steps(done)(main, top) Then done += 1
+                                                Return
+                                            ElseIf top IsNot Nothing Then
+                                                Return
+                                            End If
                                         Catch ex As Exception
                                             failure = ex
                                             Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot main AndAlso TypeOf f IsNot frmLogin).Reverse().ToList().ForEach(Sub(f) f.Close())
@@ -31,8 +44,30 @@ Public Class ImportExportTests
                                         Click(login, Ctl(login, "btnCancel"))
                                     End If
                                 End Sub, answerYes)
-        If failure IsNot Nothing Then Throw New InvalidOperationException("The session's step failed.", failure)
+        If failure IsNot Nothing Then Throw New InvalidOperationException("A step of the session failed.", failure)
         Return said
+    End Function
+
+    ' A step taken once a dialog of type T is on top (and ready, when that is given).
+    Private Shared Function Once(Of T As Form)(ByVal act As Action(Of T), Optional ByVal ready As Func(Of T, Boolean) = Nothing) As Func(Of frmMain, Form, Boolean)
+        Return Function(main, top)
+                   If TypeOf top IsNot T OrElse (ready IsNot Nothing AndAlso Not ready(top)) Then Return False
+                   act(CType(top, T))
+                   Return True
+               End Function
+    End Function
+
+    ' A step taken on the main window, once the one before has run.
+    Private Shared Function OnMain(ByVal act As Action(Of frmMain)) As Func(Of frmMain, Form, Boolean)
+        Return Function(main, top)
+                   main.BeginInvoke(act, main)
+                   Return True
+               End Function
+    End Function
+
+    ' Whether frmImport's run has ended.
+    Private Shared Function Idle(ByVal f As frmImport) As Boolean
+        Return Not FormField(f, "_BackgroundWorker1").IsBusy AndAlso Ctl(f, "ButtonClose").Enabled
     End Function
 
     Private Shared Function Sql(ByVal dir As String, ByVal text As String) As Object
@@ -45,28 +80,30 @@ Public Class ImportExportTests
         End Using
     End Function
 
-    ' An assessment of patient 1 made as the main window's Add Assessment makes it, with the given column values.
-    Private Shared Function NewAssessment(ByVal dir As String, ByVal values As String) As String
+    ' An assessment of patient 1 made as the main window's Add Assessment makes it, with the given column values and, when
+    ' stored, its record stored as data entry stores it at its end.
+    Private Shared Function NewAssessment(ByVal dir As String, ByVal values As String, ByVal stored As Boolean) As String
         Dim args As Object() = {"1", Nothing, Nothing, "00"}
         Run("basAssessment", "InsertAssessmentRecords", args)
         Run("basAssessment", "InitNewAsmt", "1", args(1))
         Sql(dir, "UPDATE IRF SET " & values & " WHERE QID = '" & args(1) & "'")
+        If stored Then Program.GetType("IrfPaiValidation.basModuleValidate").GetMethod("ModuleValidate_CaseSaves").Invoke(Nothing,
+            {ModuleField("basModuleShare", "ModuleDataConn"), ModuleField("basModuleShare", "ModuleDictConn"), "5", False, "admin", args(1)})
         Return CStr(args(1))
     End Function
+
+    ' The values of an assessment ready for export.
+    Private Const Ready As String = "IRF2 = 'PC0001', IRF8 = '2', IRF11 = '01000', IRF12 = '01/02/2024', IRF13 = '01/04/2024', IRF20A = '01', " &
+        "IRF21 = '123.4', IRF22 = '010', IRF30 = '10', IRF40 = '01/20/2024', ACTIONRS = '5'"
 
     Private Shared Function Items(ByVal list As Control) As String()
         Return CType(list, ListView).Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text))).ToArray()
     End Function
 
-    ' The lines of the error list (frmDiag) on top, which is then closed.
-    Private Shared Function Closed(ByVal diag As Form) As String()
+    ' The lines of an error list (frmDiag), which is then closed.
+    Private Shared Function Closed(ByVal diag As frmDiag) As String()
         Closed = CType(Ctl(diag, "lstWarnings"), ListBox).Items.Cast(Of Object)().Select(Function(i) i.ToString()).ToArray()
         diag.Close()
-    End Function
-
-    ' The controls of type T within c, at any depth.
-    Private Shared Function Inner(Of T As Control)(ByVal c As Control) As IEnumerable(Of T)
-        Return c.Controls.OfType(Of T)().Concat(c.Controls.Cast(Of Control)().SelectMany(Function(x) Inner(Of T)(x)))
     End Function
 
     ' A field of a form that the program keeps private.
@@ -74,71 +111,53 @@ Public Class ImportExportTests
         Return f.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
     End Function
 
+    ' Whether frmExport's export has ended (it clears the file name).
+    Private Shared Function Written(ByVal f As frmExport) As Boolean
+        Return Ctl(f, "TextBox1").Text = ""
+    End Function
+
+    ' Selects all assessments listed in frmExport and exports them to IRF.TXT in dir.
+    Private Shared Sub ExportAll(ByVal f As frmExport, ByVal dir As String)
+        Click(f, Ctl(f, "ButtonSelectAll"))
+        Ctl(f, "TextBox2").Text = dir.TrimEnd("/"c)
+        Ctl(f, "TextBox1").Text = "IRF.TXT"
+        Click(f, Ctl(f, "ButtonExport"))
+    End Sub
+
     ' Job 1: the assessments ready for export are listed and checked; the export writes the file from the one whose
     ' record was stored (the other is reported), marks it exported and lists the file; the list is printed.
     <Fact>
     Public Sub ExportWritesTheSubmissionFileAndMarksTheAssessments()
         Dim dir = DataFolder()
-        Settings.Item("trackingEnabled") = "False"
-        Dim stage As Integer, good As String = Nothing, bad As String = Nothing, started As Integer
+        Dim good As String = Nothing, bad As String = Nothing, started As Integer
         Dim listed, checkShown, previous, exported As String(), printed As String = Nothing
-        Dim said = Session(dir, Function(main, top)
-                                    Select Case stage
-                                        Case 0
-                                            stage = 1
-                                            main.BeginInvoke(New MethodInvoker(
-                                                Sub()
-                                                    File.Copy(Path.Combine(BinFolder, "export.mdb"), dir & "export.mdb")
-                                                    SetField("basModuleShare", "ModuleExportConn", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & dir & "export.mdb")
-                                                    good = NewAssessment(dir, "IRF2 = 'PC0001', IRF8 = '2', IRF11 = '01000', IRF12 = '01/02/2024', IRF13 = '01/04/2024', " &
-                                                        "IRF20A = '01', IRF21 = '123.4', IRF22 = '010', IRF30 = '10', IRF40 = '01/20/2024', ACTIONRS = '5'")
-                                                    ' the record is stored as data entry stores it at its end
-                                                    Program.GetType("IrfPaiValidation.basModuleValidate").GetMethod("ModuleValidate_CaseSaves").Invoke(Nothing,
-                                                        {ModuleField("basModuleShare", "ModuleDataConn"), ModuleField("basModuleShare", "ModuleDictConn"), "5", False, "admin", good})
-                                                    bad = NewAssessment(dir, "IRF2 = 'PC0001', IRF8 = '7', IRF11 = '01000', IRF12 = '03/01/2024', IRF13 = '03/02/2024', " &
-                                                        "IRF20A = '01', IRF21 = '123.4', IRF22 = '010', IRF30 = '10', IRF40 = '03/20/2024', ACTIONRS = '5'")
-                                                    main.ExportBtn.PerformClick()
-                                                End Sub))
-                                        Case 1
-                                            If TypeOf top IsNot frmExport Then Return False
-                                            listed = Items(Ctl(top, "expList"))
-                                            Click(top, Ctl(top, "ButtonSelectAll"))
-                                            Ctl(top, "TextBox2").Text = dir.TrimEnd("/"c)
-                                            Ctl(top, "TextBox1").Text = "IRF.TXT"
-                                            Click(top, Ctl(top, "ButtonErrChk"))
-                                            stage = 2
-                                        Case 2
-                                            If TypeOf top IsNot frmDiag Then Return False
-                                            checkShown = Closed(top)
-                                            stage = 3
-                                        Case 3
-                                            If TypeOf top IsNot frmExport Then Return False
-                                            Click(top, Ctl(top, "ButtonExport"))
-                                            stage = 4
-                                        Case 4
-                                            If TypeOf top IsNot frmExport OrElse Ctl(top, "TextBox1").Text <> "" Then Return False
-                                            CType(Ctl(top, "chkPrevExport"), RadioButton).Checked = True
-                                            previous = Items(Ctl(top, "lvPrevExp"))
-                                            CType(Ctl(top, "lvPrevExp"), ListView).Items(0).Selected = True
-                                            exported = Items(Ctl(top, "expList"))
-                                            ' there is no printer here: the printing starts and gives no page
-                                            AddHandler CType(FormField(top, "_PrintDocument1"), System.Drawing.Printing.PrintDocument).BeginPrint, Sub(o, e) started += 1
-                                            Click(top, Ctl(top, "ButtonPrintAsmtList"))
-                                            stage = 5
-                                        Case 5
-                                            If TypeOf top Is frmExport Then Return False
-                                            Click(top, Inner(Of Button)(top).First(Function(b) b.Text = "OK")) ' the print dialog
-                                            stage = 6
-                                        Case 6
-                                            If TypeOf top IsNot frmExport Then Return False
-                                            printed = CStr(FormField(top, "PrintTxt"))
-                                            top.Close()
-                                            stage = 7
-                                        Case 7
-                                            Return top Is Nothing
-                                    End Select
-                                    Return False
-                                End Function)
+        Dim said = Session(dir, Nothing,
+            OnMain(Sub(main)
+                       good = NewAssessment(dir, Ready, True)
+                       bad = NewAssessment(dir, Ready.Replace("'2'", "'7'").Replace("/2024", "/2025"), False)
+                       main.ExportBtn.PerformClick()
+                   End Sub),
+            Once(Of frmExport)(Sub(f)
+                                   listed = Items(Ctl(f, "expList"))
+                                   Click(f, Ctl(f, "ButtonSelectAll"))
+                                   Click(f, Ctl(f, "ButtonErrChk"))
+                               End Sub),
+            Once(Of frmDiag)(Sub(f) checkShown = Closed(f)),
+            Once(Of frmExport)(Sub(f) ExportAll(f, dir)),
+            Once(Of frmExport)(Sub(f)
+                                   CType(Ctl(f, "chkPrevExport"), RadioButton).Checked = True
+                                   previous = Items(Ctl(f, "lvPrevExp"))
+                                   CType(Ctl(f, "lvPrevExp"), ListView).Items(0).Selected = True
+                                   exported = Items(Ctl(f, "expList"))
+                                   ' there is no printer here: the printing starts and gives no page
+                                   AddHandler CType(FormField(f, "_PrintDocument1"), System.Drawing.Printing.PrintDocument).BeginPrint, Sub(o, e) started += 1
+                                   Click(f, Ctl(f, "ButtonPrintAsmtList"))
+                               End Sub, AddressOf Written),
+            Once(Of Form)(Sub(d) Click(d, d.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK")), Function(d) TypeOf d IsNot frmExport), ' the print dialog
+            Once(Of frmExport)(Sub(f)
+                                   printed = CStr(FormField(f, "PrintTxt"))
+                                   f.Close()
+                               End Sub))
         Assert.Equal({"The assessment cannot be exported because the submission string is not the correct length (" & bad & " for patient TESTPATIENT)  ",
                       "Export process complete - 1 assessments were exported.  Please submit the file to the National Assessment Collection Database. (IRF.TXT)" &
                       "   NOTE:  There were 1 assessments that were selected but could not be exported."}, said)
@@ -167,38 +186,23 @@ Public Class ImportExportTests
     <Fact>
     Public Sub ImportChecksAndImportsAFile()
         Dim dir = DataFolder()
-        Settings.Item("trackingEnabled") = "False"
         Settings.Item("ImportPath") = dir
         Settings.Item("showWarningMessages") = "False"
         File.WriteAllLines(dir & "good.txt", {HeaderRecord("FAC_NAME=NEW NAME HOSPITAL"), DataRecord(), TrailerRecord(3)})
         File.WriteAllLines(dir & "bad.txt", {HeaderRecord("FAC_NAME=NEW NAME HOSPITAL"), DataRecord("4=BOB", "8=7"), "B2 short", DataRecord(), TrailerRecord(5)})
-        Dim stage As Integer, report As String() = Nothing
-        Dim said = Session(dir, Function(main, top)
-                                    Select Case stage
-                                        Case 0
-                                            stage = 1
-                                            Click(main, main.ImportBtn)
-                                        Case 1
-                                            If TypeOf top IsNot frmImport Then Return False
-                                            Ctl(top, "txtLocation").Text = dir & "bad.txt"
-                                            Click(top, Ctl(top, "ButtonErrChk"))
-                                            stage = 2
-                                        Case 2
-                                            If TypeOf top Is frmDiag Then report = Closed(top) : stage = 3
-                                        Case 3, 4, 5
-                                            If TypeOf top IsNot frmImport OrElse FormField(top, "_BackgroundWorker1").IsBusy OrElse Not Ctl(top, "ButtonClose").Enabled Then Return False
-                                            If stage = 5 Then
-                                                top.Close()
-                                            Else
-                                                Ctl(top, "txtLocation").Text = dir & If(stage = 3, "good.txt", "bad.txt")
-                                                Click(top, Ctl(top, "ButtonImport"))
-                                            End If
-                                            stage += 1
-                                        Case 6
-                                            Return top Is Nothing
-                                    End Select
-                                    Return False
-                                End Function, Function(t) t.StartsWith("Facility data is different") OrElse t.EndsWith("Continue?"))
+        Dim report As String() = Nothing
+        Dim import = Function(file As String) Once(Of frmImport)(Sub(f)
+                                                                     Ctl(f, "txtLocation").Text = dir & file
+                                                                     Click(f, Ctl(f, If(file = "", "ButtonClose", "ButtonImport")))
+                                                                 End Sub, AddressOf Idle)
+        Dim said = Session(dir, Function(t) t.StartsWith("Facility data is different") OrElse t.EndsWith("Continue?"),
+            OnMain(Sub(main) main.ImportBtn.PerformClick()),
+            Once(Of frmImport)(Sub(f)
+                                   Ctl(f, "txtLocation").Text = dir & "bad.txt"
+                                   Click(f, Ctl(f, "ButtonErrChk"))
+                               End Sub),
+            Once(Of frmDiag)(Sub(f) report = Closed(f)),
+            import("good.txt"), import("bad.txt"), import(""))
         Assert.Equal({"Facility data is different than that currently in facility database, update facility database?",
                       "Import complete." & vbCrLf & "Records processed:  3" & vbCrLf & "Records imported:  1",
                       "The data on line 3 is not 1260 in length.  Ignoring.Continue?",
@@ -214,6 +218,37 @@ Public Class ImportExportTests
                      Sql(dir, "SELECT group_concat(QID || ' ' || CORR_NUM || ' ' || ACTIONRS || ' ' || IRF12 || ' ' || IRFSYSDT || ' ' || IRF22 || ' ' || IRF30, ';') FROM IRF"))
         Assert.Equal(DataRecord() & vbCrLf, Sql(dir, "SELECT IRFEXPRT FROM IRF WHERE QID = '2-00001'"))
         Directory.Delete(dir, True)
+    End Sub
+
+    ' Job 3: an assessment exported to a file is imported again into a data file without patients: the patient and the
+    ' assessment come back with the same values.
+    <Fact>
+    Public Sub AnExportedFileImportsWithTheSameValues()
+        Dim dir = DataFolder()
+        Session(dir, Nothing,
+            OnMain(Sub(main)
+                       NewAssessment(dir, Ready, True)
+                       main.ExportBtn.PerformClick()
+                   End Sub),
+            Once(Of frmExport)(Sub(f) ExportAll(f, dir)),
+            Once(Of frmExport)(Sub(f) f.Close(), AddressOf Written))
+        Dim columns = String.Join(" || '|' || ", LoadedDictionary().IRFPAIVars.Cast(Of IRF_PAI_Validation.clsIRFPAIVar)().Select(Function(v) "ifnull(" & v.fieldname & ", '')").Distinct()) & " || IRFEXPRT"
+        Dim exported = Sql(dir, "SELECT " & columns & " FROM IRF")
+        Dim patient = Sql(dir, "SELECT IRF4 || IRF5A || IRF6 || IRF7 FROM PATIENTS")
+
+        Dim empty = DataFolder()
+        Sql(empty, "DELETE FROM PATIENTS; UPDATE FACILITY SET LAST_PAT_ID = NULL")
+        Session(empty, Nothing,
+            OnMain(Sub(main) main.ImportBtn.PerformClick()),
+            Once(Of frmImport)(Sub(f)
+                                   Ctl(f, "txtLocation").Text = dir & "IRF.TXT"
+                                   Click(f, Ctl(f, "ButtonImport"))
+                               End Sub),
+            Once(Of frmImport)(Sub(f) f.Close(), AddressOf Idle))
+        Assert.Equal(exported, Sql(empty, "SELECT " & columns & " FROM IRF"))
+        Assert.Equal(patient, Sql(empty, "SELECT IRF4 || IRF5A || IRF6 || IRF7 FROM PATIENTS"))
+        Directory.Delete(dir, True)
+        Directory.Delete(empty, True)
     End Sub
 
 End Class
