@@ -251,4 +251,32 @@ Public Class ImportExportTests
         Directory.Delete(empty, True)
     End Sub
 
+    ' The correction number of an imported modification: with the option to change it, a modification that has the next
+    ' number keeps it and one with another number gets the next; without the option, a wrong number is refused. Each
+    ' modification replaces the assessment it corrects.
+    <Fact>
+    Public Sub ImportedModificationsTakeTheNextCorrectionNumber()
+        Dim dir = DataFolder()
+        File.WriteAllLines(dir & "a.txt", {HeaderRecord(), DataRecord(), DataRecord("CORRECTION_NUM=01"), DataRecord("CORRECTION_NUM=05", "30=020"), TrailerRecord(5)})
+        File.WriteAllLines(dir & "b.txt", {HeaderRecord(), DataRecord("CORRECTION_NUM=07"), TrailerRecord(3)})
+        Dim import = Function(file As String, options As String()) Once(Of frmImport)(Sub(f)
+                                                                                         For Each c In {"chkExpStatus", "chkCorrNum", "chkWarnMod"}
+                                                                                             CType(Ctl(f, c), CheckBox).Checked = options.Contains(c)
+                                                                                         Next
+                                                                                         Ctl(f, "txtLocation").Text = dir & file
+                                                                                         Click(f, Ctl(f, "ButtonImport"))
+                                                                                     End Sub, AddressOf Idle)
+        Dim said = Session(dir, Nothing,
+            OnMain(Sub(main) main.ImportBtn.PerformClick()),
+            import("a.txt", {"chkExpStatus", "chkCorrNum"}), import("b.txt", {"chkWarnMod"}),
+            Once(Of frmImport)(Sub(f) f.Close(), AddressOf Idle))
+        Assert.Equal({"Import complete." & vbCrLf & "Records processed:  5" & vbCrLf & "Records imported:  3",
+                      "The modification request could not be processed.  The correction number for the incoming assessment is not the next available correction number.",
+                      "Import complete." & vbCrLf & "Records processed:  3" & vbCrLf & "Records imported:  0"}, said)
+        ' number, the assessment corrected, whether corrected itself, status, a value, the number in the stored record
+        Assert.Equal("2-00001 00 - Y 3 10 00;2-00002 01 2-00001 Y 3 10 01;2-00003 02 2-00002 - 3 20 02",
+                     Sql(dir, "SELECT group_concat(QID || ' ' || CORR_NUM || ' ' || ifnull(P_QID, '-') || ' ' || ifnull(CORRECTED, '-') || ' ' || ACTIONRS || ' ' || IRF30 || ' ' || substr(IRFEXPRT, 58, 2), ';') FROM IRF"))
+        Directory.Delete(dir, True)
+    End Sub
+
 End Class

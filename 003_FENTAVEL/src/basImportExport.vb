@@ -305,6 +305,7 @@ errh:
                                 corr_num = "0" & Trim(Str(org_corr_num))
                             End If
                             locdatastring = Mid(locdatastring, 1, IRFPAI_vars("CORRECTION_NUM").startpos - 1) & corr_num & Mid(locdatastring, IRFPAI_vars("CNT_FILLER").startpos)
+                            IRFPAI_vars("CORRECTION_NUM").data = corr_num
                         End If
                     Else
                         'COULD NOT FIND A MATCHING RECORD TO UPDATE SO EXIT THIS FUNCTION
@@ -520,6 +521,7 @@ errh:
 
                 If Not (Mid$(locdatastring, 1, 2) = IRFPAIINACTIVATION) Then
                     If currcorrnum = Val(.Item("corr_num") & CStr(Nothing)) Then
+                        corr_num = currcorrnum + 1
                         GoTo success
                     Else
                         If UpdateCorrNum = True Then

@@ -33,7 +33,7 @@ Namespace Global.System.Data.OleDb
 
         Friend Shared Sub RegisterFunctions()
             If registered Then Return
-            For Each t In {GetType(ValFunction), GetType(NzFunction), GetType(MidFunction), GetType(LenFunction), GetType(UCaseFunction), GetType(FormatFunction)}
+            For Each t In {GetType(ValFunction), GetType(NzFunction), GetType(MidFunction), GetType(LenFunction), GetType(UCaseFunction), GetType(TrimFunction), GetType(FormatFunction)}
                 SqliteFunction.RegisterFunction(t)
             Next
             registered = True
@@ -173,6 +173,17 @@ Namespace Global.System.Data.OleDb
         Public Overrides Function Invoke(args As Object()) As Object
             If IsDBNull(args(0)) Then Return DBNull.Value
             Return JetSql.Text(args(0)).ToUpper()
+        End Function
+    End Class
+
+    ' Trim$ is Trim for text (SQLite's trim, which takes no "$").
+    <SqliteFunction(Name:="Trim$", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Friend Class TrimFunction
+        Inherits SqliteFunction
+
+        Public Overrides Function Invoke(args As Object()) As Object
+            If IsDBNull(args(0)) Then Return DBNull.Value
+            Return JetSql.Text(args(0)).Trim(" "c)
         End Function
     End Class
 
