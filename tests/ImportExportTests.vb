@@ -10,11 +10,12 @@ Public Class ImportExportTests
     ' Signs in as the administrator, then takes the steps in turn: a step gets the main window and the dialog on top
     ' (Nothing when none) on every tick until it returns True. When all are taken and no dialog is open, logs off and
     ' closes the login window. Message boxes are answered as RunMain does (Yes where answerYes says so); their texts are
-    ' returned. An exception in a step ends the session and is thrown. Tracking is off; the list of exports is a copy in
-    ' the data folder.
+    ' returned. An exception in a step ends the session and is thrown. Tracking and warnings are off; the list of exports
+    ' is a copy in the data folder.
     Private Shared Function Session(ByVal dir As String, ByVal answerYes As Func(Of String, Boolean), ByVal ParamArray steps() As Func(Of frmMain, Form, Boolean)) As List(Of String)
         Dim stage As Integer, done As Integer, failure As Exception = Nothing
         Settings.Item("trackingEnabled") = "False"
+        Settings.Item("showWarningMessages") = "False"
         Dim said = RunMain(dir, Sub(login, main)
                                     If stage = 0 AndAlso login IsNot Nothing Then ' sign in
                                         stage = 1
@@ -187,7 +188,6 @@ Public Class ImportExportTests
     Public Sub ImportChecksAndImportsAFile()
         Dim dir = DataFolder()
         Settings.Item("ImportPath") = dir
-        Settings.Item("showWarningMessages") = "False"
         File.WriteAllLines(dir & "good.txt", {HeaderRecord("FAC_NAME=NEW NAME HOSPITAL"), DataRecord(), TrailerRecord(3)})
         File.WriteAllLines(dir & "bad.txt", {HeaderRecord("FAC_NAME=NEW NAME HOSPITAL"), DataRecord("4=BOB", "8=7"), "B2 short", DataRecord(), TrailerRecord(5)})
         Dim report As String() = Nothing
@@ -220,8 +220,8 @@ Public Class ImportExportTests
         Directory.Delete(dir, True)
     End Sub
 
-    ' Job 3: an assessment exported to a file is imported again into a data file without patients: the patient and the
-    ' assessment come back with the same values.
+    ' Job 3: an assessment exported to a file is checked without errors and imported again into a data file without
+    ' patients: the patient and the assessment come back with the same values.
     <Fact>
     Public Sub AnExportedFileImportsWithTheSameValues()
         Dim dir = DataFolder()
@@ -238,13 +238,18 @@ Public Class ImportExportTests
 
         Dim empty = DataFolder()
         Sql(empty, "DELETE FROM PATIENTS; UPDATE FACILITY SET LAST_PAT_ID = NULL")
+        Settings.Item("ImportPath") = empty
+        Dim report As String() = Nothing
         Session(empty, Nothing,
             OnMain(Sub(main) main.ImportBtn.PerformClick()),
             Once(Of frmImport)(Sub(f)
                                    Ctl(f, "txtLocation").Text = dir & "IRF.TXT"
-                                   Click(f, Ctl(f, "ButtonImport"))
+                                   Click(f, Ctl(f, "ButtonErrChk"))
                                End Sub),
+            Once(Of frmDiag)(Sub(f) report = Closed(f)),
+            Once(Of frmImport)(Sub(f) Click(f, Ctl(f, "ButtonImport")), AddressOf Idle),
             Once(Of frmImport)(Sub(f) f.Close(), AddressOf Idle))
+        Assert.Equal({"Error check complete.  Records checked:  3"}, report)
         Assert.Equal(exported, Sql(empty, "SELECT " & columns & " FROM IRF"))
         Assert.Equal(patient, Sql(empty, "SELECT IRF4 || IRF5A || IRF6 || IRF7 FROM PATIENTS"))
         Directory.Delete(dir, True)
@@ -276,6 +281,29 @@ Public Class ImportExportTests
         ' number, the assessment corrected, whether corrected itself, status, a value, the number in the stored record
         Assert.Equal("2-00001 00 - Y 3 10 00;2-00002 01 2-00001 Y 3 10 01;2-00003 02 2-00002 - 3 20 02",
                      Sql(dir, "SELECT group_concat(QID || ' ' || CORR_NUM || ' ' || ifnull(P_QID, '-') || ' ' || ifnull(CORRECTED, '-') || ' ' || ACTIONRS || ' ' || IRF30 || ' ' || substr(IRFEXPRT, 58, 2), ';') FROM IRF"))
+        Directory.Delete(dir, True)
+    End Sub
+
+    ' Only a system administrator is offered import and export (the buttons and menu items shown and enabled); a data entry
+    ' user is not.
+    <Fact>
+    Public Sub OnlyTheAdministratorImportsAndExports()
+        Dim dir = DataFolder(), offered As New List(Of Boolean)
+        Sql(dir, "INSERT INTO EMPLOYEE (LOGNAME, PASSWORD, FULLNAME, TAG) VALUES ('clerk', 'clerk123', 'Data Clerk', 'D;')")
+        Dim stage As Integer, users = {"admin", "clerk"}
+        RunMain(dir, Sub(login, main)
+                         If stage Mod 2 = 0 AndAlso login IsNot Nothing AndAlso main Is Nothing Then
+                             If stage = 4 Then Click(login, Ctl(login, "btnCancel")) : Return
+                             Ctl(login, "Username").Text = users(stage \ 2) : Ctl(login, "Password").Text = users(stage \ 2) & "123" : Click(login, Ctl(login, "btnOK"))
+                         ElseIf stage Mod 2 = 1 AndAlso main IsNot Nothing Then
+                             offered.AddRange(New ToolStripItem() {main.ImportBtn, main.ExportBtn, main.menuImport, main.menuExport}.Select(Function(c) c.Available AndAlso c.Enabled))
+                             Click(main, main.logOff)
+                         Else
+                             Return
+                         End If
+                         stage += 1
+                     End Sub)
+        Assert.Equal({True, True, True, True, False, False, False, False}, offered)
         Directory.Delete(dir, True)
     End Sub
 
