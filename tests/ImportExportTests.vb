@@ -212,7 +212,7 @@ Public Class ImportExportTests
                       "ERROR:  The value is out of range. (7) (8.Sex)", "Error check complete.  Records checked:  5"}, report)
         Assert.Equal("NEW NAME HOSPITAL", Sql(dir, "SELECT FAC_NAME FROM FACILITY"))
         ' the new patients, each with the assessment of its record: as imported, or with status 0 for the one in error
-        Assert.Equal("JANE EXAMPLE 2 01/01/1950 000000001;BOB EXAMPLE 7 01/01/1950 000000001",
+        Assert.Equal("JANE EXAMPLE 2 01/01/1950 01000;BOB EXAMPLE 7 01/01/1950 01000",
                      Sql(dir, "SELECT group_concat(IRF4 || ' ' || IRF5A || ' ' || IRF8 || ' ' || IRF6 || ' ' || IRF7, ';') FROM PATIENTS WHERE FU_PATID > '1'"))
         Assert.Equal("2-00001 00 5 01/02/2024 01/04/2024 010 10;3-00001 00 0 01/02/2024 01/04/2024 010 10",
                      Sql(dir, "SELECT group_concat(QID || ' ' || CORR_NUM || ' ' || ACTIONRS || ' ' || IRF12 || ' ' || IRFSYSDT || ' ' || IRF22 || ' ' || IRF30, ';') FROM IRF"))

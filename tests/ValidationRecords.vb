@@ -13,7 +13,7 @@ Friend Module ValidationRecords
 
     Private ReadOnly GoodData As String() = {"REC_ID=B2", "1A=GENERAL HOSPITAL", "FAC_ID=FAC0001", "STATE_CD=MA", "1B=1234567890",
         "SFTW_ID=SW01", "CORRECTION_NUM=00", "VERSION_CD1=V100", "VERSION_CD2=V200", "2=PC0001", "4=JANE", "5A=EXAMPLE",
-        "3=MD001", "8=2", "6=19500101", "7=000000001", "12=20240102", "13=20240104", "20A=01", "21= 123.4 ", "22A=1",
+        "3=000000001", "8=2", "6=19500101", "7=01000", "12=20240102", "13=20240104", "20A=01", "21= 123.4 ", "22A=1",
         "22B=0", "22C=0", "30=010", "40=20240120", "DATA_END=%"}
 
     Private ReadOnly GoodHeader As String() = {"REC_ID=A2", "FED_ID=1234567890", "FAC_ID=FAC0001", "FAC_NAME=GENERAL HOSPITAL",
