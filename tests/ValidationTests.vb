@@ -11,7 +11,7 @@ Public Class ValidationTests
     <Fact>
     Public Sub LoadCollectionsFillsTheThreeLayouts()
         Dim dict As clsIRFPAIValidate = LoadedDictionary()
-        Assert.Equal(40, dict.IRFPAIVars.Count)
+        Assert.Equal(49, dict.IRFPAIVars.Count)
         Assert.Equal(307, dict.IRFPAIVars("12").StartPos)
         Assert.Equal("IRF12", dict.IRFPAIVars("12").fieldname)
         Assert.Equal(7, dict.IRFPAIVars("CORRECTION_NUM").edittype)
