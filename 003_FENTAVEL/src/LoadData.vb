@@ -93,7 +93,7 @@ ErrorExit:
 	Public Sub Load_Data_Into_Combo(ByRef combo As ComboBox, ByRef Varcollection As Collection, ByVal item_value As String, ByVal item_name As String)
 		On Error Resume Next
 		Dim looper As Integer
-		Dim selval As Integer
+		Dim selval As Integer = -1
 
 		' A trailing ";" is dropped before matching.
 		If Mid(item_value, Len(item_value), 1) = ";" Then item_value = Mid(item_value, 1, Len(item_value) - 1)
@@ -106,8 +106,7 @@ ErrorExit:
 				End If
 			Next looper
 		End With
-		' selval starts at 0, so an unmatched value selects the first item; with duplicate matches
-		' the last one wins.
+		' An unmatched value selects no item; with duplicate matches the last one wins.
 		combo.SelectedIndex = selval
 	End Sub
 	Public Sub Load_Data_Into_RoCombo(ByRef combo As xboXComboBox, ByRef Varcollection As Collection, ByVal item_value As String, ByVal item_name As String)

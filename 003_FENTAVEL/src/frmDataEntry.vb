@@ -127,7 +127,8 @@ Public Class frmDataEntry
     ''' <summary>
     ''' The options of a field: the i-th entry of fielddata shown, the i-th of fieldvalue stored
     ''' (each entry ended by ";"). An external list (edit types 39, 40) names
-    ''' "file;table;text column;code column;" and is read from that file in the program folder.
+    ''' "file;table;text column;code column;" and is read from that file in the dictionary's folder
+    ''' (the program folder).
     ''' </summary>
     Private Function BuildLookup(ByVal fielddata As String, ByVal fieldvalue As String, ByVal edittype As Integer) As Collection
         Dim i As Integer
@@ -136,7 +137,7 @@ Public Class frmDataEntry
         BuildLookup = New Collection
         If (edittype = 39 Or edittype = 40) And CountFor(fielddata, ";") = 4 Then
             locset = OpenRecordset("SELECT " & ParseChar(fielddata, 2, ";") & ", " & ParseChar(fielddata, 3, ";") & " FROM " & ParseChar(fielddata, 1, ";") & " ORDER BY 1", _
-                "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & QualifyPath(pubapppath) & ParseChar(fielddata, 0, ";"))
+                Strings.Left(pubdictconn, Math.Max(InStrRev(pubdictconn, "\"), InStrRev(pubdictconn, "/"))) & ParseChar(fielddata, 0, ";"))
             If locset Is Nothing Then Exit Function
             For Each locrow As DataRow In locset.Tables("BASE").Rows
                 BuildLookup.Add(New clsLookup With {.golookup = locrow(0) & vbNullString, .govalue = locrow(1) & vbNullString})

@@ -1,0 +1,176 @@
+Imports System.Windows.Forms
+Imports Mono.Data.Sqlite
+Imports FENTAVEL
+
+' The data-entry jobs, from the main window's Enter Data / View Data on an assessment of the test patient, through the
+' screens the dictionary paints, used through their own controls as a user would.
+Public Class DataEntryTests
+
+    Private Const Qid = "1-00001"
+
+    ' A data folder with the test patient's assessment 1-00001: an original, New, with the facility's and the patient's
+    ' data as the assessment was made, and the given column settings ("COLUMN = 'value', …"). The patient is female; her
+    ' IRF5B and IRF7 are one letter and a postal code, as the dictionary's record holds them (the record of the case is
+    ' built when data entry ends).
+    Private Shared Function WithAssessment(ByVal columns As String) As String
+        Dim dir = DataFolder()
+        Sql(dir, "UPDATE PATIENTS SET IRF8 = '2', IRF5B = 'P', IRF7 = '01000', LAST_ASMT_ID = 1; INSERT INTO IRF (QID, REC_ID, CORR_NUM, ACTIONRS, REABSTRA, ABSTRAID, IRFSYSDT, VERSION, VERSIONI, IRF1A, IRF1B, STATE_CD, FAC_ID, SFT_VER, SFTW_ID," &
+            " VERSION_CD1, VERSION_CD2, IRF2, IRF3, IRF4, IRF5A, IRF5B, IRF6, IRF7, IRF8, IRF9, IRF10, IRF11, FAC_DOC_CD) SELECT '" & Qid & "', 'B2', '00', '2', '0', 'admin'," &
+            " '01/02/2024', '12', 'IRF22', FAC_NAME, FED_ID, FAC_ST, FAC_ID, SFT_VER, SFTW_ID, VERSION_CD1, VERSION_CD2, IRF2, IRF3, IRF4, IRF5A, IRF5B, IRF6, IRF7, IRF8, IRF9," &
+            " IRF10, IRF11, FAC_DOC_CD FROM FACILITY, PATIENTS WHERE CURFACIL = '*' AND FU_PATID = '1'" & If(columns = "", "", "; UPDATE IRF SET " & columns))
+        Return dir
+    End Function
+
+    Private Shared Function Sql(ByVal dir As String, ByVal text As String) As Object
+        Using cn As New SqliteConnection("Data Source=" & dir & "IRF.MDB")
+            cn.Open()
+            Using cmd = cn.CreateCommand()
+                cmd.CommandText = text
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    ' A column of the assessment as stored ("" for Null).
+    Private Shared Function Stored(ByVal dir As String, ByVal column As String) As String
+        Return Sql(dir, "SELECT " & column & " FROM IRF WHERE QID = '" & Qid & "'").ToString()
+    End Function
+
+    ' Starts the program and signs in; then on each tick, while no message box is up, gives the top window (the main
+    ' window, a data-entry screen or a dialog) to the first step not yet done, which returns True once it has acted.
+    ' After the last step the user logs off from the main window and closes the login. Message boxes are answered with
+    ' OK (or No) and their texts returned.
+    Private Shared Function Run(ByVal dir As String, ByVal ParamArray steps() As Func(Of Form, Boolean)) As List(Of String)
+        Dim done As Integer, signedIn As Boolean, leaving As Boolean, failed As Exception = Nothing
+        Dim t As New Timer With {.Interval = 150}
+        AddHandler t.Tick, Sub()
+                               Dim open = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).ToList()
+                               If Not signedIn OrElse done = steps.Length OrElse open.Any(Function(f) f.GetType().Name = "MessageBoxForm") Then Return
+                               Dim top = open.LastOrDefault(Function(f) Not TypeOf f Is frmLogin AndAlso Not f.GetType().Name.StartsWith("frmLoadingNew"))
+                               Try
+                                   If top IsNot Nothing AndAlso steps(done)(top) Then done += 1
+                               Catch ex As Exception
+                                   ' A step that fails ends the run: its screen is left with Cancel.
+                                   failed = ex
+                                   done = steps.Length
+                                   If TypeOf top Is frmDataEntry Then Click(top, CType(top, frmDataEntry).cmdcancel)
+                               End Try
+                           End Sub
+        t.Start()
+        Try
+            Dim said = RunMain(dir, Sub(login, main)
+                                    If Not signedIn AndAlso login IsNot Nothing Then
+                                        signedIn = True
+                                        Ctl(login, "Username").Text = "admin"
+                                        Ctl(login, "Password").Text = "admin123"
+                                        Click(login, Ctl(login, "btnOK"))
+                                    ElseIf done = steps.Length AndAlso Not leaving AndAlso main IsNot Nothing Then
+                                        leaving = True
+                                        Click(main, main.logOff)
+                                    ElseIf leaving AndAlso login IsNot Nothing Then
+                                        Click(login, Ctl(login, "btnCancel"))
+                                    End If
+                                End Sub)
+            If failed IsNot Nothing Then Throw New Exception(String.Join(" | ", said), failed)
+            Return said
+        Finally
+            t.Dispose()
+        End Try
+    End Function
+
+    ' In the main window: selects the patient and its assessment, sets Enable Read Only and presses Enter Data (or View
+    ' Data).
+    Private Shared Function Open(ByVal viewOnly As Boolean) As Func(Of Form, Boolean)
+        Return Function(f)
+                   Dim main = TryCast(f, frmMain)
+                   If main Is Nothing Then Return False
+                   main.patientDBList.Items(0).Selected = True
+                   main.assDBList.Items(0).Selected = True
+                   main.readOnlyCheckbox.Checked = viewOnly
+                   Click(main, main.EnterData_Button)
+                   Return True
+               End Function
+    End Function
+
+    ' A data-entry screen showing the screen of that title: act is done on it (anything that may open a dialog or close
+    ' the screen later, through Later).
+    Private Shared Function OnScreen(ByVal title As String, ByVal act As Action(Of frmDataEntry)) As Func(Of Form, Boolean)
+        Return Function(f)
+                   If Not TypeOf f Is frmDataEntry OrElse Not f.Modal OrElse Ctl(f, "cmbgoto").Text <> title Then Return False
+                   act(f)
+                   Return True
+               End Function
+    End Function
+
+    ' A dialog of that type: act is done on it.
+    Private Shared Function OnDialog(Of T As Form)(ByVal act As Action(Of T)) As Func(Of Form, Boolean)
+        Return Function(f)
+                   If Not TypeOf f Is T Then Return False
+                   act(f)
+                   Return True
+               End Function
+    End Function
+
+    Private Shared Sub Later(ByVal f As Form, ByVal act As Action)
+        f.BeginInvoke(act)
+    End Sub
+
+    Private Shared Sub Press(ByVal f As Form, ByVal name As String)
+        Click(f, Ctl(f, name))
+    End Sub
+
+    Private Shared Function All(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(All(x)))
+    End Function
+
+    ' The controls painted for a field (its Tag), without its label and frame, in the order they were made.
+    Private Shared Function Field(ByVal f As Form, ByVal name As String) As Control()
+        Return All(f).Where(Function(c) CStr(c.Tag) = name AndAlso Not TypeOf c Is Label AndAlso Not TypeOf c Is GroupBox).ToArray()
+    End Function
+
+    ' The texts of a choice field's checked options.
+    Private Shared Function Checked(ByVal f As Form, ByVal name As String) As String()
+        Return Field(f, name).OfType(Of ButtonBase)().Where(Function(b) If(TryCast(b, CheckBox)?.Checked, CType(b, RadioButton).Checked)).Select(Function(b) b.Text).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub EnterAndViewDataPaintTheScreensWithTheStoredValues()
+        Dim dir = WithAssessment("IRF12 = '01/10/2024', IRF21 = '401.9', IRF22 = '011', DE_IMPAIR = '77'")
+        Dim screens As String() = Nothing, first As String() = Nothing, inUse As String = Nothing
+        Dim second As String() = Nothing, viewed As String() = Nothing, viewInUse As String = "?", locked As Boolean
+        Dim said = Run(dir, Open(False),
+                       OnScreen("1. Identification", Sub(f)
+                                                         screens = CType(Ctl(f, "cmbgoto"), ComboBox).Items.Cast(Of Object)().Select(Function(i) i.ToString()).ToArray()
+                                                         first = {Field(f, "IRF4")(0).Text, Field(f, "IRF5A")(0).Text, String.Join(",", Checked(f, "IRF8"))}
+                                                         inUse = Stored(dir, "ISINUSE")
+                                                         Press(f, "cmdnext")
+                                                     End Sub),
+                       OnScreen("2. Admission", Sub(f)
+                                                    second = {Field(f, "IRF12")(0).Text, Field(f, "IRF21")(1).Text, Field(f, "DE_IMPAIR")(0).Text, String.Join(",", Checked(f, "IRF22"))}
+                                                    Press(f, "cmdcancel")
+                                                End Sub),
+                       Open(True),
+                       OnScreen("1. Identification", Sub(f)
+                                                         viewed = {Field(f, "IRF4")(0).Text, Field(f, "IRF8")(0).Text}
+                                                         locked = CType(Field(f, "IRF4")(0), TextBox).ReadOnly
+                                                         viewInUse = Stored(dir, "ISINUSE")
+                                                         Press(f, "cmdok")
+                                                     End Sub),
+                       Function(f)
+                           If Not TypeOf f Is frmMain Then Return False
+                           CType(f, frmMain).readOnlyCheckbox.Checked = False
+                           Return True
+                       End Function)
+        Assert.True(said.Count = 0, String.Join(" | ", said))
+        Assert.Equal({"1. Identification", "2. Admission", "3. Status", "4. Discharge"}, screens)
+        Assert.Equal({"ANN", "TESTPATIENT", "Female"}, first)
+        Assert.Equal("*", inUse)
+        Assert.Equal({"01/10/2024", "(401.9) HYPERTENSION NOS", "", "Family,Friends"}, second)
+        Assert.Equal({"ANN", "Female"}, viewed)
+        Assert.True(locked)
+        Assert.Equal("", viewInUse)
+        Assert.Equal("", Stored(dir, "ISINUSE"))
+        IO.Directory.Delete(dir, True)
+    End Sub
+
+End Class
