@@ -173,4 +173,22 @@ Public Class DataEntryTests
         IO.Directory.Delete(dir, True)
     End Sub
 
+    <Fact>
+    Public Sub NextBackAndTheScreenListMoveBetweenScreens()
+        Dim dir = WithAssessment("")
+        Dim seen As New List(Of String)
+        Dim visit = Function(title As String, act As Action(Of frmDataEntry)) OnScreen(title, Sub(f)
+                                                                                                 seen.Add(title & If(Ctl(f, "cmdprev").Enabled, " <", "") & If(Ctl(f, "cmdnext").Enabled, " >", ""))
+                                                                                                 act(f)
+                                                                                             End Sub)
+        Dim said = Run(dir, Open(False),
+                       visit("1. Identification", Sub(f) Press(f, "cmdnext")),
+                       visit("2. Admission", Sub(f) Press(f, "cmdprev")),
+                       visit("1. Identification", Sub(f) Later(f, Sub() CType(Ctl(f, "cmbgoto"), ComboBox).SelectedIndex = 3)),
+                       visit("4. Discharge", Sub(f) Press(f, "cmdcancel")))
+        Assert.True(said.Count = 0, String.Join(" | ", said))
+        Assert.Equal({"1. Identification >", "2. Admission < >", "1. Identification >", "4. Discharge <"}, seen)
+        IO.Directory.Delete(dir, True)
+    End Sub
+
 End Class
