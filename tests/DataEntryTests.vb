@@ -11,9 +11,12 @@ Public Class DataEntryTests
     ' A data folder with the test patient's assessment 1-00001: an original, New, with the facility's and the patient's
     ' data as the assessment was made, and the given column settings ("COLUMN = 'value', …"). The patient is female; her
     ' IRF5B and IRF7 are one letter and a postal code, as the dictionary's record holds them (the record of the case is
-    ' built when data entry ends).
+    ' built when data entry ends). Speech, the vertical layout and the accessibility mode are off.
     Private Shared Function WithAssessment(ByVal columns As String) As String
         Dim dir = DataFolder()
+        For Each setting In {"SAPI", "VerticalDE", "comp508"}
+            Settings.Item(setting) = False
+        Next
         Sql(dir, "UPDATE PATIENTS SET IRF8 = '2', IRF5B = 'P', IRF7 = '01000', LAST_ASMT_ID = 1; INSERT INTO IRF (QID, REC_ID, CORR_NUM, ACTIONRS, REABSTRA, ABSTRAID, IRFSYSDT, VERSION, VERSIONI, IRF1A, IRF1B, STATE_CD, FAC_ID, SFT_VER, SFTW_ID," &
             " VERSION_CD1, VERSION_CD2, IRF2, IRF3, IRF4, IRF5A, IRF5B, IRF6, IRF7, IRF8, IRF9, IRF10, IRF11, FAC_DOC_CD) SELECT '" & Qid & "', 'B2', '00', '2', '0', 'admin'," &
             " '01/02/2024', '12', 'IRF22', FAC_NAME, FED_ID, FAC_ST, FAC_ID, SFT_VER, SFTW_ID, VERSION_CD1, VERSION_CD2, IRF2, IRF3, IRF4, IRF5A, IRF5B, IRF6, IRF7, IRF8, IRF9," &
@@ -170,6 +173,75 @@ Public Class DataEntryTests
         Assert.True(locked)
         Assert.Equal("", viewInUse)
         Assert.Equal("", Stored(dir, "ISINUSE"))
+        IO.Directory.Delete(dir, True)
+    End Sub
+
+    ' Types text into a field's box and leaves it, as a user does with Tab.
+    Private Shared Sub Type(ByVal f As Form, ByVal name As String, ByVal text As String)
+        Dim box = Field(f, name).Last()
+        box.Focus()
+        box.Text = text
+        f.SelectNextControl(box, True, True, True, True)
+    End Sub
+
+    ' A key pressed on a control that has the focus.
+    Private Shared Sub Key(ByVal c As Control, ByVal ch As Char)
+        c.Focus()
+        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {New KeyPressEventArgs(ch)})
+    End Sub
+
+    ' Clicks the option of a choice field that shows that text.
+    Private Shared Sub Choose(ByVal f As Form, ByVal name As String, ByVal text As String)
+        Dim choice = Field(f, name).OfType(Of ButtonBase)().First(Function(b) b.Text = text)
+        choice.Focus()
+        If TypeOf choice Is CheckBox Then CType(choice, CheckBox).Checked = Not CType(choice, CheckBox).Checked Else CType(choice, RadioButton).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub EachKindOfEntryIsSavedAndShownAgain()
+        Dim dir = WithAssessment("IRF20A = '51'")
+        Dim shown As New List(Of String)
+        Dim said = Run(dir, Open(False),
+                       OnScreen("1. Identification", Sub(f)
+                                                         Type(f, "IRF4", "BETH")
+                                                         Choose(f, "IRF8", "Male")
+                                                         Press(f, "cmdnext")
+                                                     End Sub),
+                       OnScreen("2. Admission", Sub(f)
+                                                    Type(f, "IRF12", "01/10/2024")
+                                                    Type(f, "DE_ADM_TM", "10:30")
+                                                    CType(Field(f, "DE_IMPAIR")(0), ComboBox).SelectedIndex = 1
+                                                    Choose(f, "IRF22", "Friends")
+                                                    Choose(f, "IRF22", "Family")
+                                                    Choose(f, "IRF22", "Family")
+                                                    Later(f, Sub() CType(Ctl(f, "cmbgoto"), ComboBox).SelectedIndex = 2)
+                                                End Sub),
+                       OnScreen("3. Status", Sub(f)
+                                                 Type(f, "IRF30", "12")
+                                                 Press(f, "cmdnext")
+                                             End Sub),
+                       OnScreen("4. Discharge", Sub(f)
+                                                    Type(f, "DE_REMARK", "Went home." & vbCrLf & "Walks alone.")
+                                                    Key(Field(f, "IRF20A")(2), "*"c)
+                                                    Press(f, "cmdcancel")
+                                                End Sub),
+                       Open(False),
+                       OnScreen("1. Identification", Sub(f)
+                                                         shown.AddRange({Field(f, "IRF4")(0).Text, String.Join(",", Checked(f, "IRF8"))})
+                                                         Press(f, "cmdnext")
+                                                     End Sub),
+                       OnScreen("2. Admission", Sub(f)
+                                                    shown.AddRange({Field(f, "IRF12")(0).Text, Field(f, "DE_ADM_TM")(0).Text, Field(f, "DE_IMPAIR")(0).Text, String.Join(",", Checked(f, "IRF22"))})
+                                                    Later(f, Sub() CType(Ctl(f, "cmbgoto"), ComboBox).SelectedIndex = 3)
+                                                End Sub),
+                       OnScreen("4. Discharge", Sub(f)
+                                                    shown.AddRange({Field(f, "DE_REMARK")(0).Text, String.Join(",", Checked(f, "IRF20A"))})
+                                                    Press(f, "cmdcancel")
+                                                End Sub))
+        Assert.Equal({"The patient information has changed.  Update the assessment?"}, said) ' the name and sex differ from the patient's now
+        Assert.Equal({"BETH", "1", "01/10/2024", "10:30", "09", "001", "12", "Went home." & vbCrLf & "Walks alone.", ""},
+                     {"IRF4", "IRF8", "IRF12", "DE_ADM_TM", "DE_IMPAIR", "IRF22", "IRF30", "DE_REMARK", "IRF20A"}.Select(Function(c) Stored(dir, c)))
+        Assert.Equal({"BETH", "Male", "01/10/2024", "10:30", "Cardiac condition", "Friends", "Went home." & vbCrLf & "Walks alone.", ""}, shown)
         IO.Directory.Delete(dir, True)
     End Sub
 
