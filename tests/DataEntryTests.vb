@@ -246,6 +246,36 @@ Public Class DataEntryTests
     End Sub
 
     <Fact>
+    Public Sub AnswersSkipClearAndDeriveOtherFields()
+        Dim dir = WithAssessment("DE_PAIN = '1', DE_PAIN_SC = '5', IRF20B = '02'")
+        Dim seen As New List(Of String)
+        Dim score = Function(f As Form, name As String) Field(f, name)(0).Text & If(Field(f, name)(0).Enabled, "", " (off)")
+        Dim said = Run(dir, Open(False),
+                       OnScreen("1. Identification", Sub(f) Later(f, Sub() CType(Ctl(f, "cmbgoto"), ComboBox).SelectedIndex = 2)),
+                       OnScreen("3. Status", Sub(f)
+                                                 seen.Add(score(f, "DE_PAIN_SC"))
+                                                 Choose(f, "DE_PAIN", "No")
+                                                 seen.Add(score(f, "DE_PAIN_SC"))
+                                                 Type(f, "DE_SCORE1", "4")
+                                                 seen.Add(score(f, "DE_TOTAL"))
+                                                 Type(f, "DE_SCORE2", "3")
+                                                 seen.Add(score(f, "DE_TOTAL"))
+                                                 Press(f, "cmdnext")
+                                             End Sub),
+                       OnScreen("4. Discharge", Sub(f)
+                                                    Choose(f, "IRF20A", "Home")
+                                                    seen.Add(String.Join(",", Checked(f, "IRF20B")) & If(Field(f, "IRF20B")(0).Enabled, "", " (off)"))
+                                                    Choose(f, "IRF20A", "Other")
+                                                    seen.Add(String.Join(",", Checked(f, "IRF20B")) & If(Field(f, "IRF20B")(0).Enabled, "", " (off)"))
+                                                    Press(f, "cmdcancel")
+                                                End Sub))
+        Assert.True(said.Count = 0, String.Join(" | ", said))
+        Assert.Equal({"5", " (off)", "4", "7", " (off)", "Other"}, seen)
+        Assert.Equal({"0", "", "4", "3", "7", "51", "51"}, {"DE_PAIN", "DE_PAIN_SC", "DE_SCORE1", "DE_SCORE2", "DE_TOTAL", "IRF20A", "IRF20B"}.Select(Function(c) Stored(dir, c)))
+        IO.Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
     Public Sub NextBackAndTheScreenListMoveBetweenScreens()
         Dim dir = WithAssessment("")
         Dim seen As New List(Of String)
