@@ -17,7 +17,7 @@ Public Class DataEntryTests
         For Each setting In {"SAPI", "VerticalDE", "comp508"}
             Settings.Item(setting) = False
         Next
-        Sql(dir, "UPDATE PATIENTS SET IRF8 = '2', IRF5B = 'P', IRF7 = '01000', LAST_ASMT_ID = 1; INSERT INTO IRF (QID, REC_ID, CORR_NUM, ACTIONRS, REABSTRA, ABSTRAID, IRFSYSDT, VERSION, VERSIONI, IRF1A, IRF1B, STATE_CD, FAC_ID, SFT_VER, SFTW_ID," &
+        Sql(dir, "UPDATE PATIENTS SET IRF2 = 'MC0001', IRF8 = '2', IRF5B = 'P', IRF7 = '01000', LAST_ASMT_ID = 1; INSERT INTO IRF (QID, REC_ID, CORR_NUM, ACTIONRS, REABSTRA, ABSTRAID, IRFSYSDT, VERSION, VERSIONI, IRF1A, IRF1B, STATE_CD, FAC_ID, SFT_VER, SFTW_ID," &
             " VERSION_CD1, VERSION_CD2, IRF2, IRF3, IRF4, IRF5A, IRF5B, IRF6, IRF7, IRF8, IRF9, IRF10, IRF11, FAC_DOC_CD) SELECT '" & Qid & "', 'B2', '00', '2', '0', 'admin'," &
             " '01/02/2024', '12', 'IRF22', FAC_NAME, FED_ID, FAC_ST, FAC_ID, SFT_VER, SFTW_ID, VERSION_CD1, VERSION_CD2, IRF2, IRF3, IRF4, IRF5A, IRF5B, IRF6, IRF7, IRF8, IRF9," &
             " IRF10, IRF11, FAC_DOC_CD FROM FACILITY, PATIENTS WHERE CURFACIL = '*' AND FU_PATID = '1'" & If(columns = "", "", "; UPDATE IRF SET " & columns))
@@ -272,6 +272,50 @@ Public Class DataEntryTests
         Assert.True(said.Count = 0, String.Join(" | ", said))
         Assert.Equal({"5", " (off)", "4", "7", " (off)", "Other"}, seen)
         Assert.Equal({"0", "", "4", "3", "7", "51", "51"}, {"DE_PAIN", "DE_PAIN_SC", "DE_SCORE1", "DE_SCORE2", "DE_TOTAL", "IRF20A", "IRF20B"}.Select(Function(c) Stored(dir, c)))
+        IO.Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub ValidationShowsMessagesListsTheErrorsAndSetsTheStatus()
+        Dim dir = WithAssessment("IRF12 = '01/10/2024', IRF13 = '01/12/2024', IRF20A = '01', IRF21 = '401.9', IRF22 = '100', IRF40 = '01/20/2024'")
+        Dim seen As New List(Of String), errors As String() = Nothing, status As String = Nothing
+        Dim said = Run(dir, Open(False),
+                       OnScreen("1. Identification", Sub(f)
+                                                         Type(f, "IRF3", "123")
+                                                         seen.Add(Field(f, "IRF3")(0).Focused & " " & Stored(dir, "IRF3"))
+                                                         Type(f, "IRF3", "123456789")
+                                                         Press(f, "cmdnext")
+                                                     End Sub),
+                       OnScreen("2. Admission", Sub(f)
+                                                    Type(f, "IRF13", "01/05/2024")
+                                                    seen.Add(Field(f, "IRF13")(0).Focused & " " & Trim(Field(f, "IRF13")(0).Text) & " " & Stored(dir, "IRF13"))
+                                                    Type(f, "IRF13", "01/12/2024")
+                                                    Press(f, "cmdok")
+                                                End Sub),
+                       OnDialog(Of frmmessage)(Sub(f)
+                                                   errors = CType(Ctl(f, "ListBox1"), ListBox).Items.Cast(Of Object)().Select(Function(e) e.ToString()).ToArray()
+                                                   Press(f, "Button1")
+                                               End Sub),
+                       OnScreen("3. Status", Sub(f)
+                                                 seen.Add(CStr(f.ActiveControl.Tag))
+                                                 Type(f, "IRF30", "10")
+                                                 Press(f, "cmdok")
+                                             End Sub),
+                       OnDialog(Of frmActionReason)(Sub(f)
+                                                        seen.Add(String.Join(",", All(f).OfType(Of RadioButton)().Where(Function(b) b.Enabled).Select(Function(b) b.Text.Trim())))
+                                                        CType(Ctl(f, "RB3Actionrs"), RadioButton).Checked = True
+                                                        Press(f, "ButtonOK")
+                                                    End Sub),
+                       Function(f)
+                           If Not TypeOf f Is frmMain Then Return False
+                           status = CType(f, frmMain).assDBList.Items(0).SubItems(4).Text
+                           Return True
+                       End Function)
+        Assert.Equal({"Please enter all digits for this field.", "The assessment reference date cannot be before the admission date."}, said)
+        Assert.Equal({"True 123", "True /  / ", "IRF30", "Admission completed,Case in active use"}, seen)
+        Assert.Equal({"ERROR:  A value is required for this field. (30.Days of therapy) "}, errors)
+        Assert.Equal("Adm complete", status)
+        Assert.Equal({"123456789", "01/12/2024", "10", "1", "Y"}, {"IRF3", "IRF13", "IRF30", "ACTIONRS", "ADM_COMP"}.Select(Function(c) Stored(dir, c)))
         IO.Directory.Delete(dir, True)
     End Sub
 

@@ -137,6 +137,7 @@ L0:
                 'Need to display & clear the value if necessary before running after entry and derived field rules
                 If InStr(Varcollection.Item(item_name).additional_properties, "CLEARVALUEONERROR") > 0 Then
                     Varcollection.Item(item_name).value = Nothing
+                    SaveData.Save_Item_To_Database(Nothing, dictconn, de_public.public_de_dataconn, item_name, Varcollection, de_public.public_de_overridetable, de_public.public_de_qid)
                     Enable_Disable_Item(PublicDeclares.de_public.pubdictconn, Nothing, item_name, Varcollection, inform, VarRules, ScreenControls)
                     Run_Derive_After_Item_Entry(PublicDeclares.de_public.pubdictconn, item_name, Varcollection, inform, True, VarRules, ScreenControls)
                     Varcollection.Item(item_name).action_triggered = True

@@ -205,9 +205,9 @@ ErrorExit:
 			loccontrol.Text = Varcollection(loccontrol.Tag).value
 		ElseIf TypeOf loccontrol Is MaskedTextBox Then
 			If Varcollection(loccontrol.Tag).edittype = 11 Then
-				loccontrol.Text = Varcollection(loccontrol.Tag).value
+				loccontrol.Text = Varcollection(loccontrol.Tag).value & vbNullString
 			Else
-				loccontrol.Text = Varcollection(loccontrol.Tag).value
+				loccontrol.Text = Varcollection(loccontrol.Tag).value & vbNullString
 			End If
 		ElseIf TypeOf loccontrol Is CheckBox Then
 			CType(loccontrol, CheckBox).Checked = Load_Data_Into_Checkbox(Varcollection(loccontrol.Tag).value, loccontrol.AccessibleDescription, Varcollection, loccontrol.Tag)

@@ -206,21 +206,21 @@ Public Class frmDataEntry
                 AddHandler ctl.Enter, AddressOf Field_Enter
                 If TypeOf ctl Is TextBox Or TypeOf ctl Is MaskedTextBox Then
                     AddHandler ctl.KeyPress, AddressOf Field_KeyPress
-                    AddHandler ctl.Leave, AddressOf Field_Leave
+                    AddHandler ctl.LostFocus, AddressOf Field_Leave
                     If TypeOf ctl Is MaskedTextBox Then PopUp_Menu(Me, ctl)
                 ElseIf TypeOf ctl Is RadioButton Then
                     AddHandler CType(ctl, RadioButton).CheckedChanged, AddressOf Field_Changed
                     AddHandler ctl.KeyPress, AddressOf Radio_KeyPress
-                    AddHandler ctl.Leave, AddressOf Field_Leave
+                    AddHandler ctl.LostFocus, AddressOf Field_Leave
                 ElseIf TypeOf ctl Is CheckBox Then
                     AddHandler CType(ctl, CheckBox).CheckedChanged, AddressOf Field_Changed
-                    AddHandler ctl.Leave, AddressOf Field_Leave
+                    AddHandler ctl.LostFocus, AddressOf Field_Leave
                 ElseIf TypeOf ctl Is ComboBox Then
                     AddHandler CType(ctl, ComboBox).SelectedIndexChanged, AddressOf Field_Changed
-                    AddHandler ctl.Leave, AddressOf Field_Leave
+                    AddHandler ctl.LostFocus, AddressOf Field_Leave
                 ElseIf TypeOf ctl Is ListBox Then
                     AddHandler CType(ctl, ListBox).SelectedIndexChanged, AddressOf Field_Changed
-                    AddHandler ctl.Leave, AddressOf Field_Leave
+                    AddHandler ctl.LostFocus, AddressOf Field_Leave
                 ElseIf TypeOf ctl Is Button Then
                     AddHandler ctl.Click, AddressOf Field_Click
                 End If
@@ -267,7 +267,8 @@ Public Class frmDataEntry
 
     ''' <summary>
     ''' Leaving a field enters typed text, then validates the field (FormEvents.Lost_Focus) and pads
-    ''' a number to its decimals.
+    ''' a number to its decimals. It runs on LostFocus: there, unlike in Leave, Mono lets a field
+    ''' that fails take the focus back.
     ''' </summary>
     Private Sub Field_Leave(ByVal sender As Object, ByVal e As EventArgs)
         Dim ctl As Control = sender

@@ -191,6 +191,7 @@ INSERT INTO VIEWS (screenname,fieldname,"order","top","left",height,width) VALUE
  ('IRFDIS','IRF20B',4,1100,3300,1300,3000),('IRFDIS','DE_REMARK',5,2500,120,1200,6000);
 UPDATE VIEWS SET minimum='0', maximum='10', minmax_message='The pain score must be between 0 and 10.' WHERE fieldname='DE_PAIN_SC';
 UPDATE VIEWS SET readonly=1 WHERE fieldname='DE_TOTAL';
+UPDATE VIEWS SET tag='CLEARVALUEONERROR;' WHERE fieldname='IRF13';
 -- Rules: eventtype OEENABLE (skip: targets enabled only while the condition holds), OEDISABLE, OESAVE (savevalue into the
 -- targets when the condition holds), OEDERIVE (tag JETENGINE:<SQL on the data file>, run with " AND qid = '<qid>'" added),
 -- OEFIRERULE (runs the rules filed under the field named in savevalue), OEVALIDATE (message when the condition holds).
