@@ -41,23 +41,26 @@ Public Class DataEntryTests
 
     ' Starts the program and signs in; then on each tick, while no message box is up, gives the top window (the main
     ' window, a data-entry screen or a dialog) to the first step not yet done, which returns True once it has acted.
-    ' After the last step the user logs off from the main window and closes the login. Message boxes are answered with
-    ' OK (or No) and their texts returned.
+    ' After the last step (or one that failed) the user logs off from the main window and closes the login. Message
+    ' boxes are answered with OK (or No) and their texts returned.
     Private Shared Function Run(ByVal dir As String, ByVal ParamArray steps() As Func(Of Form, Boolean)) As List(Of String)
         Dim done As Integer, signedIn As Boolean, leaving As Boolean, failed As Exception = Nothing
         Dim t As New Timer With {.Interval = 150}
         AddHandler t.Tick, Sub()
                                Dim open = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).ToList()
-                               If Not signedIn OrElse done = steps.Length OrElse open.Any(Function(f) f.GetType().Name = "MessageBoxForm") Then Return
+                               If Not signedIn OrElse open.Any(Function(f) f.GetType().Name = "MessageBoxForm") Then Return
                                Dim top = open.LastOrDefault(Function(f) Not TypeOf f Is frmLogin AndAlso Not f.GetType().Name.StartsWith("frmLoadingNew"))
-                               Try
-                                   If top IsNot Nothing AndAlso steps(done)(top) Then done += 1
-                               Catch ex As Exception
-                                   ' A step that fails ends the run: its screen is left with Cancel.
-                                   failed = ex
-                                   done = steps.Length
-                                   If TypeOf top Is frmDataEntry Then Click(top, CType(top, frmDataEntry).cmdcancel)
-                               End Try
+                               If failed IsNot Nothing Then
+                                   ' A step that failed ends the run: the screens are left with Cancel, the dialogs closed.
+                                   If TypeOf top Is frmDataEntry Then Click(top, CType(top, frmDataEntry).cmdcancel) Else If Not TypeOf top Is frmMain Then top?.Close()
+                               ElseIf top IsNot Nothing AndAlso done < steps.Length Then
+                                   Try
+                                       If steps(done)(top) Then done += 1
+                                   Catch ex As Exception
+                                       failed = ex
+                                       done = steps.Length
+                                   End Try
+                               End If
                            End Sub
         t.Start()
         Try
@@ -184,10 +187,10 @@ Public Class DataEntryTests
         f.SelectNextControl(box, True, True, True, True)
     End Sub
 
-    ' A key pressed on a control that has the focus.
-    Private Shared Sub Key(ByVal c As Control, ByVal ch As Char)
+    ' A key event (OnKeyPress, OnKeyUp) on a control that has the focus.
+    Private Shared Sub Key(ByVal c As Control, ByVal name As String, ByVal args As EventArgs)
         c.Focus()
-        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {New KeyPressEventArgs(ch)})
+        GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {args})
     End Sub
 
     ' Clicks the option of a choice field that shows that text.
@@ -222,7 +225,7 @@ Public Class DataEntryTests
                                              End Sub),
                        OnScreen("4. Discharge", Sub(f)
                                                     Type(f, "DE_REMARK", "Went home." & vbCrLf & "Walks alone.")
-                                                    Key(Field(f, "IRF20A")(2), "*"c)
+                                                    Key(Field(f, "IRF20A")(2), "OnKeyPress", New KeyPressEventArgs("*"c))
                                                     Press(f, "cmdcancel")
                                                 End Sub),
                        Open(False),
@@ -316,6 +319,41 @@ Public Class DataEntryTests
         Assert.Equal({"ERROR:  A value is required for this field. (30.Days of therapy) "}, errors)
         Assert.Equal("Adm complete", status)
         Assert.Equal({"123456789", "01/12/2024", "10", "1", "Y"}, {"IRF3", "IRF13", "IRF30", "ACTIONRS", "ADM_COMP"}.Select(Function(c) Stored(dir, c)))
+        IO.Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub TheIcd9PickerFindsPicksAndClearsACode()
+        Dim dir = WithAssessment("")
+        Dim seen As New List(Of String), found As String() = Nothing
+        Dim diagnosis = Sub(f As Form) seen.Add(Field(f, "IRF21")(1).Text & "|" & Stored(dir, "IRF21"))
+        Dim said = Run(dir, Open(False),
+                       OnScreen("1. Identification", Sub(f) Press(f, "cmdnext")),
+                       OnScreen("2. Admission", Sub(f) Click(f, Field(f, "IRF21")(0))),
+                       OnDialog(Of frmICD9)(Sub(f) Later(f, Sub() Ctl(f, "txtICD9Desc").Text = "ZZZ")),
+                       OnDialog(Of frmICD9)(Sub(f)
+                                                Ctl(f, "txtICD9Desc").Text = ""
+                                                Dim code = Ctl(f, "MaskedTextBox1")
+                                                Key(code, "OnKeyUp", New KeyEventArgs(Keys.Home))
+                                                code.Text = "40"
+                                                Key(code, "OnKeyUp", New KeyEventArgs(Keys.D0))
+                                                Dim list = CType(Ctl(f, "lbICD9"), ListBox)
+                                                found = list.Items.Cast(Of Object)().Select(Function(i) i.ToString()).ToArray()
+                                                list.SelectedIndex = 0
+                                                Press(f, "ButtonOK")
+                                            End Sub),
+                       OnScreen("2. Admission", Sub(f)
+                                                    diagnosis(f)
+                                                    Click(f, Field(f, "IRF21")(0))
+                                                End Sub),
+                       OnDialog(Of frmICD9)(Sub(f) Press(f, "btnClearValue")),
+                       OnScreen("2. Admission", Sub(f)
+                                                    diagnosis(f)
+                                                    Press(f, "cmdcancel")
+                                                End Sub))
+        Assert.Equal({"No ICD-9 descriptions matched the search text ZZZ"}, said)
+        Assert.Equal({"401.9" & vbTab & "HYPERTENSION NOS"}, found)
+        Assert.Equal({"(401.9) HYPERTENSION NOS|401.9", "|"}, seen)
         IO.Directory.Delete(dir, True)
     End Sub
 

@@ -434,14 +434,14 @@ PROC_ERR:
         If InStr("E;V;D0;D1;D2;D3;D4;D5;D6;D7;D8;D9;NUMPAD0;NUMPAD1;NUMPAD2;NUMPAD3;NUMPAD4;NUMPAD5;NUMPAD6;NUMPAD7;NUMPAD8;NUMPAD9;", UCase(e.KeyData.ToString) & ";") > 0 Then
             'AN "E", "V" OR DIGIT KEY WAS HIT, SO SEARCH FOR THE CODE ENTERED SO FAR:
             If MaskedTextBox1.Text <> Nothing Then
-                txtICD9Desc.Text = Nothing
+                txtICD9Desc.Text = ""
                 lbICD9.Items.Clear()
                 Call Load_Codes_List(MaskedTextBox1.Text, Nothing)
             End If
         Else
             If Len(MaskedTextBox1.Text) > 0 Then
             Else
-                MaskedTextBox1.Text = Nothing
+                MaskedTextBox1.Text = ""
             End If
         End If
     End Sub
