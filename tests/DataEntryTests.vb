@@ -358,6 +358,37 @@ Public Class DataEntryTests
     End Sub
 
     <Fact>
+    Public Sub HelpOnAFieldAndTheEditMenuOfADateBox()
+        Dim dir = WithAssessment("IRF12 = '01/10/2024'")
+        Dim help As String() = Nothing, menu As String() = Nothing, copied As String = Nothing
+        Dim said = Run(dir, Open(False),
+                       OnScreen("1. Identification", Sub(f) Press(f, "cmdnext")),
+                       OnScreen("2. Admission", Sub(f)
+                                                    Field(f, "IRF12")(0).Focus()
+                                                    Later(f, Sub() f.Menu.MenuItems(1).MenuItems(0).PerformClick()) ' Help on this item (F1)
+                                                End Sub),
+                       OnDialog(Of frmVarHelp)(Sub(f)
+                                                   help = {f.Text, Ctl(f, "txtHelp").Text}
+                                                   Press(f, "cmdOK")
+                                               End Sub),
+                       OnScreen("2. Admission", Sub(f)
+                                                    Dim admitted = CType(Field(f, "IRF12")(0), MaskedTextBox)
+                                                    menu = admitted.ContextMenu.MenuItems.Cast(Of MenuItem)().Select(Function(m) m.Text).ToArray()
+                                                    Clipboard.Clear()
+                                                    admitted.Focus()
+                                                    admitted.SelectAll()
+                                                    admitted.ContextMenu.MenuItems(2).PerformClick() ' Copy
+                                                    copied = Clipboard.GetText()
+                                                    Press(f, "cmdcancel")
+                                                End Sub))
+        Assert.True(said.Count = 0, String.Join(" | ", said))
+        Assert.Equal({"Help - Admission date", "Date the patient was admitted."}, help)
+        Assert.Equal({"Undo", "Cut", "Copy", "Paste", "Delete"}, menu)
+        Assert.Equal("01/10/2024", copied)
+        IO.Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
     Public Sub NextBackAndTheScreenListMoveBetweenScreens()
         Dim dir = WithAssessment("")
         Dim seen As New List(Of String)
