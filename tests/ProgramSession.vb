@@ -71,24 +71,33 @@ Friend Module ProgramSession
     ' tests' folder (where the build puts the program and its files) as the program's folder. answer, when given, names
     ' the button for a message box's text (Nothing: OK or No).
     Public Function RunMain(ByVal dataFolder As String, ByVal stepAct As Action(Of frmLogin, frmMain), Optional ByVal answer As Func(Of String, String) = Nothing) As List(Of String)
-        Dim said As New List(Of String), started = Now
+        Dim said As New List(Of String), started = Now, failed As Exception = Nothing, loginForm As Form = Nothing
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                Dim open = Application.OpenForms.Cast(Of Form)().ToList()
+                               If failed Is Nothing AndAlso (Now - started).TotalSeconds > 60 Then failed = New TimeoutException("The session did not end within 60 s.")
                                For Each box In open.Where(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")
                                    said.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
-                                   Dim choice = If(answer Is Nothing, Nothing, answer(said.Last()))
+                                   Dim choice = If(answer Is Nothing OrElse failed IsNot Nothing, Nothing, answer(said.Last()))
                                    box.Controls.OfType(Of Button)().First(Function(b) If(choice Is Nothing, b.Text = "OK" OrElse b.Text = "No", b.Text = choice)).PerformClick()
                                    Return
                                Next
-                               If (Now - started).TotalSeconds > 60 Then
-                                   said.Add("timed out")
-                                   open.ForEach(Sub(f) f.Dispose())
+                               If failed IsNot Nothing Then
+                                   ' A step failed or the run timed out: the top modal window is cancelled (the main
+                                   ' window without its exit prompt), down to the login (which a previous session's windows may have left out of
+                                   ' OpenForms), so that every modal loop ends.
+                                   Dim top = If(open.LastOrDefault(Function(f) f.Modal), loginForm)
+                                   If TypeOf top Is frmMain Then GetType(frmMain).GetField("byPassExit", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(top, True)
+                                   If top IsNot Nothing Then top.BeginInvoke(New MethodInvoker(Sub() top.DialogResult = DialogResult.Cancel))
                                    Return
                                End If
                                Dim login = open.OfType(Of frmLogin)().FirstOrDefault(Function(f) f.Visible AndAlso f.Enabled)
                                Dim main = open.OfType(Of frmMain)().FirstOrDefault(Function(f) f.Visible)
-                               If login IsNot Nothing OrElse main IsNot Nothing Then stepAct(login, main)
+                               Try
+                                   If login IsNot Nothing OrElse main IsNot Nothing Then stepAct(login, main)
+                               Catch ex As Exception
+                                   failed = ex
+                               End Try
                            End Sub
         t.Start()
         Try
@@ -114,10 +123,15 @@ Friend Module ProgramSession
             Settings.Save()
             SetField("basTracking", "TrackedObjects", Run("basTracking", "InitTrackedObjectsCollection"))
             Dim forms As Object = Program.GetType("FENTAVEL.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-            forms.frmLogin.ShowDialog()
+            loginForm = forms.frmLogin
+            loginForm.ShowDialog()
         Finally
             t.Dispose()
+            For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+                f.Dispose()
+            Next
         End Try
+        If failed IsNot Nothing Then Throw New Exception(String.Join(" | ", said), failed)
         Return said
     End Function
 
