@@ -36,6 +36,22 @@ Public Class AdministrationTests
                End Function
     End Function
 
+    ' Answers the file dialog on top with the file's path.
+    Private Shared Function Choose(ByVal file As String) As Func(Of Form, Boolean)
+        Return Function(top)
+                   Dim all = Descendants(top).ToList()
+                   Dim box = all.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                   If box Is Nothing Then Return False
+                   box.Text = file
+                   Click(top, all.OfType(Of Button)().First(Function(b) b.Text = "Open"))
+                   Return True
+               End Function
+    End Function
+
+    Private Shared Function Descendants(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(Descendants(x)))
+    End Function
+
     Private Shared Function Rows(ByVal f As Form, ByVal list As String) As String()
         Return CType(Ctl(f, list), ListView).Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Skip(1).Select(Function(s) s.Text))).ToArray()
     End Function
@@ -101,7 +117,7 @@ Public Class AdministrationTests
                                              End Sub),
             Press(Of frmEmp)("Btnclose", Sub(f) listed = listed.Concat(Rows(f, "empDBList")).ToArray()),
             Press(Of frmMain)("logOff"),
-            Press(Of frmLogin)("btnCancel")), yesTo:="delete")
+            Press(Of frmLogin)("btnCancel")), answerYes:=Function(t) t.Contains("delete"))
         Assert.Equal({"Are you sure you wish to delete NURSE1?"}, said)
         Assert.Equal({"The employee username cannot be blank.", "The employee password cannot be blank.", "The employee has no access rights assigned.",
                       "The password must be 6 to 8 characters in length.  It must contain either numbers and letters, special characters and letters, or special characters and numbers. Special characters that may be used include : -, ', "", ?, !, @, #, $, %, ^, &, *, (, ), and _."}, warnings)
@@ -110,6 +126,40 @@ Public Class AdministrationTests
         Assert.Equal("NURSE1 data entry", signedIn)
         Assert.Equal("Charge Nurse|Clinical Supervisor|NULL", viewed)
         Assert.Equal("0", Sql(dir & "IRF.MDB", "SELECT count(*) FROM EMPLOYEE WHERE LOGNAME = 'NURSE1'"))
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub TheFacilityAndAgentDataComeFromAFileHeaderAndNewAssessmentsUseThem()
+        Dim dir = DataFolder()
+        Dim values As New Dictionary(Of String, String) From {{"REC_ID", "A2"}, {"FED_ID", "9876543210"}, {"FAC_ID", "FAC0002"}, {"FAC_NAME", "MERCY REHAB"},
+            {"FAC_ADDR_1", "2 SAMPLE STREET"}, {"FAC_CITY", "SHELBYVILLE"}, {"FAC_ST", "ME"}, {"FAC_ZIP", "04000"}, {"AGT_ID", "AGT01"}, {"AGT_NAME", "O'NEIL BILLING"}}
+        Dim header As String = ""
+        Using cn As New SqliteConnection("Data Source=" & Path.Combine(BinFolder, "IRFdict.mdb"))
+            cn.Open()
+            Using cmd = cn.CreateCommand()
+                cmd.CommandText = "SELECT location, Len FROM IRF_h100 ORDER BY export_order"
+                Using r = cmd.ExecuteReader()
+                    While r.Read()
+                        header &= If(values.ContainsKey(r.GetString(0)), values(r.GetString(0)), "").PadRight(r.GetInt32(1))
+                    End While
+                End Using
+            End Using
+        End Using
+        File.WriteAllText(dir & "header.txt", header & vbCrLf)
+        Dim said = RunMain(dir, Steps(
+            SignIn("admin", "admin123"),
+            Press(Of frmMain)("maintainFacilityDB"),
+            Choose(dir & "header.txt"),
+            Press(Of frmMain)("addAss_button", Sub(f) CType(f, frmMain).patientDBList.Items(0).Selected = True),
+            Press(Of frmMain)("logOff"),
+            Press(Of frmLogin)("btnCancel")), answerYes:=Function(t) t.Contains("update facility database"))
+        Assert.Equal({"Facility data is different than that currently in facility database, update facility database?",
+                      "Agent data is different than that currently in facility database, update facility database?",
+                      "The new assessment for patient TESTPATIENT was successfully added."}, said)
+        Assert.Equal("9876543210|FAC0002|MERCY REHAB|2 SAMPLE STREET|SHELBYVILLE|ME|04000|AGT01|O'NEIL BILLING|NULL",
+                     Sql(dir & "IRF.MDB", "SELECT FED_ID||'|'||FAC_ID||'|'||FAC_NAME||'|'||FAC_ADDR_1||'|'||FAC_CITY||'|'||FAC_ST||'|'||FAC_ZIP||'|'||AGT_ID||'|'||AGT_NAME||'|'||quote(AGT_CNTCT) FROM FACILITY"))
+        Assert.Equal("MERCY REHAB|9876543210|FAC0002|ME", Sql(dir & "IRF.MDB", "SELECT IRF1A||'|'||IRF1B||'|'||FAC_ID||'|'||STATE_CD FROM IRF WHERE QID = '1-00001'"))
         Directory.Delete(dir, True)
     End Sub
 

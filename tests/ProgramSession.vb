@@ -65,19 +65,20 @@ Friend Module ProgramSession
     End Function
 
     ' Starts the program as basMain.Main does and shows its login window; every 100 ms step gets the login window and
-    ' the main window (Nothing while not shown) and does what the user would. Message boxes are answered with OK (or No, or
-    ' Yes where their text holds yesTo) and their texts returned. Main itself cannot run here: it takes the dictionary and the other program files from
-    ' Application.StartupPath, which in a test is the test host's folder, so its steps are taken one by one with the
-    ' tests' folder (where the build puts the program and its files) as the program's folder.
-    Public Function RunMain(ByVal dataFolder As String, ByVal stepAct As Action(Of frmLogin, frmMain), Optional ByVal yesTo As String = Nothing) As List(Of String)
+    ' the main window (Nothing while not shown) and does what the user would. Message boxes are answered with OK (or No;
+    ' Yes where answerYes says so for the text) and their texts returned. Main itself cannot run here: it takes the
+    ' dictionary and the other program files from Application.StartupPath, which in a test is the test host's folder, so
+    ' its steps are taken one by one with the tests' folder (where the build puts the program and its files) as the
+    ' program's folder.
+    Public Function RunMain(ByVal dataFolder As String, ByVal stepAct As Action(Of frmLogin, frmMain), Optional ByVal answerYes As Func(Of String, Boolean) = Nothing) As List(Of String)
         Dim said As New List(Of String), started = Now
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                Dim open = Application.OpenForms.Cast(Of Form)().ToList()
                                For Each box In open.Where(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")
                                    said.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
-                                   Dim answer = If(yesTo IsNot Nothing AndAlso said.Last().Contains(yesTo), "Yes", "No")
-                                   box.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK" OrElse b.Text = answer).PerformClick()
+                                   Dim yes = answerYes IsNot Nothing AndAlso answerYes(said.Last())
+                                   box.Controls.OfType(Of Button)().First(Function(b) If(yes, b.Text = "Yes", b.Text = "OK" OrElse b.Text = "No")).PerformClick()
                                    Return
                                Next
                                If (Now - started).TotalSeconds > 60 Then

@@ -16,4 +16,22 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    ''' <summary>
+    ''' There is no facility form: the facility and agent data are kept as an import keeps them, from the
+    ''' header record of an assessment file the user picks, which Compare_And_Update_Facility compares
+    ''' with the current facility and, once the user agrees, writes into it.
+    ''' </summary>
+    Private Sub maintainFacilityDB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles maintainFacilityDB.Click, MaintainDatabaseToolStripMenuItem1.Click
+        Dim fdlg As New OpenFileDialog
+        Dim header As String
+
+        fdlg.InitialDirectory = My.Settings.ImportPath
+        If fdlg.ShowDialog() = DialogResult.OK Then
+            Using reader As New IO.StreamReader(fdlg.FileName)
+                header = reader.ReadLine()
+            End Using
+            If Mid(header, 1, 2) = IRFPAIHEADER Then Compare_And_Update_Facility(header)
+        End If
+    End Sub
+
 End Class
