@@ -163,4 +163,74 @@ Public Class AdministrationTests
         Directory.Delete(dir, True)
     End Sub
 
+    <Fact>
+    Public Sub PatientsAreFoundFilteredAddedEditedViewedDeletedAndTheirArchiveFlagReset()
+        Dim dir = DataFolder()
+        Sql(dir & "IRF.MDB", "UPDATE PATIENTS SET UNIT = 'EAST', IRF2 = 'M111' WHERE FU_PATID = '1';" &
+            "INSERT INTO PATIENTS (FU_PATID, IRF4, IRF5A, IRF6, IRF7, IRF5B, UNIT, IRF2, ARCHIVED, DELETED) VALUES " &
+            "('2', 'BOB', 'ARCHER', '02/02/1940', '000000002', 'PC0002', 'WEST', 'M222', '1', 0), ('3', 'CAL', 'HIDDEN', '03/03/1930', '000000003', 'PC0003', 'WEST', 'M333', '0', 1);" &
+            "UPDATE FACILITY SET LAST_PAT_ID = '3'; INSERT INTO IRF (QID, ACTIONRS, CORR_NUM) VALUES ('1-00001', '2', '00')")
+        Dim shown As New List(Of String), viewed As String = Nothing
+        Dim names = Function(f As Form) String.Join(",", Rows(f, "patientDBList").Select(Function(r) r.Split("|"c)(0)))
+        Dim list = Function(f As Form) CType(Ctl(f, "patientDBList"), ListView)
+        Dim said = RunMain(dir, Steps(
+            SignIn("admin", "admin123"),
+            Press(Of frmMain)("maintainPatient"),
+            Press(Of frmPatients)("newPatButton", Sub(f)
+                                                      shown.Add(names(f))
+                                                      CType(Ctl(f, "viewArch"), CheckBox).Checked = True
+                                                      shown.Add(names(f))
+                                                      CType(Ctl(f, "viewHid"), CheckBox).Checked = True
+                                                      shown.Add(names(f))
+                                                      CType(Ctl(f, "searchCombo1"), ComboBox).SelectedIndex = 1
+                                                      Ctl(f, "searchTextField").Text = "M2"
+                                                      CType(Ctl(f, "search_Button"), Button).PerformClick()
+                                                      shown.Add(names(f))
+                                                      Ctl(f, "searchTextField").Text = ""
+                                                      CType(Ctl(f, "search_Button"), Button).PerformClick()
+                                                      CType(Ctl(f, "Search_Filter_Tab"), TabControl).SelectedIndex = 1
+                                                      Ctl(f, "filterText").Text = "WEST"
+                                                      CType(Ctl(f, "filter_button"), Button).PerformClick()
+                                                      shown.Add(names(f))
+                                                      Ctl(f, "filterText").Text = ""
+                                                  End Sub),
+            Press(Of frmPatientInfo)("btnSave", Sub(f)
+                                                     Ctl(f, "txtLastName").Text = "NEWMAN"
+                                                     Ctl(f, "txtFirstName").Text = "DAN"
+                                                     Ctl(f, "txtDOB").Text = "04/04/1944"
+                                                     CType(Ctl(f, "cmbSex"), ComboBox).SelectedIndex = 0
+                                                 End Sub),
+            Press(Of frmPatients)("editPatButton", Sub(f)
+                                                       shown.Add(names(f))
+                                                       SelectRow(f, "patientDBList", "NEWMAN")
+                                                   End Sub),
+            Press(Of frmPatientInfo)("btnSave", Sub(f) Ctl(f, "txtUnit").Text = "NORTH"),
+            Press(Of frmPatients)("viewDetPatBtn", Sub(f) SelectRow(f, "patientDBList", "NEWMAN")),
+            Press(Of frmPatientInfo)("btnCancel", Sub(f) viewed = Ctl(f, "txtUnit").Text & "|" & CType(Ctl(f, "txtUnit"), TextBox).ReadOnly),
+            Press(Of frmPatients)("delBtn", Sub(f) SelectRow(f, "patientDBList", "TESTPATIENT")),
+            Press(Of frmPatients)("delBtn", Sub(f) SelectRow(f, "patientDBList", "NEWMAN")),
+            Function(top)
+                If Not TypeOf top Is frmPatients Then Return False
+                shown.Add(names(top))
+                SelectRow(top, "patientDBList", "ARCHER")
+                ' Ctrl+R as it reaches the list
+                top.BeginInvoke(New MethodInvoker(Sub() GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list(top), {New KeyEventArgs(Keys.Control Or Keys.R)})))
+                Return True
+            End Function,
+            Press(Of frmPatients)("Button1", Sub(f) shown.Add(Rows(f, "patientDBList").First(Function(r) r.StartsWith("ARCHER")).Split("|"c)(8))),
+            Press(Of frmMain)("logOff", Sub(f) shown.Add(names(f))),
+            Press(Of frmLogin)("btnCancel")), answerYes:=Function(t) t.StartsWith("Are you sure") Or t.StartsWith("Reset"))
+        Assert.Equal({"Are you sure you wish to delete ANN TESTPATIENT from the database?" & vbCrLf & "Click YES to delete, click NO to cancel.",
+                      "The patient cannot be deleted.  The patient has assessments.",
+                      "Are you sure you wish to delete DAN NEWMAN from the database?" & vbCrLf & "Click YES to delete, click NO to cancel.",
+                      "The patient has been deleted.",
+                      "Reset the archive flag for patient BOB ARCHER so that the patient is no longer considered to be archived?",
+                      "The archive flag value was successfully reset for patient BOB ARCHER.  The patient is no longer archived."}, said)
+        Assert.Equal({"TESTPATIENT", "ARCHER,TESTPATIENT", "ARCHER,HIDDEN,TESTPATIENT", "ARCHER", "ARCHER,HIDDEN", "ARCHER,HIDDEN,NEWMAN,TESTPATIENT",
+                      "ARCHER,HIDDEN,TESTPATIENT", "Visible", "ARCHER,TESTPATIENT"}, shown)
+        Assert.Equal("NORTH|True", viewed)
+        Directory.Delete(dir, True)
+    End Sub
+
 End Class
+

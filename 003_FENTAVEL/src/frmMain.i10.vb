@@ -34,4 +34,15 @@ Partial Public Class frmMain
         End If
     End Sub
 
+    Private Sub maintainPatient_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles maintainPatient.Click, MaintainDatabaseToolStripMenuItem2.Click
+        Try
+            frmPatients.ShowDialog()
+            ' Patients added, changed or deleted there show in the list afterwards.
+            Call RefreshPatientList(CurrentPatient, Nothing)
+        Finally
+            frmPatients.Dispose()
+            Call resort()
+        End Try
+    End Sub
+
 End Class

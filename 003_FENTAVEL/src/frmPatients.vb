@@ -371,7 +371,7 @@ Err__:
       mnu.Show(patientDBList, patientDBList.Location)
     ElseIf e.Alt AndAlso e.Control AndAlso e.KeyValue = 89 Then 'cntrl alt y
       Call AutoResizeColumnsToggle()
-    ElseIf e.Control AndAlso e.KeyValue = 82 Then 'ctrl r 
+    ElseIf e.Control AndAlso e.KeyCode = 82 Then 'ctrl r 
       ResetArchiveFlag(patIDlab.Text)
       ' The search reloads the list so the changed status shows.
       Call Me.search()
