@@ -232,5 +232,29 @@ Public Class AdministrationTests
         Directory.Delete(dir, True)
     End Sub
 
-End Class
+    <Fact>
+    Public Sub TheUserListShowsWhoHasWhatOpenAndAStuckInUseFlagIsListedAndReset()
+        Dim dir = DataFolder()
+        Sql(dir & "IRF.MDB", "INSERT INTO IRF (QID, IRF5A, ACTIONRS, CORR_NUM, ABSTRAID, ISINUSE) VALUES ('1-00001', 'TESTPATIENT', '0', '00', 'NURSE2', '*');" &
+            "INSERT INTO EMPLOYEE (LOGNAME, PASSWORD, TAG, ISON, LOGINTIME, CURRCASE) VALUES ('NURSE2', 'abc123', 'D;', '*', '08:00', '1-00001')")
+        Dim users As String() = Nothing, openShown As String = Nothing
+        Dim said = RunMain(dir, Steps(
+            SignIn("admin", "admin123"),
+            Press(Of frmMain)("UserListToolStripMenuItem1"),
+            Press(Of frmUserList)("Button1", Sub(f) users = Rows(f, "empDBList")),
+            Press(Of frmMain)("ListOpenAssessmentsToolStripMenuItem1"),
+            Press(Of frmMain)("menuReset", Sub(f)
+                                               CType(f, frmMain).patientDBList.Items(0).Selected = True
+                                               CType(f, frmMain).assDBList.Items(0).Selected = True
+                                           End Sub),
+            Press(Of frmMain)("ListOpenAssessmentsToolStripMenuItem1", Sub(f) openShown = CType(f, frmMain).assDBList.Items(0).SubItems(6).Text),
+            Press(Of frmMain)("logOff"),
+            Press(Of frmLogin)("btnCancel")))
+        Assert.Equal({"Open assessments:" & vbCrLf & "1-00001  TESTPATIENT  (NURSE2)", "No assessments are open."}, said)
+        Assert.Equal({"*|" & Employee(dir, "LOGINTIME") & "|||||S;", "*|08:00|||TESTPATIENT|1-00001|D;"}, users)
+        Assert.Equal("", openShown)
+        Assert.Equal("NULL", Sql(dir & "IRF.MDB", "SELECT quote(ISINUSE) FROM IRF"))
+        Directory.Delete(dir, True)
+    End Sub
 
+End Class

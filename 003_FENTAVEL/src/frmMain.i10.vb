@@ -45,4 +45,51 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    Private Sub UserListToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UserListToolStripMenuItem1.Click
+        Try
+            frmUserList.ShowDialog()
+        Finally
+            frmUserList.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Lists the assessments marked in use (isinuse '*'), with the patient and the employee who
+    ''' opened them, so that one left open by a program that ended can be found and reset.
+    ''' </summary>
+    Private Sub ListOpenAssessmentsToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListOpenAssessmentsToolStripMenuItem1.Click
+        Dim rs As DataSet
+        Dim row As DataRow
+        Dim text As String = vbNullString
+
+        rs = OpenRecordset("SELECT qid, irf5a, abstraid FROM " & ModuleName & " WHERE isinuse = '*' ORDER BY qid", ModuleDataConn)
+        For Each row In rs.Tables("BASE").Rows
+            text = text & vbCrLf & row.Item("qid") & "  " & Trim(row.Item("irf5a") & vbNullString) & "  (" & Trim(row.Item("abstraid") & vbNullString) & ")"
+        Next
+        rs.Dispose()
+        MessageBox.Show(IIf(text = vbNullString, "No assessments are open.", "Open assessments:" & text), "List Open Assessments", MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
+    ''' <summary>
+    ''' Clears the in-use mark of the selected assessment, as the end of data entry does.
+    ''' </summary>
+    Private Sub menuReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuReset.Click
+        Dim conn As New OleDb.OleDbConnection(ModuleDataConn)
+        Dim cmd As OleDb.OleDbCommand
+
+        If CurrentQID = vbNullString Then
+            MessageBox.Show("Please select an assessment.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
+        Try
+            conn.Open()
+            cmd = New OleDb.OleDbCommand("UPDATE " & ModuleName & " SET isinuse = NULL WHERE qid = ?", conn)
+            cmd.Parameters.AddWithValue("?", CurrentQID)
+            cmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
+        Call RefreshAssessmentList(CurrentQID)
+    End Sub
+
 End Class
