@@ -48,6 +48,13 @@ Public Class AdministrationTests
                End Function
     End Function
 
+    ' Presses the button of a dialog of the system (a folder browser) on top.
+    Private Shared Function Dialog(ByVal top As Form, ByVal button As String) As Boolean
+        Dim b = Descendants(top).OfType(Of Button)().FirstOrDefault(Function(x) x.Text = button)
+        If b IsNot Nothing Then Click(top, b)
+        Return b IsNot Nothing
+    End Function
+
     Private Shared Function Descendants(ByVal c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(Descendants(x)))
     End Function
@@ -254,6 +261,41 @@ Public Class AdministrationTests
         Assert.Equal({"*|" & Employee(dir, "LOGINTIME") & "|||||S;", "*|08:00|||TESTPATIENT|1-00001|D;"}, users)
         Assert.Equal("", openShown)
         Assert.Equal("NULL", Sql(dir & "IRF.MDB", "SELECT quote(ISINUSE) FROM IRF"))
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub ANewArchiveIsAddedAndMadeActiveAndArchivingAPatientUsesIt()
+        Dim dir = DataFolder()
+        Sql(dir & "IRF.MDB", "INSERT INTO IRF (QID, ACTIONRS, CORR_NUM) VALUES ('1-00001', '3', '00')")
+        File.Copy(Path.Combine(BinFolder, "IRFempty.mdb"), dir & "ARCH2.MDB")
+        Settings.Item("warnOnNumberOfAssess") = "False"
+        Settings.Item("trackingEnabled") = "False"
+        Dim listed As New List(Of String)
+        Dim said = RunMain(dir, Steps(
+            SignIn("admin", "admin123"),
+            Press(Of frmMain)("ArchiveSetupToolStripMenuItem1"),
+            Press(Of frmArchiveSetup)("ButtonNew"),
+            Press(Of frmArchiveSetup)("dataLocationButton", Sub(f)
+                                                                Ctl(f, "txtArcName").Text = "ARCH2"
+                                                                Ctl(f, "txtArcDesc").Text = "SECOND"
+                                                            End Sub),
+            Function(top) Dialog(top, "OK"),
+            Press(Of frmArchiveSetup)("ButtonSave"),
+            Press(Of frmArchiveSetup)("ButtonActive", Sub(f) SelectRow(f, "archDB", "ARCH2")),
+            Press(Of frmArchiveSetup)("ButtonClose", Sub(f) listed.AddRange(Rows(f, "archDB"))),
+            Function(top)
+                If Not TypeOf top Is frmMain Then Return False
+                top.BeginInvoke(New MethodInvoker(Sub() Run("basPatient", "ArchiveRestorePatient", Nothing, "1"))) ' as the archive button does
+                Return True
+            End Function,
+            Press(Of frmMain)("logOff"),
+            Press(Of frmLogin)("btnCancel")), answerYes:=Function(t) t.Contains("use it?"))
+        Assert.Equal({"The archive MDB already exists, use it?", "The archive entry was successfully added to the list.", "The archive was set as active."}, said)
+        Assert.Equal({"IRFARCH||" & Application.StartupPath & "\|Default archive", "ARCH2|*|" & dir & "\|SECOND"}, listed)
+        Assert.Equal(dir & "\ARCH2.MDB", Settings.Item("archiveInf"))
+        Assert.Equal("1-00001", Sql(dir & "ARCH2.MDB", "SELECT QID FROM IRF"))
+        Assert.Equal("0|1|2", Sql(dir & "IRF.MDB", "SELECT (SELECT count(*) FROM IRF)||'|'||ARCHIVED||'|'||ARC_ID FROM PATIENTS"))
         Directory.Delete(dir, True)
     End Sub
 

@@ -411,7 +411,7 @@ Partial Public Class frmArchiveSetup
                 ' both in the list and in the ARCHIVES table, so that entry always points at the
                 ' folder the program runs from.
                 If arcName = "IRFARCH" Then
-                    path = UCase(QualifyPath(Application.StartupPath))
+                    path = QualifyPath(Application.StartupPath)
                     sTransSQL = "UPDATE archives SET arcpath = '" & path & "' WHERE arcname = 'IRFARCH'"
                     TransactionExecute(ModuleDataConn, sTransSQL)
                 End If

@@ -92,4 +92,12 @@ Partial Public Class frmMain
         Call RefreshAssessmentList(CurrentQID)
     End Sub
 
+    Private Sub ArchiveSetupToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ArchiveSetupToolStripMenuItem1.Click
+        Try
+            frmArchiveSetup.ShowDialog()
+        Finally
+            frmArchiveSetup.Dispose()
+        End Try
+    End Sub
+
 End Class
