@@ -7,12 +7,15 @@ Imports FENTAVEL
 Public Class AdministrationTests
 
     ' The steps of a session, taken one after the other on RunMain's ticks: each gets the topmost window shown and
-    ' returns True once it has acted (False to wait for the next tick).
+    ' returns True once it has acted (False, or a row not found, to wait for the next tick).
     Private Shared Function Steps(ByVal ParamArray s() As Func(Of Form, Boolean)) As Action(Of frmLogin, frmMain)
         Dim i As Integer
         Return Sub(login, main)
                    Dim top = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
-                   If i < s.Length AndAlso s(i)(top) Then i += 1
+                   Try
+                       If i < s.Length AndAlso s(i)(top) Then i += 1
+                   Catch ex As InvalidOperationException ' a row the list does not show yet
+                   End Try
                End Sub
     End Function
 
@@ -296,6 +299,44 @@ Public Class AdministrationTests
         Assert.Equal(dir & "\ARCH2.MDB", Settings.Item("archiveInf"))
         Assert.Equal("1-00001", Sql(dir & "ARCH2.MDB", "SELECT QID FROM IRF"))
         Assert.Equal("0|1|2", Sql(dir & "IRF.MDB", "SELECT (SELECT count(*) FROM IRF)||'|'||ARCHIVED||'|'||ARC_ID FROM PATIENTS"))
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub TrackingIsTurnedOnAndAnEnabledEventIsWrittenWhenItHappens()
+        Dim dir = DataFolder()
+        File.Copy(Path.Combine(BinFolder, "IRFdict.mdb"), dir & "IRFdict.mdb")
+        Settings.Item("trackingEnabled") = "False"
+        Dim shown As New List(Of String), tracking As String = Nothing
+        Dim combo = Function(f As Form) CType(Ctl(f, "paramComboBox"), ComboBox)
+        Dim said = RunMain(dir, Steps(
+            SignIn("admin", "admin123"),
+            Press(Of frmMain)("menuTracking", Sub(f) SetField("basModuleShare", "ModuleDictConn", "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & dir & "IRFdict.mdb")),
+            Press(Of frmTracking)("Button1", Sub(f)
+                                                 CType(Ctl(f, "checkEnableTracking"), CheckBox).Checked = True
+                                                 combo(f).SelectedIndex = 3
+                                                 SelectRow(f, "eventList", "User deleted")
+                                                 shown.Add(Ctl(f, "Button1").Text)
+                                             End Sub),
+            Press(Of frmTracking)("cancelBtn", Sub(f)
+                                                   shown.AddRange(Rows(f, "eventList"))
+                                                   tracking = Settings.Item("trackingEnabled")
+                                               End Sub),
+            Press(Of frmMain)("maintainEmpDB"),
+            Press(Of frmEmp)("newEmpButton"),
+            Press(Of frmAddEditEmp)("saveBtn", Sub(f)
+                                                   Ctl(f, "userIDtxt").Text = "NURSE1"
+                                                   Ctl(f, "pwTxt").Text = "abc123"
+                                                   CType(Ctl(f, "ChKdataEntryRight"), RadioButton).Checked = True
+                                               End Sub),
+            Press(Of frmEmp)("delEmpButton", Sub(f) SelectRow(f, "empDBList", "NURSE1")),
+            Press(Of frmEmp)("Btnclose"),
+            Press(Of frmMain)("logOff"),
+            Press(Of frmLogin)("btnCancel")), answerYes:=Function(t) t.Contains("delete"))
+        Assert.Equal({"Are you sure you wish to delete NURSE1?"}, said)
+        Assert.Equal({"&Disable this Event", "User added|Enabled", "User deleted|Disabled", "User changed|Enabled"}, shown)
+        Assert.Equal("True", tracking)
+        Assert.Equal("NURSE1|25|1|admin", Sql(dir & "IRFTRACK.MDB", "SELECT LOGNAME||'|'||EVENT_ID||'|'||OCCURRENCE||'|'||USERNAME FROM EMPLOYEE"))
         Directory.Delete(dir, True)
     End Sub
 

@@ -100,4 +100,12 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    Private Sub menuTracking_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuTracking.Click
+        Try
+            frmTracking.ShowDialog()
+        Finally
+            frmTracking.Dispose()
+        End Try
+    End Sub
+
 End Class
