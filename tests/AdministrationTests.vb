@@ -6,6 +6,9 @@ Imports FENTAVEL
 ' The administration jobs of the main window, from the program's start, through its menus and the forms they open.
 Public Class AdministrationTests
 
+    ' Asked at the start while the data file holds the plain employee table, as the shipped one does; RunMain says No.
+    Friend Const Upgrade = "The FENTAVEL database has not been upgraded: the employee information is not encrypted yet.  Would you like to upgrade it now?"
+
     ' The steps of a session, taken one after the other on RunMain's ticks: each gets the topmost window shown and
     ' returns True once it has acted (False, or a row not found, to wait for the next tick).
     Private Shared Function Steps(ByVal ParamArray s() As Func(Of Form, Boolean)) As Action(Of frmLogin, frmMain)
@@ -128,7 +131,7 @@ Public Class AdministrationTests
             Press(Of frmEmp)("Btnclose", Sub(f) listed = listed.Concat(Rows(f, "empDBList")).ToArray()),
             Press(Of frmMain)("logOff"),
             Press(Of frmLogin)("btnCancel")), answerYes:=Function(t) t.Contains("delete"))
-        Assert.Equal({"Are you sure you wish to delete NURSE1?"}, said)
+        Assert.Equal({Upgrade, "Are you sure you wish to delete NURSE1?"}, said)
         Assert.Equal({"The employee username cannot be blank.", "The employee password cannot be blank.", "The employee has no access rights assigned.",
                       "The password must be 6 to 8 characters in length.  It must contain either numbers and letters, special characters and letters, or special characters and numbers. Special characters that may be used include : -, ', "", ?, !, @, #, $, %, ^, &, *, (, ), and _."}, warnings)
         Assert.Equal({"admin", "NURSE1", "admin"}, listed.Select(Function(r) r.Split("|"c)(0)))
@@ -164,7 +167,7 @@ Public Class AdministrationTests
             Press(Of frmMain)("addAss_button", Sub(f) CType(f, frmMain).patientDBList.Items(0).Selected = True),
             Press(Of frmMain)("logOff"),
             Press(Of frmLogin)("btnCancel")), answerYes:=Function(t) t.Contains("update facility database"))
-        Assert.Equal({"Facility data is different than that currently in facility database, update facility database?",
+        Assert.Equal({Upgrade, "Facility data is different than that currently in facility database, update facility database?",
                       "Agent data is different than that currently in facility database, update facility database?",
                       "The new assessment for patient TESTPATIENT was successfully added."}, said)
         Assert.Equal("9876543210|FAC0002|MERCY REHAB|2 SAMPLE STREET|SHELBYVILLE|ME|04000|AGT01|O'NEIL BILLING|NULL",
@@ -230,7 +233,7 @@ Public Class AdministrationTests
             Press(Of frmPatients)("Button1", Sub(f) shown.Add(Rows(f, "patientDBList").First(Function(r) r.StartsWith("ARCHER")).Split("|"c)(8))),
             Press(Of frmMain)("logOff", Sub(f) shown.Add(names(f))),
             Press(Of frmLogin)("btnCancel")), answerYes:=Function(t) t.StartsWith("Are you sure") Or t.StartsWith("Reset"))
-        Assert.Equal({"Are you sure you wish to delete ANN TESTPATIENT from the database?" & vbCrLf & "Click YES to delete, click NO to cancel.",
+        Assert.Equal({Upgrade, "Are you sure you wish to delete ANN TESTPATIENT from the database?" & vbCrLf & "Click YES to delete, click NO to cancel.",
                       "The patient cannot be deleted.  The patient has assessments.",
                       "Are you sure you wish to delete DAN NEWMAN from the database?" & vbCrLf & "Click YES to delete, click NO to cancel.",
                       "The patient has been deleted.",
@@ -260,7 +263,7 @@ Public Class AdministrationTests
             Press(Of frmMain)("ListOpenAssessmentsToolStripMenuItem1", Sub(f) openShown = CType(f, frmMain).assDBList.Items(0).SubItems(6).Text),
             Press(Of frmMain)("logOff"),
             Press(Of frmLogin)("btnCancel")))
-        Assert.Equal({"Open assessments:" & vbCrLf & "1-00001  TESTPATIENT  (NURSE2)", "No assessments are open."}, said)
+        Assert.Equal({Upgrade, "Open assessments:" & vbCrLf & "1-00001  TESTPATIENT  (NURSE2)", "No assessments are open."}, said)
         Assert.Equal({"*|" & Employee(dir, "LOGINTIME") & "|||||S;", "*|08:00|||TESTPATIENT|1-00001|D;"}, users)
         Assert.Equal("", openShown)
         Assert.Equal("NULL", Sql(dir & "IRF.MDB", "SELECT quote(ISINUSE) FROM IRF"))
@@ -294,7 +297,7 @@ Public Class AdministrationTests
             End Function,
             Press(Of frmMain)("logOff"),
             Press(Of frmLogin)("btnCancel")), answerYes:=Function(t) t.Contains("use it?"))
-        Assert.Equal({"The archive MDB already exists, use it?", "The archive entry was successfully added to the list.", "The archive was set as active."}, said)
+        Assert.Equal({Upgrade, "The archive MDB already exists, use it?", "The archive entry was successfully added to the list.", "The archive was set as active."}, said)
         Assert.Equal({"IRFARCH||" & Application.StartupPath & "\|Default archive", "ARCH2|*|" & dir & "\|SECOND"}, listed)
         Assert.Equal(dir & "\ARCH2.MDB", Settings.Item("archiveInf"))
         Assert.Equal("1-00001", Sql(dir & "ARCH2.MDB", "SELECT QID FROM IRF"))
@@ -333,10 +336,40 @@ Public Class AdministrationTests
             Press(Of frmEmp)("Btnclose"),
             Press(Of frmMain)("logOff"),
             Press(Of frmLogin)("btnCancel")), answerYes:=Function(t) t.Contains("delete"))
-        Assert.Equal({"Are you sure you wish to delete NURSE1?"}, said)
+        Assert.Equal({Upgrade, "Are you sure you wish to delete NURSE1?"}, said)
         Assert.Equal({"&Disable this Event", "User added|Enabled", "User deleted|Disabled", "User changed|Enabled"}, shown)
         Assert.Equal("True", tracking)
         Assert.Equal("NURSE1|25|1|admin", Sql(dir & "IRFTRACK.MDB", "SELECT LOGNAME||'|'||EVENT_ID||'|'||OCCURRENCE||'|'||USERNAME FROM EMPLOYEE"))
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub TheLoginOffersTheUpgradeWhichMovesTheEmployeesIntoAnEncryptedFileAndSigningInStillWorks()
+        Dim dir = DataFolder()
+        Dim signedIn As String = Nothing
+        ' frmEncrypt opens before the login window shows, where RunMain's steps do not run yet.
+        Dim encrypt As New Timer With {.Interval = 100, .Enabled = True}
+        AddHandler encrypt.Tick, Sub()
+                                     Dim f = Application.OpenForms.OfType(Of frmEncrypt)().FirstOrDefault(Function(x) x.Visible)
+                                     If f Is Nothing Then Return
+                                     encrypt.Stop()
+                                     Click(f, Ctl(f, "btnEnc"))
+                                 End Sub
+        Dim said = RunMain(dir, Steps(
+            SignIn("admin", "admin123"),
+            Press(Of frmMain)("logOff", Sub(f) signedIn = CStr(ModuleField("basFENTAVEL", "CurrentUserName"))),
+            Press(Of frmLogin)("btnCancel")), answerYes:=Function(t) t = Upgrade)
+        encrypt.Dispose()
+        Assert.Equal({Upgrade, "The first step will extract the current employee information into it's own database file called EMP.MDB."}, said)
+        Assert.Equal("admin", signedIn)
+        Assert.Equal("0", Sql(dir & "IRF.MDB", "SELECT count(*) FROM sqlite_master WHERE name = 'EMPLOYEE'"))
+        Using cn As New SqliteConnection("Data Source=" & dir & "EMP.MDB")
+            cn.Open()
+            Using cmd = cn.CreateCommand()
+                cmd.CommandText = "SELECT PASSWORD FROM EMPLOYEE WHERE LOGNAME = 'admin'"
+                Assert.Equal("admin123", New TripleDES().Decrypt(CType(cmd.ExecuteScalar(), Byte())))
+            End Using
+        End Using
         Directory.Delete(dir, True)
     End Sub
 

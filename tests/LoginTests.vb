@@ -36,7 +36,7 @@ Public Class LoginTests
                                    Click(login, Ctl(login, "btnCancel")) ' closing the login window ends Main
                                End If
                            End Sub)
-        Assert.Empty(said)
+        Assert.Equal({AdministrationTests.Upgrade}, said)
         Assert.Equal(3, stage)
         Assert.Equal("admin", shownUser)
         Assert.True(shownAdmin)
@@ -67,7 +67,7 @@ Public Class LoginTests
                                    Click(login, Ctl(login, "btnCancel"))
                                End If
                            End Sub)
-        Assert.Equal({"The User ID or password is incorrect.  Please try again."}, said)
+        Assert.Equal({AdministrationTests.Upgrade, "The User ID or password is incorrect.  Please try again."}, said)
         Assert.Equal(2, stage)
         Assert.False(mainShown)
         Assert.True(passwordCleared)

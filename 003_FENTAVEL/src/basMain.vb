@@ -124,8 +124,9 @@ err_handler:
         ModuleDictConn = "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Share.QualifyPath(Application.StartupPath) & ModuleName & "dict.mdb"
         ModuleICD9Conn = "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Share.QualifyPath(Application.StartupPath) & "ICD9.mdb"
         ModuleDataConn = "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Share.QualifyPath(My.Settings.DataPath) & ModuleName & ".mdb"
-        ' This points at the same file as ModuleDataConn.
-        ModuleEmpConn = "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Share.QualifyPath(My.Settings.DataPath) & ModuleName & ".mdb"
+        ' The employee file the upgrade (frmEncrypt) creates; while the old EMPLOYEE table is still in the data file,
+        ' the callers use ModuleDataConn instead.
+        ModuleEmpConn = "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Share.QualifyPath(My.Settings.DataPath) & EmpModuleName & ".mdb"
         ModuleExportConn = "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Share.QualifyPath(Application.StartupPath) & "export.mdb"
         ModulePrinterConn = "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Share.QualifyPath(Application.StartupPath) & "printer.mdb"
         ModuleTrackConn = "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Share.QualifyPath(My.Settings.DataPath) & ModuleName & "track.mdb"

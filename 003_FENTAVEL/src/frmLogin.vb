@@ -12,6 +12,13 @@ Public Class frmLogin
         If Username.Text <> vbNullString Then Me.ActiveControl = Password
         NotifyFENTAVEL.Icon = Me.Icon
         NotifyFENTAVEL.Visible = True
+        ' While the data file still holds the plain EMPLOYEE table, every start offers the upgrade
+        ' (frmEncrypt); declined or cancelled, the login goes on with the old table.
+        If oldEmpTabExists() AndAlso MessageBox.Show("The FENTAVEL database has not been upgraded: the employee information is not encrypted yet.  Would you like to upgrade it now?", _
+                                                     "Database Upgrade", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+            frmEncrypt.ShowDialog()
+            frmEncrypt.Dispose()
+        End If
     End Sub
 
     ''' <summary>

@@ -684,11 +684,11 @@ ErrorHandler:
                     ' enterData handles its own errors and returns normally, so the reset to NULL
                     ' below still runs after a failure inside it.
                     sqlCmd = "UPDATE employee SET currcase = '" & Replace(CurrentQID, "'", "''") & "' WHERE logname = '" & Replace(CurrentUserName, "'", "''") & "'"
-                    Transaction.TransactionExecute(ModuleEmpConn, sqlCmd)
+                    Transaction.TransactionExecute(IIf(oldEmpTabExists(), ModuleDataConn, ModuleEmpConn), sqlCmd)
 
                     Call enterData()
                     sqlCmd = "UPDATE employee SET currcase = NULL WHERE logname = '" & Replace(CurrentUserName, "'", "''") & "'"
-                    Transaction.TransactionExecute(ModuleEmpConn, sqlCmd)
+                    Transaction.TransactionExecute(IIf(oldEmpTabExists(), ModuleDataConn, ModuleEmpConn), sqlCmd)
 
                 Else
                     ' When entry is refused, both lists are still reloaded from the database.

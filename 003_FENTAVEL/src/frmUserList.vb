@@ -48,7 +48,7 @@ Public Class frmUserList
         Try
             'Open connection to database
             Dim iconn As System.Data.OleDb.OleDbConnection
-            iconn = New System.Data.OleDb.OleDbConnection(ModuleEmpConn)
+            iconn = New System.Data.OleDb.OleDbConnection(IIf(oldEmpTabExists(), ModuleDataConn, ModuleEmpConn))
             iconn.Open()
 
             ' Only employees whose ISON flag is '*' are listed.
