@@ -37,7 +37,7 @@ Public Class AdministrationTests
         Return Function(top)
                    If Not TypeOf top Is T Then Return False
                    If act IsNot Nothing Then act(top)
-                   Click(top, If(TypeOf top Is frmMain, CallByName(top, name, CallType.Get), Ctl(top, name)))
+                   Click(top, If(TypeOf top Is frmMain, GetType(frmMain).GetProperty(name, Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(top), Ctl(top, name)))
                    Return True
                End Function
     End Function
@@ -373,4 +373,24 @@ Public Class AdministrationTests
         Directory.Delete(dir, True)
     End Sub
 
+    <Fact>
+    Public Sub TheConverterCompactsAChosenDataFileIntoANewOne()
+        Dim dir = DataFolder()
+        Dim said = RunMain(dir, Steps(
+            SignIn("admin", "admin123"),
+            Press(Of frmMain)("AccessDatabaseConverterToolStripMenuItem"),
+            Press(Of FENTAVEL.frmConvert)("btnSourceBrs"),
+            Choose(dir & "IRF.MDB"),
+            Press(Of FENTAVEL.frmConvert)("btnLocationBrs"),
+            Function(top) Dialog(top, "OK"),
+            Press(Of FENTAVEL.frmConvert)("Button3", Sub(f) Ctl(f, "txtTargetName").Text = "CONV1"),
+            Press(Of FENTAVEL.frmConvert)("Button4"),
+            Press(Of frmMain)("logOff"),
+            Press(Of frmLogin)("btnCancel")))
+        Assert.Equal({Upgrade, "Success.  File has been converted and saved to: " & vbNewLine & dir & "\CONV1.MDB"}, said)
+        Assert.Equal("TESTPATIENT", Sql(dir & "CONV1.MDB", "SELECT IRF5A FROM PATIENTS"))
+        Directory.Delete(dir, True)
+    End Sub
+
 End Class
+

@@ -108,4 +108,12 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    Private Sub AccessDatabaseConverterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AccessDatabaseConverterToolStripMenuItem.Click
+        Try
+            frmConvert.ShowDialog()
+        Finally
+            frmConvert.Dispose()
+        End Try
+    End Sub
+
 End Class
