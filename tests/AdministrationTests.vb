@@ -45,16 +45,14 @@ Public Class AdministrationTests
     ' Answers the file dialog on top with the file's path.
     Private Shared Function Choose(ByVal file As String) As Func(Of Form, Boolean)
         Return Function(top)
-                   Dim all = Descendants(top).ToList()
-                   Dim box = all.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                   Dim box = Descendants(top).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
                    If box Is Nothing Then Return False
                    box.Text = file
-                   Click(top, all.OfType(Of Button)().First(Function(b) b.Text = "Open"))
-                   Return True
+                   Return Dialog(top, "Open")
                End Function
     End Function
 
-    ' Presses the button of a dialog of the system (a folder browser) on top.
+    ' Presses the button of a dialog of the system (a file or folder dialog) on top.
     Private Shared Function Dialog(ByVal top As Form, ByVal button As String) As Boolean
         Dim b = Descendants(top).OfType(Of Button)().FirstOrDefault(Function(x) x.Text = button)
         If b IsNot Nothing Then Click(top, b)
@@ -340,6 +338,8 @@ Public Class AdministrationTests
         Assert.Equal({"&Disable this Event", "User added|Enabled", "User deleted|Disabled", "User changed|Enabled"}, shown)
         Assert.Equal("True", tracking)
         Assert.Equal("NURSE1|25|1|admin", Sql(dir & "IRFTRACK.MDB", "SELECT LOGNAME||'|'||EVENT_ID||'|'||OCCURRENCE||'|'||USERNAME FROM EMPLOYEE"))
+        Settings.Item("trackingEnabled") = "False"
+        Settings.Save()
         Directory.Delete(dir, True)
     End Sub
 
