@@ -446,6 +446,7 @@ Public Class MainWindowTests
         Dim ours As New HashSet(Of String)(XDo("search --onlyvisible --name .").Split(CChar(vbLf)))
         Using program = Process.Start(info)
             Try
+                UserAt(ours, "Database Upgrade", "key n")
                 UserAt(ours, "FENTAVEL Login", "type admin", "key Tab", "type admin123", "key Return")
                 UserAt(ours, "Missing Path", "key Return")
                 UserAt(ours, "Preferences", "key alt+b", "type " & backup, "key Return")

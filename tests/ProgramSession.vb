@@ -12,6 +12,9 @@ Friend Module ProgramSession
 
     Public ReadOnly Program As Assembly = GetType(frmLogin).Assembly
 
+    ' What the program asks at each start, before the login, while the data file keeps its employees unencrypted, as the shipped one does.
+    Public Const Upgrade = "The FENTAVEL database has not been upgraded: the employee information is not encrypted yet.  Would you like to upgrade it now?"
+
     ' A field of one of the program's modules (they are Friend).
     Public Function ModuleField(ByVal moduleName As String, ByVal name As String) As Object
         Return Program.GetType("FENTAVEL." & moduleName).GetField(name).GetValue(Nothing)
@@ -69,7 +72,7 @@ Friend Module ProgramSession
     ' and their texts returned. Main itself cannot run here: it takes the dictionary and the other program files from
     ' Application.StartupPath, which in a test is the test host's folder, so its steps are taken one by one with the
     ' tests' folder (where the build puts the program and its files) as the program's folder. answer, when given, names
-    ' the button for a message box's text (Nothing: OK or No).
+    ' the button for a message box's text (Nothing: OK or No). The upgrade question is not returned.
     Public Function RunMain(ByVal dataFolder As String, ByVal stepAct As Action(Of frmLogin, frmMain), Optional ByVal answer As Func(Of String, String) = Nothing) As List(Of String)
         Dim said As New List(Of String), started = Now, failed As Exception = Nothing, loginForm As Form = Nothing
         Dim t As New Timer With {.Interval = 100}
@@ -84,8 +87,8 @@ Friend Module ProgramSession
                                Next
                                If failed IsNot Nothing Then
                                    ' A step failed or the run timed out: the top modal window is cancelled (the main
-                                   ' window without its exit prompt), down to the login (which a previous session's windows may have left out of
-                                   ' OpenForms), so that every modal loop ends.
+                                   ' window without its exit prompt), down to the login (which a previous session's
+                                   ' windows may have left out of OpenForms), so that every modal loop ends.
                                    Dim top = If(open.LastOrDefault(Function(f) f.Modal), loginForm)
                                    If TypeOf top Is frmMain Then GetType(frmMain).GetField("byPassExit", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(top, True)
                                    If top IsNot Nothing Then top.BeginInvoke(New MethodInvoker(Sub() top.DialogResult = DialogResult.Cancel))
@@ -123,6 +126,7 @@ Friend Module ProgramSession
             Settings.Save()
             SetField("basTracking", "TrackedObjects", Run("basTracking", "InitTrackedObjectsCollection"))
             Dim forms As Object = Program.GetType("FENTAVEL.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+            Run("basMain", "OfferUpgrade")
             loginForm = forms.frmLogin
             loginForm.ShowDialog()
         Finally
@@ -132,6 +136,7 @@ Friend Module ProgramSession
             Next
         End Try
         If failed IsNot Nothing Then Throw New Exception(String.Join(" | ", said), failed)
+        said.RemoveAll(Function(text) text = Upgrade)
         Return said
     End Function
 

@@ -209,7 +209,7 @@ Public Class ReportTests
         ' host's folder: the impairment is left empty.
         Sql(dir & "IRF.MDB", "UPDATE IRF SET DE_IMPAIR = NULL")
         Dim said = Session(dir, Function(text)
-                                    heard.Add(text)
+                                    If text <> Upgrade Then heard.Add(text)
                                     Return Nothing
                                 End Function,
                            Function(main) Press(main, main.ViewPrintReportsToolStripMenuItem1),
@@ -293,7 +293,7 @@ Public Class ReportTests
         Sql(dir & "IRF.MDB", "UPDATE IRF SET ACTIONRS = '1'")
         Settings.Item("adobeLocation") = ""
         Dim said = Session(dir, Function(text)
-                                    heard.Add(text)
+                                    If text <> Upgrade Then heard.Add(text)
                                     Return Nothing
                                 End Function,
                            Function(main) Press(main, main.printReport_button),

@@ -109,6 +109,7 @@ Module basMain
 
         TrackedObjects = InitTrackedObjectsCollection()
 
+        OfferUpgrade()
         frmLogin.ShowDialog()
 
         Exit Sub
@@ -120,12 +121,25 @@ err_handler:
 
     End Sub
 
+    ''' <summary>
+    ''' While the data file still holds the plain EMPLOYEE table, every start offers the upgrade (frmEncrypt) before
+    ''' the login; declined or cancelled, the login goes on with the old table.
+    ''' </summary>
+    Sub OfferUpgrade()
+        If oldEmpTabExists() AndAlso MessageBox.Show("The FENTAVEL database has not been upgraded: the employee information is not encrypted yet.  Would you like to upgrade it now?", _
+                                                     "Database Upgrade", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+            frmEncrypt.ShowDialog()
+            frmEncrypt.Dispose()
+        End If
+    End Sub
+
     Public Sub SetDataConnVars()
         ModuleDictConn = "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Share.QualifyPath(Application.StartupPath) & ModuleName & "dict.mdb"
         ModuleICD9Conn = "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Share.QualifyPath(Application.StartupPath) & "ICD9.mdb"
         ModuleDataConn = "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Share.QualifyPath(My.Settings.DataPath) & ModuleName & ".mdb"
-        ' This points at the same file as ModuleDataConn.
-        ModuleEmpConn = "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Share.QualifyPath(My.Settings.DataPath) & ModuleName & ".mdb"
+        ' The employee file the upgrade (frmEncrypt) creates; while the old EMPLOYEE table is still in the data file,
+        ' the callers use ModuleDataConn instead.
+        ModuleEmpConn = "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Share.QualifyPath(My.Settings.DataPath) & EmpModuleName & ".mdb"
         ModuleExportConn = "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Share.QualifyPath(Application.StartupPath) & "export.mdb"
         ModulePrinterConn = "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Share.QualifyPath(Application.StartupPath) & "printer.mdb"
         ModuleTrackConn = "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Share.QualifyPath(My.Settings.DataPath) & ModuleName & "track.mdb"
