@@ -139,6 +139,15 @@ Public Class DataEntryTests
         Return Field(f, name).OfType(Of ButtonBase)().Where(Function(b) If(TryCast(b, CheckBox)?.Checked, CType(b, RadioButton).Checked)).Select(Function(b) b.Text).ToArray()
     End Function
 
+    ' The main window, back after data entry: the assessment's status in its list is handed to found.
+    Private Shared Function Listed(ByVal found As Action(Of String)) As Func(Of Form, Boolean)
+        Return Function(f)
+                   If Not TypeOf f Is frmMain Then Return False
+                   found(CType(f, frmMain).assDBList.Items(0).SubItems(4).Text)
+                   Return True
+               End Function
+    End Function
+
     <Fact>
     Public Sub EnterAndViewDataPaintTheScreensWithTheStoredValues()
         Dim dir = WithAssessment("IRF12 = '01/10/2024', IRF21 = '401.9', IRF22 = '011', DE_IMPAIR = '77'")
@@ -309,16 +318,12 @@ Public Class DataEntryTests
                                                         CType(Ctl(f, "RB3Actionrs"), RadioButton).Checked = True
                                                         Press(f, "ButtonOK")
                                                     End Sub),
-                       Function(f)
-                           If Not TypeOf f Is frmMain Then Return False
-                           status = CType(f, frmMain).assDBList.Items(0).SubItems(4).Text
-                           Return True
-                       End Function)
+                       Listed(Sub(s) status = s))
         Assert.Equal({"Please enter all digits for this field.", "The assessment reference date cannot be before the admission date."}, said)
         Assert.Equal({"True 123", "True /  / ", "IRF30", "Admission completed,Case in active use"}, seen)
         Assert.Equal({"ERROR:  A value is required for this field. (30.Days of therapy) "}, errors)
         Assert.Equal("Adm complete", status)
-        Assert.Equal({"123456789", "01/12/2024", "10", "1", "Y"}, {"IRF3", "IRF13", "IRF30", "ACTIONRS", "ADM_COMP"}.Select(Function(c) Stored(dir, c)))
+        Assert.Equal({"123456789", "01/12/2024", "10", "1", "Y", ""}, {"IRF3", "IRF13", "IRF30", "ACTIONRS", "ADM_COMP", "ISINUSE"}.Select(Function(c) Stored(dir, c)))
         IO.Directory.Delete(dir, True)
     End Sub
 
@@ -403,6 +408,83 @@ Public Class DataEntryTests
                        visit("4. Discharge", Sub(f) Press(f, "cmdcancel")))
         Assert.True(said.Count = 0, String.Join(" | ", said))
         Assert.Equal({"1. Identification >", "2. Admission < >", "1. Identification >", "4. Discharge <"}, seen)
+        IO.Directory.Delete(dir, True)
+    End Sub
+
+    ' FENTAVEL starts data entry without a password (it passes False), so the screen's Lock item stays off. There is no
+    ' printer here: the screen is handed to printing, which answers so.
+    <Fact>
+    Public Sub PrintTheScreen()
+        Dim dir = WithAssessment("")
+        Dim lockOffered As Boolean = True, printed As String = Nothing, started As Integer
+        Dim said = Run(dir, Open(False),
+                       OnScreen("1. Identification", Sub(f)
+                                                         lockOffered = f.Menu.MenuItems(0).MenuItems(1).Enabled
+                                                         Later(f, Sub() f.Menu.MenuItems(0).MenuItems(0).PerformClick()) ' Print screen...
+                                                     End Sub),
+                       Function(f) ' the print dialog
+                           If TypeOf f Is frmDataEntry Then Return False
+                           Dim doc = CType(f.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), PrintDialog).Document
+                           printed = doc.DocumentName
+                           AddHandler doc.BeginPrint, Sub(o, e) started += 1
+                           Click(f, All(f).OfType(Of Button)().First(Function(b) b.Text = "OK"))
+                           Return True
+                       End Function,
+                       OnScreen("1. Identification", Sub(f) Press(f, "cmdcancel")))
+        Assert.Equal({"The screen could not be printed: No printers are installed."}, said)
+        Assert.Equal("1. Identification", printed) ' the screen's title
+        Assert.Equal(1, started)
+        Assert.False(lockOffered)
+        IO.Directory.Delete(dir, True)
+    End Sub
+
+    ' Leaving with Cancel (OK: ValidationShowsMessagesListsTheErrorsAndSetsTheStatus) runs the save rules of the screen left.
+    <Fact>
+    Public Sub CancelRunsTheExitRulesReleasesTheAssessmentAndShowsItsStatus()
+        Dim dir = WithAssessment("IRF20A = '51'")
+        Dim before As String = Nothing, status As String = Nothing
+        Dim said = Run(dir, Open(False),
+                       OnScreen("1. Identification", Sub(f) Later(f, Sub() CType(Ctl(f, "cmbgoto"), ComboBox).SelectedIndex = 3)),
+                       OnScreen("4. Discharge", Sub(f)
+                                                    before = Stored(dir, "IRF20B") & "|" & Stored(dir, "ISINUSE")
+                                                    Press(f, "cmdcancel")
+                                                End Sub),
+                       Listed(Sub(s) status = s))
+        Assert.True(said.Count = 0, String.Join(" | ", said))
+        Assert.Equal("|*", before)
+        Assert.Equal("In Use", status)
+        Assert.Equal({"51", "", Format(Now, "MM/dd/yyyy")}, {"IRF20B", "ISINUSE", "IRFSYSDT"}.Select(Function(c) Stored(dir, c)))
+        IO.Directory.Delete(dir, True)
+    End Sub
+
+    ' With the SAPI setting on, the voice (made here as basMain makes it) speaks each field that gets the focus; with
+    ' VerticalDE on, the fields stand in one column.
+    <Fact>
+    Public Sub SpeechAndTheVerticalLayout()
+        Dim dir = WithAssessment("")
+        Dim spoken As New IO.StringWriter, before = Console.Out, column As String = Nothing, said As List(Of String)
+        Settings.Item("SAPI") = True
+        Settings.Item("VerticalDE") = True
+        SetField("PublicDeclares", "Voice", New SpeechLib.SpVoice)
+        Console.SetOut(spoken)
+        Try
+            said = Run(dir, Open(False),
+                       OnScreen("1. Identification", Sub(f)
+                                                         column = String.Join(",", {"IRF4", "IRF5A", "IRF5B", "IRF3"}.Select(Function(n) Field(f, n)(0).Left))
+                                                         Field(f, "IRF4")(0).Focus()
+                                                         Field(f, "IRF8")(0).Focus()
+                                                         Press(f, "cmdcancel")
+                                                     End Sub))
+        Finally
+            Console.SetOut(before)
+            SetField("PublicDeclares", "Voice", Nothing)
+            Settings.Item("SAPI") = False
+            Settings.Item("VerticalDE") = False
+            Settings.Save()
+        End Try
+        Assert.True(said.Count = 0, String.Join(" | ", said))
+        Assert.Equal({"First name, ANN", "Sex, Female"}, spoken.ToString().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries))
+        Assert.Equal("10,10,10,10", column)
         IO.Directory.Delete(dir, True)
     End Sub
 

@@ -43,15 +43,19 @@ Module basSpeak
     End Sub
 
     ''' <summary>
-    ''' Speaks the title and the new value of the data-entry item whose key is tag (the control's
-    ''' Tag), after a value was set for it from outside the control, as by the ICD-9 lookup.
+    ''' Speaks the title and the value of the data-entry item whose key is tag (the control's Tag),
+    ''' a choice by the option the screen shows for its stored code.
     ''' </summary>
     Public Sub SpeakValue(ByVal tag As Object, ByVal ctl As Control)
         On Error Resume Next
-        If Trim(ScreenVars.Item(tag).value & vbNullString) = vbNullString Then
+        Dim shown As String = ScreenVars.Item(tag).value & vbNullString
+        For Each item As clsLookup In ScreenVars.Item(tag).lookup
+            If item.govalue = shown Then shown = item.golookup : Exit For
+        Next
+        If Trim(shown) = vbNullString Then
             Speak(ScreenVars.Item(tag).title & ", blank")
         Else
-            Speak(ScreenVars.Item(tag).title & ", " & ScreenVars.Item(tag).value)
+            Speak(ScreenVars.Item(tag).title & ", " & shown)
         End If
     End Sub
 
