@@ -414,14 +414,11 @@ Public Class DataEntryTests
     ' FENTAVEL starts data entry without a password (it passes False), so the screen's Lock item stays off. There is no
     ' printer here: the screen is handed to printing, which answers so.
     <Fact>
-    Public Sub PrintTheScreen()
+    Public Sub PrintTheScreenAndLockIt()
         Dim dir = WithAssessment("")
-        Dim lockOffered As Boolean = True, printed As String = Nothing, started As Integer
+        Dim printed As String = Nothing, started As Integer, locked As Boolean
         Dim said = Run(dir, Open(False),
-                       OnScreen("1. Identification", Sub(f)
-                                                         lockOffered = f.Menu.MenuItems(0).MenuItems(1).Enabled
-                                                         Later(f, Sub() f.Menu.MenuItems(0).MenuItems(0).PerformClick()) ' Print screen...
-                                                     End Sub),
+                       OnScreen("1. Identification", Sub(f) Later(f, Sub() f.Menu.MenuItems(0).MenuItems(0).PerformClick())), ' Print screen...
                        Function(f) ' the print dialog
                            If TypeOf f Is frmDataEntry Then Return False
                            Dim doc = CType(f.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), PrintDialog).Document
@@ -430,11 +427,22 @@ Public Class DataEntryTests
                            Click(f, All(f).OfType(Of Button)().First(Function(b) b.Text = "OK"))
                            Return True
                        End Function,
+                       OnScreen("1. Identification", Sub(f) Later(f, Sub() f.Menu.MenuItems(0).MenuItems(1).PerformClick())), ' Lock screen
+                       OnDialog(Of frmsecure)(Sub(f)
+                                                  locked = Not Application.OpenForms.OfType(Of frmDataEntry)().Any(Function(d) d.Visible)
+                                                  Ctl(f, "txtPassword").Text = "wrong"
+                                                  Press(f, "cmdOK")
+                                              End Sub),
+                       OnDialog(Of frmsecure)(Sub(f)
+                                                  Ctl(f, "txtPassword").Text = "False" ' the password basAssessment gives
+                                                  Press(f, "cmdOK")
+                                              End Sub),
                        OnScreen("1. Identification", Sub(f) Press(f, "cmdcancel")))
-        Assert.Equal({"The screen could not be printed: No printers are installed."}, said)
+        Assert.Equal({"The screen could not be printed: No printers are installed.", "The password is not correct."}, said)
         Assert.Equal("1. Identification", printed) ' the screen's title
         Assert.Equal(1, started)
-        Assert.False(lockOffered)
+        Assert.True(locked)
+        Assert.Equal("", Stored(dir, "ISINUSE"))
         IO.Directory.Delete(dir, True)
     End Sub
 

@@ -66,8 +66,6 @@ Public Class frmDataEntry
         LoadData_into_Form(ScreenVars, Me)
         de_public.startDataEntryflag = False
 
-        ' The screen can be locked when a password is given (the caller passes False for none).
-        mnuLock.Enabled = password <> vbNullString And password <> CStr(False)
         cmdprev.Enabled = cmbgoto.SelectedIndex > 0
         cmdnext.Enabled = cmbgoto.SelectedIndex < cmbgoto.Items.Count - 1
         ShowDialog()
