@@ -15,10 +15,6 @@ Namespace Global.System.Data.OleDb
         Public Sub New()
         End Sub
 
-        Public Sub New(cmdText As String)
-            CommandText = cmdText
-        End Sub
-
         Public Sub New(cmdText As String, connection As OleDbConnection)
             CommandText = cmdText
             conn = connection
@@ -73,10 +69,6 @@ Namespace Global.System.Data.OleDb
 
         Public Shadows Function ExecuteReader() As OleDbDataReader
             Return Run(CommandBehavior.Default)
-        End Function
-
-        Public Shadows Function ExecuteReader(behavior As CommandBehavior) As OleDbDataReader
-            Return Run(behavior)
         End Function
 
         Protected Overrides Function ExecuteDbDataReader(behavior As CommandBehavior) As DbDataReader

@@ -11,9 +11,6 @@ Namespace Global.System.Data.OleDb
 
         Friend Sqlite As SqliteConnection
 
-        Public Sub New()
-        End Sub
-
         Public Sub New(connectionString As String)
             Me.ConnectionString = connectionString
         End Sub
