@@ -33,7 +33,7 @@ Namespace Global.System.Data.OleDb
 
         Friend Shared Sub RegisterFunctions()
             If registered Then Return
-            For Each t In {GetType(ValFunction), GetType(NzFunction), GetType(MidFunction), GetType(LenFunction), GetType(UCaseFunction), GetType(TrimFunction), GetType(FormatFunction)}
+            For Each t In {GetType(ValFunction), GetType(TrimFunction)}
                 SqliteFunction.RegisterFunction(t)
             Next
             registered = True
@@ -136,47 +136,6 @@ Namespace Global.System.Data.OleDb
         End Function
     End Class
 
-    <SqliteFunction(Name:="Nz", Arguments:=-1, FuncType:=FunctionType.Scalar)>
-    Friend Class NzFunction
-        Inherits SqliteFunction
-
-        Public Overrides Function Invoke(args As Object()) As Object
-            If Not IsDBNull(args(0)) Then Return args(0)
-            Return If(args.Length > 1, args(1), "")
-        End Function
-    End Class
-
-    <SqliteFunction(Name:="Mid", Arguments:=-1, FuncType:=FunctionType.Scalar)>
-    Friend Class MidFunction
-        Inherits SqliteFunction
-
-        Public Overrides Function Invoke(args As Object()) As Object
-            If IsDBNull(args(0)) Then Return DBNull.Value
-            If args.Length > 2 Then Return Strings.Mid(JetSql.Text(args(0)), CInt(args(1)), CInt(args(2)))
-            Return Strings.Mid(JetSql.Text(args(0)), CInt(args(1)))
-        End Function
-    End Class
-
-    <SqliteFunction(Name:="Len", Arguments:=1, FuncType:=FunctionType.Scalar)>
-    Friend Class LenFunction
-        Inherits SqliteFunction
-
-        Public Overrides Function Invoke(args As Object()) As Object
-            If IsDBNull(args(0)) Then Return DBNull.Value
-            Return JetSql.Text(args(0)).Length
-        End Function
-    End Class
-
-    <SqliteFunction(Name:="UCase", Arguments:=1, FuncType:=FunctionType.Scalar)>
-    Friend Class UCaseFunction
-        Inherits SqliteFunction
-
-        Public Overrides Function Invoke(args As Object()) As Object
-            If IsDBNull(args(0)) Then Return DBNull.Value
-            Return JetSql.Text(args(0)).ToUpper()
-        End Function
-    End Class
-
     ' Trim$ is Trim for text (SQLite's trim, which takes no "$").
     <SqliteFunction(Name:="Trim$", Arguments:=1, FuncType:=FunctionType.Scalar)>
     Friend Class TrimFunction
@@ -185,19 +144,6 @@ Namespace Global.System.Data.OleDb
         Public Overrides Function Invoke(args As Object()) As Object
             If IsDBNull(args(0)) Then Return DBNull.Value
             Return JetSql.Text(args(0)).Trim(" "c)
-        End Function
-    End Class
-
-    <SqliteFunction(Name:="Format", Arguments:=-1, FuncType:=FunctionType.Scalar)>
-    Friend Class FormatFunction
-        Inherits SqliteFunction
-
-        Public Overrides Function Invoke(args As Object()) As Object
-            If IsDBNull(args(0)) Then Return DBNull.Value
-            Dim v = args(0)
-            ' As in Access, text that holds a number is formatted as that number.
-            If TypeOf v Is String AndAlso IsNumeric(v) Then v = Double.Parse(CStr(v), CultureInfo.InvariantCulture)
-            Return Strings.Format(v, If(args.Length > 1, JetSql.Text(args(1)), ""))
         End Function
     End Class
 
