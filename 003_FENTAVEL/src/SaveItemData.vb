@@ -5,7 +5,8 @@ Module SaveItemData
     ''' 1, 39, 40) item_number is the 1-based option and its code is kept; for a check box (edit type
     ''' 2) item_value "1"/"0" sets the option's character in the flag string (option n at character
     ''' n with NOLSBF, otherwise the last option at character 1 and option n at n+1, as LoadData reads
-    ''' it); an empty date mask becomes empty. Without an option number the text is kept as it is.
+    ''' it). Without an option number the text is kept as it is (frmDataEntry has already made an
+    ''' empty date mask empty).
     ''' flag marks the field action_triggered, so its controls are redrawn from the stored value.
     ''' </summary>
     Public Sub Save_Item_to_Collection(ByVal item_value As String, ByVal item_number As String, ByVal item_name As String, ByRef Varcollection As Collection, ByVal flag As Boolean)
@@ -24,8 +25,6 @@ Module SaveItemData
                         Mid(flags, position, 1) = IIf(item_value = "1", "1", "0")
                         item_value = flags
                     End If
-                Case 10
-                    If Trim(item_value) = "/  /" Then item_value = vbNullString
             End Select
             .value = item_value
             If flag Then .action_triggered = True

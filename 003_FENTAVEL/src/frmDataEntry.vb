@@ -10,11 +10,11 @@ Public Class frmDataEntry
     ''' <summary>
     ''' True until OK has validated the case (FormEvents.Loadform_event, OK_event).
     ''' </summary>
-    Public pubcancel As Boolean
+    Private pubcancel As Boolean
     ''' <summary>
     ''' When set, the next focus loss skips one field validation (FormEvents.Lost_Focus).
     ''' </summary>
-    Public DidValidate As Boolean
+    Private DidValidate As Boolean
     Private pubstatus As String
     Private pubapppath As String
     Private pubdictconn As String
@@ -247,9 +247,7 @@ Public Class frmDataEntry
             End If
         ElseIf TypeOf sender Is CheckBox Then
             EnterValue(sender, IIf(sender.Checked, "1", "0"), sender.AccessibleDescription)
-        ElseIf TypeOf sender Is ComboBox Then
-            EnterValue(sender, sender.Text, IIf(sender.SelectedIndex < 0, vbNullString, CStr(sender.SelectedIndex + 1)))
-        ElseIf sender.SelectionMode = SelectionMode.One Then
+        ElseIf TypeOf sender Is ComboBox OrElse sender.SelectionMode = SelectionMode.One Then
             EnterValue(sender, sender.Text, IIf(sender.SelectedIndex < 0, vbNullString, CStr(sender.SelectedIndex + 1)))
         Else
             For i = 0 To sender.Items.Count - 1

@@ -32,7 +32,7 @@ Public Class frmVarHelp
         helptext = (helptext & vbNullString).Trim()
         If helptext = vbNullString Then helptext = "No help is available for this item."
         txtHelp.Text = helptext
-        If basModuleShare.AccessOptions IsNot Nothing AndAlso basModuleShare.AccessOptions.UsingSAPI Then Speak(Text & ". " & txtHelp.Text)
+        Speak(Text & ". " & txtHelp.Text)
         ShowDialog()
     End Sub
 
