@@ -6,8 +6,6 @@ Imports FENTAVEL
 ' The administration jobs of the main window, from the program's start, through its menus and the forms they open.
 Public Class AdministrationTests
 
-    ' Asked at the start while the data file holds the plain employee table, as the shipped one does; RunMain says No.
-
     ' The steps of a session, taken one after the other on RunMain's ticks: each gets the topmost window shown and
     ' returns True once it has acted (False, or a row not found, to wait for the next tick).
     Private Shared Function Steps(ByVal ParamArray s() As Func(Of Form, Boolean)) As Action(Of frmLogin, frmMain)
@@ -24,9 +22,7 @@ Public Class AdministrationTests
     Private Shared Function SignIn(ByVal user As String, ByVal password As String) As Func(Of Form, Boolean)
         Return Function(top)
                    If Not TypeOf top Is frmLogin Then Return False
-                   Ctl(top, "Username").Text = user
-                   Ctl(top, "Password").Text = password
-                   Click(top, Ctl(top, "btnOK"))
+                   ProgramSession.SignIn(top, user, password)
                    Return True
                End Function
     End Function
@@ -44,7 +40,7 @@ Public Class AdministrationTests
     ' Answers the file dialog on top with the file's path.
     Private Shared Function Choose(ByVal file As String) As Func(Of Form, Boolean)
         Return Function(top)
-                   Dim box = Descendants(top).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                   Dim box = All(top).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
                    If box Is Nothing Then Return False
                    box.Text = file
                    Return Dialog(top, "Open")
@@ -53,31 +49,13 @@ Public Class AdministrationTests
 
     ' Presses the button of a dialog of the system (a file or folder dialog) on top.
     Private Shared Function Dialog(ByVal top As Form, ByVal button As String) As Boolean
-        Dim b = Descendants(top).OfType(Of Button)().FirstOrDefault(Function(x) x.Text = button)
+        Dim b = All(top).OfType(Of Button)().FirstOrDefault(Function(x) x.Text = button)
         If b IsNot Nothing Then Click(top, b)
         Return b IsNot Nothing
     End Function
 
-    Private Shared Function Descendants(ByVal c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(Descendants(x)))
-    End Function
-
     Private Shared Function Rows(ByVal f As Form, ByVal list As String) As String()
         Return CType(Ctl(f, list), ListView).Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Skip(1).Select(Function(s) s.Text))).ToArray()
-    End Function
-
-    Private Shared Sub SelectRow(ByVal f As Form, ByVal list As String, ByVal text As String)
-        CType(Ctl(f, list), ListView).Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(1).Text = text).Selected = True
-    End Sub
-
-    Private Shared Function Sql(ByVal file As String, ByVal text As String) As String
-        Using cn As New SqliteConnection("Data Source=" & file)
-            cn.Open()
-            Using cmd = cn.CreateCommand()
-                cmd.CommandText = text
-                Return If(cmd.ExecuteScalar(), "").ToString()
-            End Using
-        End Using
     End Function
 
     <Fact>
@@ -110,20 +88,20 @@ Public Class AdministrationTests
             Press(Of frmMain)("logOff", Sub(f) signedIn = ModuleField("basFENTAVEL", "CurrentUserName") & If(ModuleField("basFENTAVEL", "DataEntry"), " data entry", "")),
             SignIn("admin", "admin123"),
             Press(Of frmMain)("menuEmp"),
-            Press(Of frmEmp)("editEmpButton", Sub(f) SelectRow(f, "empDBList", "NURSE1")),
+            Press(Of frmEmp)("editEmpButton", Sub(f) SelectRow(Ctl(f, "empDBList"), 1, "NURSE1")),
             Press(Of frmAddEditEmp)("saveBtn", Sub(f)
                                                    Ctl(f, "titleTxt").Text = "Charge Nurse"
                                                    CType(Ctl(f, "ChKclinSuperRight"), RadioButton).Checked = True
                                                End Sub),
-            Press(Of frmEmp)("viewDetEmpButton", Sub(f) SelectRow(f, "empDBList", "NURSE1")),
+            Press(Of frmEmp)("viewDetEmpButton", Sub(f) SelectRow(Ctl(f, "empDBList"), 1, "NURSE1")),
             Press(Of frmAddEditEmp)("cancelBtn", Sub(f) viewed = Ctl(f, "titleTxt").Text & "|" & Ctl(f, "rightsTxt").Text),
             Press(Of frmEmp)("resetFlagButton", Sub(f)
                                                     Sql(dir & "IRF.MDB", "UPDATE EMPLOYEE SET ISON = '*' WHERE LOGNAME = 'NURSE1'")
-                                                    SelectRow(f, "empDBList", "NURSE1")
+                                                    SelectRow(Ctl(f, "empDBList"), 1, "NURSE1")
                                                 End Sub),
             Press(Of frmEmp)("delEmpButton", Sub(f)
                                                  viewed &= "|" & Sql(dir & "IRF.MDB", "SELECT quote(ISON) FROM EMPLOYEE WHERE LOGNAME = 'NURSE1'")
-                                                 SelectRow(f, "empDBList", "NURSE1")
+                                                 SelectRow(Ctl(f, "empDBList"), 1, "NURSE1")
                                              End Sub),
             Press(Of frmEmp)("Btnclose", Sub(f) listed = listed.Concat(Rows(f, "empDBList")).ToArray()),
             Press(Of frmMain)("logOff"),
@@ -212,17 +190,17 @@ Public Class AdministrationTests
                                                  End Sub),
             Press(Of frmPatients)("editPatButton", Sub(f)
                                                        shown.Add(names(f))
-                                                       SelectRow(f, "patientDBList", "NEWMAN")
+                                                       SelectRow(Ctl(f, "patientDBList"), 1, "NEWMAN")
                                                    End Sub),
             Press(Of frmPatientInfo)("btnSave", Sub(f) Ctl(f, "txtUnit").Text = "NORTH"),
-            Press(Of frmPatients)("viewDetPatBtn", Sub(f) SelectRow(f, "patientDBList", "NEWMAN")),
+            Press(Of frmPatients)("viewDetPatBtn", Sub(f) SelectRow(Ctl(f, "patientDBList"), 1, "NEWMAN")),
             Press(Of frmPatientInfo)("btnCancel", Sub(f) viewed = Ctl(f, "txtUnit").Text & "|" & CType(Ctl(f, "txtUnit"), TextBox).ReadOnly),
-            Press(Of frmPatients)("delBtn", Sub(f) SelectRow(f, "patientDBList", "TESTPATIENT")),
-            Press(Of frmPatients)("delBtn", Sub(f) SelectRow(f, "patientDBList", "NEWMAN")),
+            Press(Of frmPatients)("delBtn", Sub(f) SelectRow(Ctl(f, "patientDBList"), 1, "TESTPATIENT")),
+            Press(Of frmPatients)("delBtn", Sub(f) SelectRow(Ctl(f, "patientDBList"), 1, "NEWMAN")),
             Function(top)
                 If Not TypeOf top Is frmPatients Then Return False
                 shown.Add(names(top))
-                SelectRow(top, "patientDBList", "ARCHER")
+                SelectRow(Ctl(top, "patientDBList"), 1, "ARCHER")
                 ' Ctrl+R as it reaches the list
                 top.BeginInvoke(New MethodInvoker(Sub() GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list(top), {New KeyEventArgs(Keys.Control Or Keys.R)})))
                 Return True
@@ -285,7 +263,7 @@ Public Class AdministrationTests
                                                             End Sub),
             Function(top) Dialog(top, "OK"),
             Press(Of frmArchiveSetup)("ButtonSave"),
-            Press(Of frmArchiveSetup)("ButtonActive", Sub(f) SelectRow(f, "archDB", "ARCH2")),
+            Press(Of frmArchiveSetup)("ButtonActive", Sub(f) SelectRow(Ctl(f, "archDB"), 1, "ARCH2")),
             Press(Of frmArchiveSetup)("ButtonClose", Sub(f) listed.AddRange(Rows(f, "archDB"))),
             Function(top)
                 If Not TypeOf top Is frmMain Then Return False
@@ -315,7 +293,7 @@ Public Class AdministrationTests
             Press(Of frmTracking)("Button1", Sub(f)
                                                  CType(Ctl(f, "checkEnableTracking"), CheckBox).Checked = True
                                                  combo(f).SelectedIndex = 3
-                                                 SelectRow(f, "eventList", "User deleted")
+                                                 SelectRow(Ctl(f, "eventList"), 1, "User deleted")
                                                  shown.Add(Ctl(f, "Button1").Text)
                                              End Sub),
             Press(Of frmTracking)("cancelBtn", Sub(f)
@@ -329,7 +307,7 @@ Public Class AdministrationTests
                                                    Ctl(f, "pwTxt").Text = "abc123"
                                                    CType(Ctl(f, "ChKdataEntryRight"), RadioButton).Checked = True
                                                End Sub),
-            Press(Of frmEmp)("delEmpButton", Sub(f) SelectRow(f, "empDBList", "NURSE1")),
+            Press(Of frmEmp)("delEmpButton", Sub(f) SelectRow(Ctl(f, "empDBList"), 1, "NURSE1")),
             Press(Of frmEmp)("Btnclose"),
             Press(Of frmMain)("logOff"),
             Press(Of frmLogin)("btnCancel")), answer:=Function(t) If(t.Contains("delete"), "Yes", Nothing))

@@ -1,19 +1,10 @@
 Imports System.IO
 Imports System.Reflection
 Imports System.Windows.Forms
-Imports Mono.Data.Sqlite
 Imports WindowsApplication1
 
 ' The jobs of 002's window frmConvert, done through its own buttons; the modal dialogs are answered as a user would.
 Public Class ConvertTests
-
-    Private Shared Function All(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(All(x)))
-    End Function
-
-    Private Shared Function Ctl(f As Form, name As String) As Control
-        Return f.Controls.Find(name, True)(0)
-    End Function
 
     ' Runs act and answers each modal dialog it opens, recording its text: a message box with Yes (or OK),
     ' the file dialog by typing fileName and pressing Open.
@@ -65,14 +56,8 @@ Public Class ConvertTests
     Public Sub RepairCompactReplacesTheFileAndKeepsTheOld()
         Dim dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "compact_" & Guid.NewGuid().ToString("N"))).FullName
         Dim db = Path.Combine(dir, "data.mdb")
-        Using cn As New SqliteConnection("Data Source=" & db)
-            cn.Open()
-            Using cmd = cn.CreateCommand()
-                cmd.CommandText = "CREATE TABLE t(id INTEGER PRIMARY KEY, name TEXT); INSERT INTO t(name) VALUES ('a'),('b'),('c');" &
-                    "CREATE TABLE junk(x); INSERT INTO junk SELECT randomblob(20000) FROM t; DELETE FROM junk;"
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
+        Sql(db, "CREATE TABLE t(id INTEGER PRIMARY KEY, name TEXT); INSERT INTO t(name) VALUES ('a'),('b'),('c');" &
+            "CREATE TABLE junk(x); INSERT INTO junk SELECT randomblob(20000) FROM t; DELETE FROM junk;")
         Dim before = File.ReadAllBytes(db)
         Using f = Shown()
             Dim repair = CType(Ctl(f, "btnRepairCompact"), Button)
@@ -84,13 +69,7 @@ Public Class ConvertTests
             Assert.Equal(before, File.ReadAllBytes(db & ".old"))
             Assert.True(New FileInfo(db).Length < before.Length)
             Assert.False(File.Exists(Path.Combine(dir, "new_data.mdb")))
-            Using cn As New SqliteConnection("Data Source=" & db)
-                cn.Open()
-                Using cmd = cn.CreateCommand()
-                    cmd.CommandText = "SELECT group_concat(name) FROM t"
-                    Assert.Equal("a,b,c", cmd.ExecuteScalar())
-                End Using
-            End Using
+            Assert.Equal("a,b,c", Sql(db, "SELECT group_concat(name) FROM t"))
 
             Ctl(f, "txtSourceLocation").Text = ""
             Assert.Equal({"Please specify the database to repair and compact."}, Answering(Sub() repair.PerformClick()))

@@ -1,5 +1,4 @@
 Imports System.Windows.Forms
-Imports Mono.Data.Sqlite
 Imports FENTAVEL
 
 ' The data-entry jobs, from the main window's Enter Data / View Data on an assessment of the test patient, through the
@@ -17,26 +16,16 @@ Public Class DataEntryTests
         For Each setting In {"SAPI", "VerticalDE", "comp508"}
             Settings.Item(setting) = False
         Next
-        Sql(dir, "UPDATE PATIENTS SET IRF2 = 'MC0001', IRF8 = '2', IRF5B = 'P', IRF7 = '01000', LAST_ASMT_ID = 1; INSERT INTO IRF (QID, REC_ID, CORR_NUM, ACTIONRS, REABSTRA, ABSTRAID, IRFSYSDT, VERSION, VERSIONI, IRF1A, IRF1B, STATE_CD, FAC_ID, SFT_VER, SFTW_ID," &
+        Sql(dir & "IRF.MDB", "UPDATE PATIENTS SET IRF2 = 'MC0001', IRF8 = '2', IRF5B = 'P', IRF7 = '01000', LAST_ASMT_ID = 1; INSERT INTO IRF (QID, REC_ID, CORR_NUM, ACTIONRS, REABSTRA, ABSTRAID, IRFSYSDT, VERSION, VERSIONI, IRF1A, IRF1B, STATE_CD, FAC_ID, SFT_VER, SFTW_ID," &
             " VERSION_CD1, VERSION_CD2, IRF2, IRF3, IRF4, IRF5A, IRF5B, IRF6, IRF7, IRF8, IRF9, IRF10, IRF11, FAC_DOC_CD) SELECT '" & Qid & "', 'B2', '00', '2', '0', 'admin'," &
             " '01/02/2024', '12', 'IRF22', FAC_NAME, FED_ID, FAC_ST, FAC_ID, SFT_VER, SFTW_ID, VERSION_CD1, VERSION_CD2, IRF2, IRF3, IRF4, IRF5A, IRF5B, IRF6, IRF7, IRF8, IRF9," &
             " IRF10, IRF11, FAC_DOC_CD FROM FACILITY, PATIENTS WHERE CURFACIL = '*' AND FU_PATID = '1'" & If(columns = "", "", "; UPDATE IRF SET " & columns))
         Return dir
     End Function
 
-    Private Shared Function Sql(ByVal dir As String, ByVal text As String) As Object
-        Using cn As New SqliteConnection("Data Source=" & dir & "IRF.MDB")
-            cn.Open()
-            Using cmd = cn.CreateCommand()
-                cmd.CommandText = text
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
     ' A column of the assessment as stored ("" for Null).
     Private Shared Function Stored(ByVal dir As String, ByVal column As String) As String
-        Return Sql(dir, "SELECT " & column & " FROM IRF WHERE QID = '" & Qid & "'").ToString()
+        Return Sql(dir & "IRF.MDB", "SELECT " & column & " FROM IRF WHERE QID = '" & Qid & "'")
     End Function
 
     ' Starts the program and signs in; then on each tick, while no message box is up, gives the top window (the main
@@ -67,9 +56,7 @@ Public Class DataEntryTests
             Dim said = RunMain(dir, Sub(login, main)
                                     If Not signedIn AndAlso login IsNot Nothing Then
                                         signedIn = True
-                                        Ctl(login, "Username").Text = "admin"
-                                        Ctl(login, "Password").Text = "admin123"
-                                        Click(login, Ctl(login, "btnOK"))
+                                        SignIn(login, "admin", "admin123")
                                     ElseIf done = steps.Length AndAlso Not leaving AndAlso main IsNot Nothing Then
                                         leaving = True
                                         Click(main, main.logOff)
@@ -124,10 +111,6 @@ Public Class DataEntryTests
     Private Shared Sub Press(ByVal f As Form, ByVal name As String)
         Click(f, Ctl(f, name))
     End Sub
-
-    Private Shared Function All(ByVal c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(All(x)))
-    End Function
 
     ' The controls painted for a field (its Tag), without its label and frame, in the order they were made.
     Private Shared Function Field(ByVal f As Form, ByVal name As String) As Control()

@@ -19,7 +19,7 @@ Public Class ImportExportTests
         Dim said = RunMain(dir, Sub(login, main)
                                     If stage = 0 AndAlso login IsNot Nothing Then ' sign in
                                         stage = 1
-                                        Ctl(login, "Username").Text = "admin" : Ctl(login, "Password").Text = "admin123" : Click(login, Ctl(login, "btnOK"))
+                                        SignIn(login, "admin", "admin123")
                                     ElseIf stage = 1 AndAlso main IsNot Nothing Then
                                         If Not File.Exists(dir & "export.mdb") Then
                                             File.Copy(Path.Combine(BinFolder, "export.mdb"), dir & "export.mdb")
@@ -71,23 +71,13 @@ Public Class ImportExportTests
         Return Not FormField(f, "_BackgroundWorker1").IsBusy AndAlso Ctl(f, "ButtonClose").Enabled
     End Function
 
-    Private Shared Function Sql(ByVal dir As String, ByVal text As String) As Object
-        Using cn As New SqliteConnection("Data Source=" & dir & "IRF.MDB")
-            cn.Open()
-            Using cmd = cn.CreateCommand()
-                cmd.CommandText = text
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
     ' An assessment of patient 1 made as the main window's Add Assessment makes it, with the given column values and, when
     ' stored, its record stored as data entry stores it at its end.
     Private Shared Function NewAssessment(ByVal dir As String, ByVal values As String, ByVal stored As Boolean) As String
         Dim args As Object() = {"1", Nothing, Nothing, "00"}
         Run("basAssessment", "InsertAssessmentRecords", args)
         Run("basAssessment", "InitNewAsmt", "1", args(1))
-        Sql(dir, "UPDATE IRF SET " & values & " WHERE QID = '" & args(1) & "'")
+        Sql(dir & "IRF.MDB", "UPDATE IRF SET " & values & " WHERE QID = '" & args(1) & "'")
         If stored Then Program.GetType("IrfPaiValidation.basModuleValidate").GetMethod("ModuleValidate_CaseSaves").Invoke(Nothing,
             {ModuleField("basModuleShare", "ModuleDataConn"), ModuleField("basModuleShare", "ModuleDictConn"), "5", False, "admin", args(1)})
         Return CStr(args(1))
@@ -169,10 +159,10 @@ Public Class ImportExportTests
         Assert.Equal(3, lines.Length)
         Assert.True(lines.All(Function(l) l.Length = 1258))
         Assert.StartsWith("A21234567890", lines(0))
-        Assert.Equal(Left(CStr(Sql(dir, "SELECT IRFEXPRT FROM IRF WHERE QID = '" & good & "'")), 1258), lines(1))
+        Assert.Equal(Left(CStr(Sql(dir & "IRF.MDB", "SELECT IRFEXPRT FROM IRF WHERE QID = '" & good & "'")), 1258), lines(1))
         Assert.Equal(TrailerRecord(3), lines(2))
-        Assert.Equal("3", Sql(dir, "SELECT ACTIONRS FROM IRF WHERE QID = '" & good & "'"))
-        Assert.Equal("5", Sql(dir, "SELECT ACTIONRS FROM IRF WHERE QID = '" & bad & "'"))
+        Assert.Equal("3", Sql(dir & "IRF.MDB", "SELECT ACTIONRS FROM IRF WHERE QID = '" & good & "'"))
+        Assert.Equal("5", Sql(dir & "IRF.MDB", "SELECT ACTIONRS FROM IRF WHERE QID = '" & bad & "'"))
         Assert.Equal({"1|2 assessments|" & dir.TrimEnd("/"c) & "\IRF.TXT|" & Format(Now, "MM/dd/yyyy")}, previous)
         Assert.Equal({"1|ANN TESTPATIENT|" & Format(Now, "MM/dd/yyyy") & "|B1001|Exported|" & good}, exported)
         Assert.Equal("Assessments Available to be included in Export" & vbCrLf & vbCrLf & "Name[ANN TESTPATIENT" & Space(15) & "]" & vbTab &
@@ -210,13 +200,13 @@ Public Class ImportExportTests
                       "Import complete." & vbCrLf & "Records processed:  5" & vbCrLf & "Records imported:  1"}, said)
         Assert.Equal({"Error(s) occurred for an assessment record - Original assessment for EXAMPLE" & Space(11) & " at line 2:",
                       "ERROR:  The value is out of range. (7) (8.Sex)", "Error check complete.  Records checked:  5"}, report)
-        Assert.Equal("NEW NAME HOSPITAL", Sql(dir, "SELECT FAC_NAME FROM FACILITY"))
+        Assert.Equal("NEW NAME HOSPITAL", Sql(dir & "IRF.MDB", "SELECT FAC_NAME FROM FACILITY"))
         ' the new patients, each with the assessment of its record: as imported, or with status 0 for the one in error
         Assert.Equal("JANE EXAMPLE 2 01/01/1950 01000;BOB EXAMPLE 7 01/01/1950 01000",
-                     Sql(dir, "SELECT group_concat(IRF4 || ' ' || IRF5A || ' ' || IRF8 || ' ' || IRF6 || ' ' || IRF7, ';') FROM PATIENTS WHERE FU_PATID > '1'"))
+                     Sql(dir & "IRF.MDB", "SELECT group_concat(IRF4 || ' ' || IRF5A || ' ' || IRF8 || ' ' || IRF6 || ' ' || IRF7, ';') FROM PATIENTS WHERE FU_PATID > '1'"))
         Assert.Equal("2-00001 00 5 01/02/2024 01/04/2024 010 10;3-00001 00 0 01/02/2024 01/04/2024 010 10",
-                     Sql(dir, "SELECT group_concat(QID || ' ' || CORR_NUM || ' ' || ACTIONRS || ' ' || IRF12 || ' ' || IRFSYSDT || ' ' || IRF22 || ' ' || IRF30, ';') FROM IRF"))
-        Assert.Equal(DataRecord() & vbCrLf, Sql(dir, "SELECT IRFEXPRT FROM IRF WHERE QID = '2-00001'"))
+                     Sql(dir & "IRF.MDB", "SELECT group_concat(QID || ' ' || CORR_NUM || ' ' || ACTIONRS || ' ' || IRF12 || ' ' || IRFSYSDT || ' ' || IRF22 || ' ' || IRF30, ';') FROM IRF"))
+        Assert.Equal(DataRecord() & vbCrLf, Sql(dir & "IRF.MDB", "SELECT IRFEXPRT FROM IRF WHERE QID = '2-00001'"))
         Directory.Delete(dir, True)
     End Sub
 
@@ -233,11 +223,11 @@ Public Class ImportExportTests
             Once(Of frmExport)(Sub(f) ExportAll(f, dir)),
             Once(Of frmExport)(Sub(f) f.Close(), AddressOf Written))
         Dim columns = String.Join(" || '|' || ", LoadedDictionary().IRFPAIVars.Cast(Of IRF_PAI_Validation.clsIRFPAIVar)().Select(Function(v) "ifnull(" & v.fieldname & ", '')").Distinct()) & " || IRFEXPRT"
-        Dim exported = Sql(dir, "SELECT " & columns & " FROM IRF")
-        Dim patient = Sql(dir, "SELECT IRF4 || IRF5A || IRF6 || IRF7 FROM PATIENTS")
+        Dim exported = Sql(dir & "IRF.MDB", "SELECT " & columns & " FROM IRF")
+        Dim patient = Sql(dir & "IRF.MDB", "SELECT IRF4 || IRF5A || IRF6 || IRF7 FROM PATIENTS")
 
         Dim empty = DataFolder()
-        Sql(empty, "DELETE FROM PATIENTS; UPDATE FACILITY SET LAST_PAT_ID = NULL")
+        Sql(empty & "IRF.MDB", "DELETE FROM PATIENTS; UPDATE FACILITY SET LAST_PAT_ID = NULL")
         Settings.Item("ImportPath") = empty
         Dim report As String() = Nothing
         Session(empty, Nothing,
@@ -250,8 +240,8 @@ Public Class ImportExportTests
             Once(Of frmImport)(Sub(f) Click(f, Ctl(f, "ButtonImport")), AddressOf Idle),
             Once(Of frmImport)(Sub(f) f.Close(), AddressOf Idle))
         Assert.Equal({"Error check complete.  Records checked:  3"}, report)
-        Assert.Equal(exported, Sql(empty, "SELECT " & columns & " FROM IRF"))
-        Assert.Equal(patient, Sql(empty, "SELECT IRF4 || IRF5A || IRF6 || IRF7 FROM PATIENTS"))
+        Assert.Equal(exported, Sql(empty & "IRF.MDB", "SELECT " & columns & " FROM IRF"))
+        Assert.Equal(patient, Sql(empty & "IRF.MDB", "SELECT IRF4 || IRF5A || IRF6 || IRF7 FROM PATIENTS"))
         Directory.Delete(dir, True)
         Directory.Delete(empty, True)
     End Sub
@@ -280,7 +270,7 @@ Public Class ImportExportTests
                       "Import complete." & vbCrLf & "Records processed:  3" & vbCrLf & "Records imported:  0"}, said)
         ' number, the assessment corrected, whether corrected itself, status, a value, the number in the stored record
         Assert.Equal("2-00001 00 - Y 3 10 00;2-00002 01 2-00001 Y 3 10 01;2-00003 02 2-00002 - 3 20 02",
-                     Sql(dir, "SELECT group_concat(QID || ' ' || CORR_NUM || ' ' || ifnull(P_QID, '-') || ' ' || ifnull(CORRECTED, '-') || ' ' || ACTIONRS || ' ' || IRF30 || ' ' || substr(IRFEXPRT, 58, 2), ';') FROM IRF"))
+                     Sql(dir & "IRF.MDB", "SELECT group_concat(QID || ' ' || CORR_NUM || ' ' || ifnull(P_QID, '-') || ' ' || ifnull(CORRECTED, '-') || ' ' || ACTIONRS || ' ' || IRF30 || ' ' || substr(IRFEXPRT, 58, 2), ';') FROM IRF"))
         Directory.Delete(dir, True)
     End Sub
 
@@ -289,12 +279,12 @@ Public Class ImportExportTests
     <Fact>
     Public Sub OnlyTheAdministratorImportsAndExports()
         Dim dir = DataFolder(), offered As New List(Of Boolean)
-        Sql(dir, "INSERT INTO EMPLOYEE (LOGNAME, PASSWORD, FULLNAME, TAG) VALUES ('clerk', 'clerk123', 'Data Clerk', 'D;')")
+        Sql(dir & "IRF.MDB", "INSERT INTO EMPLOYEE (LOGNAME, PASSWORD, FULLNAME, TAG) VALUES ('clerk', 'clerk123', 'Data Clerk', 'D;')")
         Dim stage As Integer, users = {"admin", "clerk"}
         RunMain(dir, Sub(login, main)
                          If stage Mod 2 = 0 AndAlso login IsNot Nothing AndAlso main Is Nothing Then
                              If stage = 4 Then Click(login, Ctl(login, "btnCancel")) : Return
-                             Ctl(login, "Username").Text = users(stage \ 2) : Ctl(login, "Password").Text = users(stage \ 2) & "123" : Click(login, Ctl(login, "btnOK"))
+                             SignIn(login, users(stage \ 2), users(stage \ 2) & "123")
                          ElseIf stage Mod 2 = 1 AndAlso main IsNot Nothing Then
                              offered.AddRange(New ToolStripItem() {main.ImportBtn, main.ExportBtn, main.menuImport, main.menuExport}.Select(Function(c) c.Available AndAlso c.Enabled))
                              Click(main, main.logOff)

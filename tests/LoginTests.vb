@@ -18,9 +18,7 @@ Public Class LoginTests
         Dim said = RunMain(dir, Sub(login, main)
                                If stage = 0 AndAlso login IsNot Nothing Then
                                    stage = 1
-                                   Ctl(login, "Username").Text = "admin"
-                                   Ctl(login, "Password").Text = "admin123"
-                                   Click(login, Ctl(login, "btnOK"))
+                                   SignIn(login, "admin", "admin123")
                                ElseIf stage = 1 AndAlso main IsNot Nothing Then
                                    stage = 2
                                    shownUser = CStr(ModuleField("basFENTAVEL", "CurrentUserName"))
@@ -58,9 +56,7 @@ Public Class LoginTests
                                If main IsNot Nothing Then mainShown = True
                                If stage = 0 AndAlso login IsNot Nothing Then
                                    stage = 1
-                                   Ctl(login, "Username").Text = "admin"
-                                   Ctl(login, "Password").Text = "admin12"
-                                   Click(login, Ctl(login, "btnOK"))
+                                   SignIn(login, "admin", "admin12")
                                ElseIf stage = 1 AndAlso login IsNot Nothing AndAlso Ctl(login, "Password").Text = "" Then
                                    stage = 2
                                    passwordCleared = True

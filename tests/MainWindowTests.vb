@@ -2,30 +2,14 @@ Imports System.Diagnostics
 Imports System.IO
 Imports System.Reflection
 Imports System.Windows.Forms
-Imports Mono.Data.Sqlite
 Imports FENTAVEL
 
 ' The main window's jobs from the program's start: patients, assessments, archive, roles, preferences, help, about, exit.
 Public Class MainWindowTests
 
-    Private Shared Sub Exec(ByVal dir As String, ByVal sql As String)
-        Using cn As New SqliteConnection("Data Source=" & dir & "IRF.MDB")
-            cn.Open()
-            Using cmd = cn.CreateCommand()
-                cmd.CommandText = sql
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
     Private Shared Function Column(ByVal list As ListView, ByVal index As Integer) As String
         Return String.Join(",", list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(index).Text))
     End Function
-
-    ' Selects the row whose column holds text, as a click on it would.
-    Private Shared Sub SelectRow(ByVal list As ListView, ByVal column As Integer, ByVal text As String)
-        list.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(column).Text = text).Selected = True
-    End Sub
 
     ' An action of the user's, run from the message loop; the session's next step waits until it has returned (with
     ' the dialogs it opened closed).
@@ -74,9 +58,7 @@ Public Class MainWindowTests
                                             onDialog(dialog)
                                         ElseIf stage = 0 AndAlso login IsNot Nothing Then
                                             stage = 1
-                                            Ctl(login, "Username").Text = "admin"
-                                            Ctl(login, "Password").Text = "admin123"
-                                            Click(login, Ctl(login, "btnOK"))
+                                            SignIn(login, "admin", "admin123")
                                         ElseIf busy > 0 Then
                                         ElseIf stage >= 1 AndAlso stage <= steps.Length AndAlso main IsNot Nothing Then
                                             stage += 1
@@ -103,7 +85,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub FindPatientsByEachSearchChoiceAndByUnit()
         Dim dir = DataFolder()
-        Exec(dir, "UPDATE PATIENTS SET IRF2 = 'MC111', IRF3 = 'MD111', UNIT = 'EAST';" &
+        Sql(dir & "IRF.MDB", "UPDATE PATIENTS SET IRF2 = 'MC111', IRF3 = 'MD111', UNIT = 'EAST';" &
              "INSERT INTO PATIENTS (FU_PATID, IRF4, IRF5A, IRF6, IRF7, IRF5B, IRF2, IRF3, UNIT) VALUES ('2', 'BOB', 'OTHERMAN', '02/02/1940', '000000002', 'PC0002', 'MC222', 'MD222', 'WEST')")
         Dim found As New List(Of String)
         Dim said = Session(dir, Nothing, Nothing,
@@ -158,7 +140,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub SelectAPatientToSeeItsAssessmentsAndAnAssessmentToWorkOn()
         Dim dir = DataFolder()
-        Exec(dir, "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS, IRFSYSDT, ABSTRAID) VALUES ('1-00001', '00', '2', '01/02/2020', 'admin'), ('1-00002', '01', '3', '01/03/2020', 'admin')")
+        Sql(dir & "IRF.MDB", "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS, IRFSYSDT, ABSTRAID) VALUES ('1-00001', '00', '2', '01/02/2020', 'admin'), ('1-00002', '01', '3', '01/03/2020', 'admin')")
         Dim assessments As String = Nothing, current As String = Nothing, spoken As New StringWriter, before = Console.Out
         Console.SetOut(spoken)
         SetField("PublicDeclares", "Voice", New SpeechLib.SpVoice)
@@ -183,7 +165,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub AddDeleteHideAndDisplayAssessments()
         Dim dir = DataFolder()
-        Exec(dir, "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS, IRFSYSDT) VALUES ('1-00001', '00', '2', '01/02/2020'), ('1-00002', '00', '3', '01/03/2020'), ('1-00003', '00', '6', '01/04/2020');" &
+        Sql(dir & "IRF.MDB", "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS, IRFSYSDT) VALUES ('1-00001', '00', '2', '01/02/2020'), ('1-00002', '00', '3', '01/03/2020'), ('1-00003', '00', '6', '01/04/2020');" &
              "UPDATE PATIENTS SET LAST_ASMT_ID = 3")
         Dim lists As New List(Of String)
         Dim look = Sub(main As frmMain) lists.Add(Column(main.assDBList, 7) & " " & Column(main.assDBList, 4))
@@ -194,7 +176,7 @@ Public Class MainWindowTests
                            End Sub,
                            Sub(main)
                                look(main)
-                               Exec(dir, "UPDATE FACILITY SET FAC_NAME = NULL")
+                               Sql(dir & "IRF.MDB", "UPDATE FACILITY SET FAC_NAME = NULL")
                                Press(main, main.addAss_button)
                            End Sub,
                            Sub(main)
@@ -240,7 +222,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub CorrectAnAssessmentByModificationInactivationAndFromAnInactivation()
         Dim dir = DataFolder()
-        Exec(dir, "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS, IRFSYSDT, IRF5A, IRFEXPRT) VALUES ('1-00001', '00', '6', '01/02/2020', 'TESTPATIENT', 'B2 RECORD');" &
+        Sql(dir & "IRF.MDB", "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS, IRFSYSDT, IRF5A, IRFEXPRT) VALUES ('1-00001', '00', '6', '01/02/2020', 'TESTPATIENT', 'B2 RECORD');" &
              "UPDATE PATIENTS SET LAST_ASMT_ID = 1")
         Dim lists As New List(Of String), corrections As Integer
         Dim look = Sub(main As frmMain) lists.Add(Column(main.assDBList, 7) & " " & Column(main.assDBList, 3) & " " & Column(main.assDBList, 4) & " " &
@@ -269,7 +251,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub CmgShowsWhatTheGrouperComputedFromTheRecord()
         Dim dir = DataFolder()
-        Exec(dir, "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS, IRFSYSDT, IRFEXPRT) VALUES ('1-00001', '00', '6', '01/02/2024', '" & DataRecord() & "')")
+        Sql(dir & "IRF.MDB", "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS, IRFSYSDT, IRFEXPRT) VALUES ('1-00001', '00', '6', '01/02/2024', '" & DataRecord() & "')")
         Dim shown As String = Nothing
         Dim said = Session(dir, Sub(dialog)
                                     shown = String.Join(" ", {"txtCMG", "txtCMGVer", "txtCMGErrorcode", "txtMotor", "txtCognitive", "txtAge", "txtDLLVer"}.Select(Function(n) Ctl(dialog, n).Text))
@@ -288,7 +270,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub ReadOnlyModeAndArchivingAPatientAndRestoringItThroughTheArchive()
         Dim dir = DataFolder()
-        Exec(dir, "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS) VALUES ('1-00001', '00', '3'), ('1-00002', '00', '6'), ('2-00001', '00', '2');" &
+        Sql(dir & "IRF.MDB", "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS) VALUES ('1-00001', '00', '3'), ('1-00002', '00', '6'), ('2-00001', '00', '2');" &
              "INSERT INTO PATIENTS (FU_PATID, IRF4, IRF5A, IRF6) VALUES ('2', 'BOB', 'OTHERMAN', '02/02/1940')")
         Dim seen As New List(Of String)
         Dim look = Sub(main As frmMain) seen.Add(main.Text & ": " & Column(main.patientDBList, 1) & " / " & main.patientNameLabel.Text & " / " & main.archPatient_button.Text)
@@ -333,7 +315,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub LogOffAndOnAsEachRoleShowsWhatTheRoleMayUse()
         Dim dir = DataFolder()
-        Exec(dir, "INSERT INTO EMPLOYEE (LOGNAME, PASSWORD, TAG) VALUES ('super', 'pw1', 'A;'), ('entry', 'pw2', 'D;'), ('viewer', 'pw3', 'V;')")
+        Sql(dir & "IRF.MDB", "INSERT INTO EMPLOYEE (LOGNAME, PASSWORD, TAG) VALUES ('super', 'pw1', 'A;'), ('entry', 'pw2', 'D;'), ('viewer', 'pw3', 'V;')")
         Dim users = {"admin admin123", "super pw1", "entry pw2", "viewer pw3"}, signedIn As Integer, shown As New List(Of String)
         Dim said = RunMain(dir, Sub(login, main)
                                     If main IsNot Nothing AndAlso signedIn > shown.Count Then
@@ -350,9 +332,7 @@ Public Class MainWindowTests
                                         If signedIn > users.Length Then
                                             Click(login, Ctl(login, "btnCancel"))
                                         Else
-                                            Ctl(login, "Username").Text = users(signedIn - 1).Split(" "c)(0)
-                                            Ctl(login, "Password").Text = users(signedIn - 1).Split(" "c)(1)
-                                            Click(login, Ctl(login, "btnOK"))
+                                            SignIn(login, users(signedIn - 1).Split(" "c)(0), users(signedIn - 1).Split(" "c)(1))
                                         End If
                                     End If
                                 End Sub)
@@ -365,7 +345,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub PreferencesTurnOnSection508MessagesThatTheHiddenAssessmentsBoxThenGives()
         Dim dir = DataFolder()
-        Exec(dir, "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS) VALUES ('1-00001', '00', '4'), ('1-00002', '00', '2')")
+        Sql(dir & "IRF.MDB", "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS) VALUES ('1-00001', '00', '4'), ('1-00002', '00', '2')")
         Try
             Dim said = Session(dir, Sub(dialog)
                                         CType(Ctl(dialog, "chk508"), CheckBox).Checked = True

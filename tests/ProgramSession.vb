@@ -38,14 +38,39 @@ Friend Module ProgramSession
         Return f.Controls.Find(name, True)(0)
     End Function
 
-    Public Function Employee(ByVal dataFolder As String, ByVal column As String) As String
-        Using cn As New SqliteConnection("Data Source=" & dataFolder & "IRF.MDB")
+    ' Every control on a control, at any depth.
+    Public Function All(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(All(x)))
+    End Function
+
+    ' Selects the row of the list whose column holds text, as a click on it would.
+    Public Sub SelectRow(ByVal list As ListView, ByVal column As Integer, ByVal text As String)
+        list.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(column).Text = text).Selected = True
+    End Sub
+
+    ' Fills the login window and presses OK.
+    Public Sub SignIn(ByVal login As Form, ByVal user As String, ByVal password As String)
+        Ctl(login, "Username").Text = user
+        Ctl(login, "Password").Text = password
+        Click(login, Ctl(login, "btnOK"))
+    End Sub
+
+    ' Runs SQL (its ? given by values) on a data file; returns the first column of the first row, "" for none or Null.
+    Public Function Sql(ByVal file As String, ByVal text As String, ByVal ParamArray values() As Object) As String
+        Using cn As New SqliteConnection("Data Source=" & file)
             cn.Open()
             Using cmd = cn.CreateCommand()
-                cmd.CommandText = "SELECT " & column & " FROM EMPLOYEE WHERE LOGNAME = 'admin'"
+                cmd.CommandText = text
+                For Each v In values
+                    cmd.Parameters.Add(New SqliteParameter With {.Value = v})
+                Next
                 Return If(cmd.ExecuteScalar(), "").ToString()
             End Using
         End Using
+    End Function
+
+    Public Function Employee(ByVal dataFolder As String, ByVal column As String) As String
+        Return Sql(dataFolder & "IRF.MDB", "SELECT " & column & " FROM EMPLOYEE WHERE LOGNAME = 'admin'")
     End Function
 
     ' A data folder with copies of the shipped data files and one patient, set as the program's DataPath; the backup
@@ -54,14 +79,8 @@ Friend Module ProgramSession
         Dim dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "login_" & Guid.NewGuid().ToString("N"))).FullName & "/"
         File.Copy(Path.Combine(BinFolder, "IRF.MDB"), dir & "IRF.MDB")
         File.Copy(Path.Combine(BinFolder, "IRFTRACK.MDB"), dir & "IRFTRACK.MDB")
-        Using cn As New SqliteConnection("Data Source=" & dir & "IRF.MDB")
-            cn.Open()
-            Using cmd = cn.CreateCommand()
-                cmd.CommandText = "INSERT INTO PATIENTS (FU_PATID, IRF4, IRF5A, IRF6, IRF7, IRF5B) VALUES ('1', 'ANN', 'TESTPATIENT', '01/01/1950', '000000001', 'PC0001');" &
-                    "UPDATE FACILITY SET LAST_PAT_ID = '1'"
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
+        Sql(dir & "IRF.MDB", "INSERT INTO PATIENTS (FU_PATID, IRF4, IRF5A, IRF6, IRF7, IRF5B) VALUES ('1', 'ANN', 'TESTPATIENT', '01/01/1950', '000000001', 'PC0001');" &
+            "UPDATE FACILITY SET LAST_PAT_ID = '1'")
         Settings.Item("DataPath") = dir
         Settings.Item("BackupPath") = dir
         Return dir

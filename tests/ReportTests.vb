@@ -1,7 +1,6 @@
 Imports System.IO
 Imports System.Reflection
 Imports System.Windows.Forms
-Imports Mono.Data.Sqlite
 Imports FENTAVEL
 
 ' The reports and printing of the main window, as a user does them: the administrator signs in, selects the test
@@ -10,19 +9,6 @@ Imports FENTAVEL
 Public Class ReportTests
 
     Private Shared ReadOnly StandIn As String = Path.GetFullPath(Path.Combine(BinFolder, "../../../../stubs/Acrobat/ACRORD32.EXE"))
-
-    Private Shared Sub Sql(ByVal file As String, ByVal text As String, ByVal ParamArray values() As Object)
-        Using cn As New SqliteConnection("Data Source=" & file)
-            cn.Open()
-            Using cmd = cn.CreateCommand()
-                cmd.CommandText = text
-                For Each v In values
-                    cmd.Parameters.Add(New SqliteParameter With {.Value = v})
-                Next
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
 
     ' A data folder holding an assessment of the test patient with values on each screen and its export record; the
     ' reports are written to it.
@@ -42,9 +28,7 @@ Public Class ReportTests
         Dim said = RunMain(dir, Sub(login, main)
                                     If stage = -2 AndAlso login IsNot Nothing Then
                                         stage = -1
-                                        Ctl(login, "Username").Text = "admin"
-                                        Ctl(login, "Password").Text = "admin123"
-                                        Click(login, Ctl(login, "btnOK"))
+                                        SignIn(login, "admin", "admin123")
                                     ElseIf stage = -1 AndAlso main IsNot Nothing Then
                                         stage = 0
                                         main.patientDBList.Items(0).Selected = True
@@ -72,18 +56,15 @@ Public Class ReportTests
         Return Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
     End Function
 
-    Private Shared Function All(ByVal items As ToolStripItemCollection) As IEnumerable(Of ToolStripItem)
-        Return items.Cast(Of ToolStripItem)().SelectMany(Function(i) {i}.Concat(If(TypeOf i Is ToolStripDropDownItem, All(CType(i, ToolStripDropDownItem).DropDownItems), {})))
-    End Function
-
-    Private Shared Function All(ByVal c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(All(x)))
+    ' Every item of a menu, at any depth.
+    Private Shared Function AllItems(ByVal items As ToolStripItemCollection) As IEnumerable(Of ToolStripItem)
+        Return items.Cast(Of ToolStripItem)().SelectMany(Function(i) {i}.Concat(If(TypeOf i Is ToolStripDropDownItem, AllItems(CType(i, ToolStripDropDownItem).DropDownItems), {})))
     End Function
 
     ' Picks a command of the shown viewer's menu; False while no viewer is shown.
     Private Shared Function Use(ByVal name As String) As Boolean
         Dim v = Shown(Of frmAR3Viewer)()
-        Return v IsNot Nothing AndAlso Press(v, All(CType(Ctl(v, "MenuStrip1"), MenuStrip).Items).First(Function(i) i.Name = name))
+        Return v IsNot Nothing AndAlso Press(v, AllItems(CType(Ctl(v, "MenuStrip1"), MenuStrip).Items).First(Function(i) i.Name = name))
     End Function
 
     ' Picks a report from the menu View / Print Reports shows; False before it is shown.
@@ -91,7 +72,7 @@ Public Class ReportTests
         Dim menu = CType(GetType(frmMain).GetField("reportMenu", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main), ContextMenuStrip)
         If menu Is Nothing OrElse Not menu.Visible Then Return False
         menu.Close()
-        Return Press(main, All(menu.Items).First(Function(i) i.Text = text))
+        Return Press(main, AllItems(menu.Items).First(Function(i) i.Text = text))
     End Function
 
     ' The text the shown viewer shows (Nothing while none is shown), then its Exit.

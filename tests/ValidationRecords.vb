@@ -26,23 +26,22 @@ Friend Module ValidationRecords
 
     ''' <summary>A good data record with the given "location=value" changes.</summary>
     Public Function DataRecord(ByVal ParamArray changes() As String) As String
-        Dim line As String = Space(1258)
         Dim vars As Collection = LoadedDictionary().IRFPAIVars
-        For Each change As String In GoodData.Concat(changes)
-            Dim parts() As String = change.Split("="c)
-            Dim v As clsIRFPAIVar = vars(parts(0))
-            Mid(line, v.StartPos, v.Length) = parts(1).PadRight(v.Length)
-        Next
-        Return line
+        Return Record(GoodData.Concat(changes), Function(location) New Integer() {vars(location).StartPos, vars(location).Length})
     End Function
 
     Public Function HeaderRecord(ByVal ParamArray changes() As String) As String
-        Dim line As String = Space(1258)
         Dim vars As Collection = LoadedDictionary().HeaderVars
-        For Each change As String In GoodHeader.Concat(changes)
+        Return Record(GoodHeader.Concat(changes), Function(location) New Integer() {vars(location).start_pos, vars(location).IRFPAIlen})
+    End Function
+
+    ' A line of 1258 spaces with each "location=value" written where place gives the location's start and length.
+    Private Function Record(ByVal values As IEnumerable(Of String), ByVal place As Func(Of String, Integer())) As String
+        Dim line As String = Space(1258)
+        For Each change As String In values
             Dim parts() As String = change.Split("="c)
-            Dim v As clsHeaderTrailer = vars(parts(0))
-            Mid(line, v.start_pos, v.IRFPAIlen) = parts(1).PadRight(v.IRFPAIlen)
+            Dim at() As Integer = place(parts(0))
+            Mid(line, at(0), at(1)) = parts(1).PadRight(at(1))
         Next
         Return line
     End Function
