@@ -74,11 +74,21 @@ Partial Public Class frmMain
     ''' Clears the in-use mark of the selected assessment, as the end of data entry does.
     ''' </summary>
     Private Sub menuReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuReset.Click
+        Dim conn As New OleDb.OleDbConnection(ModuleDataConn)
+        Dim cmd As OleDb.OleDbCommand
+
         If CurrentQID = vbNullString Then
             MessageBox.Show("Please select an assessment.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
-        Transaction.TransactionExecute(ModuleDataConn, "UPDATE " & ModuleName & " SET isinuse = NULL WHERE qid = '" & Replace(CurrentQID, "'", "''") & "'")
+        Try
+            conn.Open()
+            cmd = New OleDb.OleDbCommand("UPDATE " & ModuleName & " SET isinuse = NULL WHERE qid = ?", conn)
+            cmd.Parameters.AddWithValue("?", CurrentQID)
+            cmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
         Call RefreshAssessmentList(CurrentQID)
     End Sub
 

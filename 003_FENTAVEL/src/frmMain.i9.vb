@@ -1,4 +1,5 @@
 Imports System.ComponentModel
+Imports System.Data.OleDb
 
 ''' <summary>
 ''' Reports and printing from the main window: the data report of the selected assessment (Print
@@ -28,7 +29,13 @@ Partial Public Class frmMain
 
     ' The selected assessment's row of the module table.
     Private Function SelectedAssessment() As DataRow
-        Return Transaction.OpenRecordset("SELECT * FROM " & ModuleName & " WHERE qid = '" & Replace(CurrentQID, "'", "''") & "'", ModuleDataConn).Tables("BASE").Rows(0)
+        Dim ds As New DataSet
+        Using da As New OleDbDataAdapter
+            da.SelectCommand = New OleDbCommand("SELECT * FROM " & ModuleName & " WHERE qid = ?", New OleDbConnection(ModuleDataConn))
+            da.SelectCommand.Parameters.AddWithValue("?", CurrentQID)
+            da.Fill(ds, "BASE")
+        End Using
+        Return ds.Tables("BASE").Rows(0)
     End Function
 
     Private Sub printReport_button_Click(ByVal sender As Object, ByVal e As EventArgs) Handles printReport_button.Click
