@@ -77,6 +77,8 @@ Friend Module ProgramSession
     ' folder is set so that the main window does not ask for one.
     Public Function DataFolder() As String
         Dim dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "login_" & Guid.NewGuid().ToString("N"))).FullName & "/"
+        ' Mono's file dialog falls back to the desktop folder and stalls on a message when it is missing, as on a new machine
+        Environment.GetFolderPath(Environment.SpecialFolder.Desktop, Environment.SpecialFolderOption.Create)
         File.Copy(Path.Combine(BinFolder, "IRF.MDB"), dir & "IRF.MDB")
         File.Copy(Path.Combine(BinFolder, "IRFTRACK.MDB"), dir & "IRFTRACK.MDB")
         Sql(dir & "IRF.MDB", "INSERT INTO PATIENTS (FU_PATID, IRF4, IRF5A, IRF6, IRF7, IRF5B) VALUES ('1', 'ANN', 'TESTPATIENT', '01/01/1950', '000000001', 'PC0001');" &
@@ -93,17 +95,27 @@ Friend Module ProgramSession
     ' tests' folder (where the build puts the program and its files) as the program's folder. answer, when given, names
     ' the button for a message box's text (Nothing: OK or No). The upgrade question is not returned.
     Public Function RunMain(ByVal dataFolder As String, ByVal stepAct As Action(Of frmLogin, frmMain), Optional ByVal answer As Func(Of String, String) = Nothing) As List(Of String)
-        Dim said As New List(Of String), started = Now, failed As Exception = Nothing, loginForm As Form = Nothing
+        Dim said As New List(Of String), started = Now, failed As Exception = Nothing, loginForm As Form = Nothing, answered As New HashSet(Of Form)
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
-                               Dim open = Application.OpenForms.Cast(Of Form)().ToList()
+                               Dim open As List(Of Form)
+                               Try
+                                   open = Application.OpenForms.Cast(Of Form)().ToList()
+                               Catch ex As InvalidOperationException ' the import's worker thread opened or closed a message box meanwhile
+                                   Return
+                               End Try
                                If failed Is Nothing AndAlso (Now - started).TotalSeconds > 60 Then failed = New TimeoutException("The session did not end within 60 s.")
-                               For Each box In open.Where(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")
+                               Dim boxes = open.Where(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm").ToList()
+                               For Each box In boxes
+                                   If Not answered.Add(box) Then Continue For
                                    said.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
                                    Dim choice = If(answer Is Nothing OrElse failed IsNot Nothing, Nothing, answer(said.Last()))
-                                   box.Controls.OfType(Of Button)().First(Function(b) If(choice Is Nothing, b.Text = "OK" OrElse b.Text = "No", b.Text = choice)).PerformClick()
-                                   Return
+                                   Dim button = box.Controls.OfType(Of Button)().First(Function(b) If(choice Is Nothing, b.Text = "OK" OrElse b.Text = "No", b.Text = choice))
+                                   ' pressed on the box's own thread: the import shows its boxes from its worker thread
+                                   box.BeginInvoke(New MethodInvoker(AddressOf button.PerformClick))
+                                   Exit For
                                Next
+                               If boxes.Count > 0 Then Return
                                If failed IsNot Nothing Then
                                    ' A step failed or the run timed out: the top modal window is cancelled (the main
                                    ' window without its exit prompt), down to the login (which a previous session's
