@@ -35,7 +35,7 @@ Public Class ConvertTests
     End Function
 
     Private Shared Function Shown() As frmConvert
-        Environment.GetFolderPath(Environment.SpecialFolder.Desktop, Environment.SpecialFolderOption.Create) ' as DataFolder does
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop)) ' as DataFolder does
         Dim f As New frmConvert
         f.Show()
         Return f

@@ -78,7 +78,7 @@ Friend Module ProgramSession
     Public Function DataFolder() As String
         Dim dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "login_" & Guid.NewGuid().ToString("N"))).FullName & "/"
         ' Mono's file dialog falls back to the desktop folder and stalls on a message when it is missing, as on a new machine
-        Environment.GetFolderPath(Environment.SpecialFolder.Desktop, Environment.SpecialFolderOption.Create)
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
         File.Copy(Path.Combine(BinFolder, "IRF.MDB"), dir & "IRF.MDB")
         File.Copy(Path.Combine(BinFolder, "IRFTRACK.MDB"), dir & "IRFTRACK.MDB")
         Sql(dir & "IRF.MDB", "INSERT INTO PATIENTS (FU_PATID, IRF4, IRF5A, IRF6, IRF7, IRF5B) VALUES ('1', 'ANN', 'TESTPATIENT', '01/01/1950', '000000001', 'PC0001');" &
