@@ -165,6 +165,10 @@ Friend Module ProgramSession
             For Each f In Application.OpenForms.Cast(Of Form)().ToList()
                 f.Dispose()
             Next
+            ' the session's fonts are finalized now, not on the finalizer thread while the next session makes its own:
+            ' libgdiplus's font code is not safe for that
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
         End Try
         If failed IsNot Nothing Then Throw New Exception(String.Join(" | ", said), failed)
         said.RemoveAll(Function(text) text = Upgrade)

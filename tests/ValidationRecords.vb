@@ -7,7 +7,7 @@ Imports IRF_PAI_Validation
 ''' </summary>
 Friend Module ValidationRecords
 
-    Public ReadOnly BinFolder As String = AppDomain.CurrentDomain.BaseDirectory
+    Public ReadOnly BinFolder As String = Path.GetDirectoryName(GetType(ValidationRecords).Assembly.Location) & "/"
 
     Public ReadOnly DictConn As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & BinFolder & "\IRFdict.mdb"
 
