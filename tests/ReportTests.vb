@@ -224,6 +224,22 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub PrintFormsWithoutShowingTheReaderGivesItThePrinter()
+        Dim dir = AssessmentFolder(), printed = dir & "printed.txt", said As List(Of String) = Nothing
+        UseReader(dir, printed)
+        Settings.Item("silentPrinting") = "True"
+        Try
+            WithBlankForm(Sub() said = Session(dir, Nothing, Function(main) Press(main, main.PrintForms_button), Function(main) ReaderDone(printed)))
+        Finally
+            Settings.Item("silentPrinting") = "False"
+        End Try
+        Assert.Empty(said)
+        ' No printer is installed here: the printer name, driver and port are empty.
+        Assert.Equal("Acrobat Reader stand-in: /t " & dir & "/Temp/ACROIRF.FDF   ", File.ReadAllLines(printed)(0))
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
     Public Sub PrintFromFileAsksForEachAssessmentAndCancelStops()
         Dim dir = AssessmentFolder(), printed = dir & "printed.txt", submission = dir & "submission.txt", said As List(Of String) = Nothing
         File.WriteAllLines(submission, {HeaderRecord(), DataRecord(), DataRecord("CORRECTION_NUM=01", "5A=SECOND"), DataRecord("5A=THIRD"), TrailerRecord(3)})
