@@ -252,7 +252,7 @@ Public Class MainWindowTests
     Public Sub CmgShowsWhatTheGrouperComputedFromTheRecord()
         Dim dir = DataFolder()
         Sql(dir & "IRF.MDB", "INSERT INTO IRF (QID, CORR_NUM, ACTIONRS, IRFSYSDT, IRFEXPRT) VALUES ('1-00001', '00', '6', '01/02/2024', '" & DataRecord() & "')")
-        Dim shown As String = Nothing
+        Dim shown As String = Nothing, enabledAfter As Boolean
         Dim said = Session(dir, Sub(dialog)
                                     shown = String.Join(" ", {"txtCMG", "txtCMGVer", "txtCMGErrorcode", "txtMotor", "txtCognitive", "txtAge", "txtDLLVer"}.Select(Function(n) Ctl(dialog, n).Text))
                                     Press(dialog, Ctl(dialog, "ButtonOK"))
@@ -261,9 +261,11 @@ Public Class MainWindowTests
                                main.patientDBList.Items(0).Selected = True
                                main.assDBList.Items(0).Selected = True
                                Press(main, main.CMG_button)
-                           End Sub)
+                           End Sub,
+                           Sub(main) enabledAfter = main.Enabled)
         Assert.Empty(said)
         Assert.Equal("B1001 STUB 2.60 0 10 1 74 CMG stand-in 2.60", shown)
+        Assert.True(enabledAfter)
         Directory.Delete(dir, True)
     End Sub
 

@@ -5,7 +5,7 @@ Public Class frmCMG
 
     Private Sub ButtonOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ButtonOK.Click
         ' The designer sets ControlBox to False, so this button is the only close path.
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     ''' <summary>
