@@ -348,7 +348,7 @@ Public Class DataEntryTests
     <Fact>
     Public Sub HelpOnAFieldAndTheEditMenuOfADateBox()
         Dim dir = WithAssessment("IRF12 = '01/10/2024'")
-        Dim help As String() = Nothing, menu As String() = Nothing, copied As String = Nothing
+        Dim help As String() = Nothing, menu As String() = Nothing, copied As String = Nothing, edited As New List(Of String)
         Dim said = Run(dir, Open(False),
                        OnScreen("1. Identification", Sub(f) Press(f, "cmdnext")),
                        OnScreen("2. Admission", Sub(f)
@@ -367,12 +367,23 @@ Public Class DataEntryTests
                                                     admitted.SelectAll()
                                                     admitted.ContextMenu.MenuItems(2).PerformClick() ' Copy
                                                     copied = Clipboard.GetText()
+                                                    admitted.Select(3, 2)
+                                                    admitted.ContextMenu.MenuItems(1).PerformClick() ' Cut
+                                                    edited.Add(admitted.Text & "|" & Clipboard.GetText())
+                                                    admitted.Select(3, 0)
+                                                    admitted.ContextMenu.MenuItems(3).PerformClick() ' Paste it back
+                                                    edited.Add(admitted.Text)
+                                                    admitted.Select(0, 2)
+                                                    admitted.ContextMenu.MenuItems(3).PerformClick() ' Paste over the month
+                                                    f.SelectNextControl(admitted, True, True, True, True)
+                                                    edited.Add(Stored(dir, "IRF12"))
                                                     Press(f, "cmdcancel")
                                                 End Sub))
         Assert.True(said.Count = 0, String.Join(" | ", said))
         Assert.Equal({"Help - Admission date", "Date the patient was admitted."}, help)
         Assert.Equal({"Undo", "Cut", "Copy", "Paste", "Delete"}, menu)
         Assert.Equal("01/10/2024", copied)
+        Assert.Equal({"01/20/24|10", "01/10/2024", "10/10/2024"}, edited)
         IO.Directory.Delete(dir, True)
     End Sub
 

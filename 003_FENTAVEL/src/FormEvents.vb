@@ -207,13 +207,16 @@ L0:
         If theoption = "UNDO" Then
             themask.Undo()
         ElseIf theoption = "CUT" Then
-            themask.Cut()
+            ' Under Mono a masked box's Cut and Paste leave its text as it was; its Text takes the change (the text
+            ' is padded to the mask, as it shows, so that the selection falls within it).
+            themask.Copy()
+            themask.Text = themask.Text.PadRight(themask.Mask.Length).Remove(themask.SelectionStart, themask.SelectionLength)
         ElseIf theoption = "COPY" Then
             themask.Copy()
         ElseIf theoption = "PASTE" Then
-            themask.Paste()
+            themask.Text = themask.Text.PadRight(themask.Mask.Length).Remove(themask.SelectionStart, themask.SelectionLength).Insert(themask.SelectionStart, Clipboard.GetText())
         ElseIf theoption = "DELETE" Then
-            themask.Cut()
+            PopUp("CUT", themask)
         End If
     End Sub
     ''' <summary>
