@@ -8,15 +8,16 @@ Public Class DataEntryTests
     Private Const Qid = "1-00001"
 
     ' A data folder with the test patient's assessment 1-00001: an original, New, with the facility's and the patient's
-    ' data as the assessment was made, and the given column settings ("COLUMN = 'value', …"). The patient is female; her
-    ' IRF5B and IRF7 are one letter and a postal code, as the dictionary's record holds them (the record of the case is
-    ' built when data entry ends). Speech, the vertical layout and the accessibility mode are off.
+    ' data as the assessment was made, and the given column settings ("COLUMN = 'value', …"). The patient is female, with
+    ' the Medicare, Medicaid, patient ID and Social Security numbers that the patient form stores in IRF2, IRF3, IRF5B and
+    ' IRF7 (the record of the case is built when data entry ends). Speech, the vertical layout and the accessibility mode
+    ' are off.
     Private Shared Function WithAssessment(ByVal columns As String) As String
         Dim dir = DataFolder()
         For Each setting In {"SAPI", "VerticalDE", "comp508"}
             Settings.Item(setting) = False
         Next
-        Sql(dir & "IRF.MDB", "UPDATE PATIENTS SET IRF2 = 'MC0001', IRF8 = '2', IRF5B = 'P', IRF7 = '01000', LAST_ASMT_ID = 1; INSERT INTO IRF (QID, REC_ID, CORR_NUM, ACTIONRS, REABSTRA, ABSTRAID, IRFSYSDT, VERSION, VERSIONI, IRF1A, IRF1B, STATE_CD, FAC_ID, SFT_VER, SFTW_ID," &
+        Sql(dir & "IRF.MDB", "UPDATE PATIENTS SET IRF2 = 'MC100', IRF3 = 'MD2001', IRF8 = '2', IRF5B = 'PID100', IRF7 = '111223333', LAST_ASMT_ID = 1; INSERT INTO IRF (QID, REC_ID, CORR_NUM, ACTIONRS, REABSTRA, ABSTRAID, IRFSYSDT, VERSION, VERSIONI, IRF1A, IRF1B, STATE_CD, FAC_ID, SFT_VER, SFTW_ID," &
             " VERSION_CD1, VERSION_CD2, IRF2, IRF3, IRF4, IRF5A, IRF5B, IRF6, IRF7, IRF8, IRF9, IRF10, IRF11, FAC_DOC_CD) SELECT '" & Qid & "', 'B2', '00', '2', '0', 'admin'," &
             " '01/02/2024', '12', 'IRF22', FAC_NAME, FED_ID, FAC_ST, FAC_ID, SFT_VER, SFTW_ID, VERSION_CD1, VERSION_CD2, IRF2, IRF3, IRF4, IRF5A, IRF5B, IRF6, IRF7, IRF8, IRF9," &
             " IRF10, IRF11, FAC_DOC_CD FROM FACILITY, PATIENTS WHERE CURFACIL = '*' AND FU_PATID = '1'" & If(columns = "", "", "; UPDATE IRF SET " & columns))
@@ -223,6 +224,7 @@ Public Class DataEntryTests
                        Open(False),
                        OnScreen("1. Identification", Sub(f)
                                                          shown.AddRange({Field(f, "IRF4")(0).Text, String.Join(",", Checked(f, "IRF8"))})
+                                                         shown.AddRange({"IRF2", "IRF3", "IRF5B", "IRF7"}.Select(Function(n) All(f).OfType(Of Label)().First(Function(l) CStr(l.Tag) = n).Text & " " & Field(f, n)(0).Text))
                                                          Press(f, "cmdnext")
                                                      End Sub),
                        OnScreen("2. Admission", Sub(f)
@@ -236,7 +238,8 @@ Public Class DataEntryTests
         Assert.Equal({"The patient information has changed.  Update the assessment?"}, said) ' the name and sex differ from the patient's now
         Assert.Equal({"BETH", "1", "01/10/2024", "10:30", "09", "001", "12", "Went home." & vbCrLf & "Walks alone.", ""},
                      {"IRF4", "IRF8", "IRF12", "DE_ADM_TM", "DE_IMPAIR", "IRF22", "IRF30", "DE_REMARK", "IRF20A"}.Select(Function(c) Stored(dir, c)))
-        Assert.Equal({"BETH", "Male", "01/10/2024", "10:30", "Cardiac condition", "Friends", "Went home." & vbCrLf & "Walks alone.", ""}, shown)
+        Assert.Equal({"BETH", "Male", "Medicare number MC100", "Medicaid number MD2001", "Patient ID number PID100", "Social security number 111223333",
+                      "01/10/2024", "10:30", "Cardiac condition", "Friends", "Went home." & vbCrLf & "Walks alone.", ""}, shown)
         IO.Directory.Delete(dir, True)
     End Sub
 
@@ -276,9 +279,9 @@ Public Class DataEntryTests
         Dim seen As New List(Of String), errors As String() = Nothing, status As String = Nothing
         Dim said = Run(dir, Open(False),
                        OnScreen("1. Identification", Sub(f)
-                                                         Type(f, "IRF3", "123")
-                                                         seen.Add(Field(f, "IRF3")(0).Focused & " " & Stored(dir, "IRF3"))
-                                                         Type(f, "IRF3", "123456789")
+                                                         Type(f, "IRF7", "123")
+                                                         seen.Add(Field(f, "IRF7")(0).Focused & " " & Stored(dir, "IRF7"))
+                                                         Type(f, "IRF7", "123456789")
                                                          Press(f, "cmdnext")
                                                      End Sub),
                        OnScreen("2. Admission", Sub(f)
@@ -306,7 +309,7 @@ Public Class DataEntryTests
         Assert.Equal({"True 123", "True /  / ", "IRF30", "Admission completed,Case in active use"}, seen)
         Assert.Equal({"ERROR:  A value is required for this field. (30.Days of therapy) "}, errors)
         Assert.Equal("Adm complete", status)
-        Assert.Equal({"123456789", "01/12/2024", "10", "1", "Y", ""}, {"IRF3", "IRF13", "IRF30", "ACTIONRS", "ADM_COMP", "ISINUSE"}.Select(Function(c) Stored(dir, c)))
+        Assert.Equal({"123456789", "01/12/2024", "10", "1", "Y", ""}, {"IRF7", "IRF13", "IRF30", "ACTIONRS", "ADM_COMP", "ISINUSE"}.Select(Function(c) Stored(dir, c)))
         IO.Directory.Delete(dir, True)
     End Sub
 

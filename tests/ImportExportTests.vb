@@ -84,7 +84,7 @@ Public Class ImportExportTests
     End Function
 
     ' The values of an assessment ready for export.
-    Private Const Ready As String = "IRF2 = 'PC0001', IRF8 = '2', IRF11 = '01000', IRF12 = '01/02/2024', IRF13 = '01/04/2024', IRF20A = '01', " &
+    Private Const Ready As String = "IRF2 = 'PC0001', IRF3 = 'MD2001', IRF8 = '2', IRF11 = '01000', IRF12 = '01/02/2024', IRF13 = '01/04/2024', IRF20A = '01', " &
         "IRF21 = '123.4', IRF22 = '010', IRF30 = '10', IRF40 = '01/20/2024', ACTIONRS = '5'"
 
     Private Shared Function Items(ByVal list As Control) As String()

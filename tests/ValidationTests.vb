@@ -121,9 +121,9 @@ Public Class ValidationTests
     <Fact>
     Public Sub DataFieldRules()
         Assert.Empty(check())
-        Assert.Equal({"ERROR:  A value is required for this field. (2.Patient control number)"}, check("2= "))
-        Assert.Equal({"ERROR:  The value must be left justified. ( PC1" & Space(14) & ") (2.Patient control number)"}, check("2= PC1"))
-        Assert.Equal({"ERROR:  The value must be alphanumeric. (PC-1" & Space(14) & ") (2.Patient control number)"}, check("2=PC-1"))
+        Assert.Equal({"ERROR:  A value is required for this field. (2.Medicare number)"}, check("2= "))
+        Assert.Equal({"ERROR:  The value must be left justified. ( PC1" & Space(14) & ") (2.Medicare number)"}, check("2= PC1"))
+        Assert.Equal({"ERROR:  The value must be alphanumeric. (PC-1" & Space(14) & ") (2.Medicare number)"}, check("2=PC-1"))
         Assert.Equal({"ERROR:  The '-' (UTD) character is not allowed for this field. (--) (20A.Discharged to)"}, check("20A=--"))
         Assert.Equal({"ERROR:  The value is not a valid ICD-9 code. (1234   ) (21.Main diagnosis)"}, check("21=1234"))
         Assert.Equal({"ERROR:  The numeric value must contain leading zeros. (  1) (30.Days of therapy)"}, check("30=  1"))

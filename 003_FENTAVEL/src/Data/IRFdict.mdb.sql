@@ -27,16 +27,16 @@ INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnum
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('VERSION_CD2','IRF',18,'Specification version','Specification version',5,10);
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('SFTW_ID','IRF',18,'Software identifier','Software identifier',9,11);
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('CMS_OTH2','IRF',18,'Reserved','Reserved',78,12);
-INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF2','IRF',18,'Patient control number','Patient control number',18,13);
+INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF2','IRF',18,'Medicare number','Medicare number',18,13);
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('CMS_OTH3','IRF',18,'Reserved','Reserved',61,14);
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF4','IRF',18,'First name','First name',12,15);
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF5A','IRF',18,'Last name','Last name',18,16);
-INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF5B','IRF',18,'Middle initial','Middle initial',1,17);
+INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF5B','IRF',18,'Patient ID number','Patient ID number',7,17);
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('CMS_OTH4','IRF',18,'Reserved','Reserved',7,18);
-INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF3','IRF',18,'Social security number','Social security number',9,19);
+INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF3','IRF',18,'Medicaid number','Medicaid number',9,19);
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF8','IRF',1,'Sex','Sex',1,20);
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF6','IRF',10,'Birth date','Birth date',8,21);
-INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF7','IRF',18,'Postal code','Postal code',5,22);
+INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF7','IRF',18,'Social security number','Social security number',9,22);
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF12','IRF',10,'Admission date','Admission date',8,23);
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF13','IRF',10,'Assessment reference date','Assessment reference date',8,24);
 INSERT INTO MASTER (fieldname,pcfile,edittype,title,fieldtitle,fieldlen,fieldnumb) VALUES ('IRF20A','IRF',1,'Discharged to','Discharged to',2,25);
@@ -69,13 +69,13 @@ INSERT INTO IRF_d100 VALUES (9,70,5,'VERSION_CD1','Record version','TEXT,SP',NUL
 INSERT INTO IRF_d100 VALUES (10,75,5,'VERSION_CD2','Specification version','TEXT,SP',NULL,NULL,NULL,NULL,0,'VERSION_CD2');
 INSERT INTO IRF_d100 VALUES (11,80,9,'SFTW_ID','Software identifier','ALPHANUMERIC,SP',NULL,NULL,NULL,NULL,0,'SFTW_ID');
 INSERT INTO IRF_d100 VALUES (12,89,78,'CMS_OTH2','Reserved','SP',NULL,NULL,NULL,NULL,0,'CMS_OTH2');
-INSERT INTO IRF_d100 VALUES (13,167,18,'2','Patient control number','ALPHANUMERIC',NULL,NULL,NULL,NULL,0,'IRF2');
+INSERT INTO IRF_d100 VALUES (13,167,18,'2','Medicare number','ALPHANUMERIC',NULL,NULL,NULL,NULL,0,'IRF2');
 INSERT INTO IRF_d100 VALUES (14,185,61,'CMS_OTH3','Reserved','SP',NULL,NULL,NULL,NULL,0,'CMS_OTH3');
 INSERT INTO IRF_d100 VALUES (15,246,12,'4','First name','TEXT',NULL,NULL,NULL,NULL,0,'IRF4');
 INSERT INTO IRF_d100 VALUES (16,258,18,'5A','Last name','TEXT',NULL,NULL,NULL,NULL,0,'IRF5A');
-INSERT INTO IRF_d100 VALUES (17,276,7,'5B','Middle initial','TEXT,SP',NULL,NULL,NULL,NULL,0,'IRF5B');
+INSERT INTO IRF_d100 VALUES (17,276,7,'5B','Patient ID number','TEXT,SP',NULL,NULL,NULL,NULL,0,'IRF5B');
 INSERT INTO IRF_d100 VALUES (18,283,1,'CMS_OTH4','Reserved','SP',NULL,NULL,NULL,NULL,0,'CMS_OTH4');
-INSERT INTO IRF_d100 VALUES (19,284,9,'3','Social security number','NUMERIC,SP',NULL,NULL,NULL,NULL,0,'IRF3');
+INSERT INTO IRF_d100 VALUES (19,284,9,'3','Medicaid number','ALPHANUMERIC,SP',NULL,NULL,NULL,NULL,0,'IRF3');
 INSERT INTO IRF_d100 VALUES (20,293,1,'8','Sex','1,2',NULL,NULL,NULL,NULL,0,'IRF8');
 INSERT INTO IRF_d100 VALUES (21,294,8,'6','Birth date',NULL,'YYYYMMDD','DATE',NULL,NULL,0,'IRF6');
 INSERT INTO IRF_d100 VALUES (22,302,5,'11','Zip code','ALPHANUMERIC,SP',NULL,NULL,NULL,NULL,0,'IRF11');
@@ -94,7 +94,7 @@ INSERT INTO IRF_d100 VALUES (34,612,142,'CMS_OTH6','Reserved','SP',NULL,NULL,NUL
 INSERT INTO IRF_d100 VALUES (35,754,10,'CMG','Case mix group','TEXT,SP',NULL,NULL,'I',NULL,0,'CMG');
 INSERT INTO IRF_d100 VALUES (36,764,10,'CMG_VER','Case mix group version','TEXT,SP',NULL,NULL,'I',NULL,0,'CMG_VER');
 INSERT INTO IRF_d100 VALUES (37,774,1,'10','Marital status','1,2,3,4,5,SP',NULL,NULL,NULL,NULL,0,'IRF10');
-INSERT INTO IRF_d100 VALUES (38,775,9,'7','Postal code','ALPHANUMERIC,SP',NULL,NULL,NULL,NULL,0,'IRF7');
+INSERT INTO IRF_d100 VALUES (38,775,9,'7','Social security number','ALPHANUMERIC,SP',NULL,NULL,NULL,NULL,0,'IRF7');
 INSERT INTO IRF_d100 VALUES (39,784,1,'9A','Race: first group','0,1,sp',NULL,'CHECKLIST',NULL,NULL,2,'IRF9');
 INSERT INTO IRF_d100 VALUES (40,785,1,'9B','Race: second group','0,1,sp',NULL,'CHECKLIST',NULL,NULL,3,'IRF9');
 INSERT INTO IRF_d100 VALUES (41,786,1,'9C','Race: third group','0,1,sp',NULL,'CHECKLIST',NULL,NULL,4,'IRF9');
@@ -152,8 +152,7 @@ UPDATE MASTER SET fielddata='Male;Female;', fieldvalue='1;2;', mandatory=1 WHERE
 UPDATE MASTER SET fielddata='Home;Another facility;Other;', fieldvalue='01;02;51;', help='Where the patient went on discharge.' WHERE fieldname='IRF20A';
 UPDATE MASTER SET fielddata='Home;Another facility;Other;', fieldvalue='01;02;51;', help='Where the patient came from.' WHERE fieldname='IRF20B';
 UPDATE MASTER SET fielddata='Family;Friends;None of the above;', fieldvalue='1;2;3;' WHERE fieldname='IRF22';
-UPDATE MASTER SET fieldformat='999999999', tag='REQDIGIT;' WHERE fieldname='IRF3';
-UPDATE MASTER SET fieldformat='99999' WHERE fieldname='IRF7';
+UPDATE MASTER SET fieldformat='999999999', tag='REQDIGIT;' WHERE fieldname='IRF7';
 UPDATE MASTER SET fieldformat='999', help='Number of days with therapy.' WHERE fieldname='IRF30';
 UPDATE MASTER SET tag='UPPERCASE;' WHERE fieldname IN ('IRF4','IRF5A','IRF5B');
 UPDATE MASTER SET mandatory=1 WHERE fieldname IN ('IRF5A','IRF12');
@@ -193,7 +192,7 @@ CREATE TABLE VIEWS (screenname TEXT COLLATE NOCASE, fieldname TEXT COLLATE NOCAS
 INSERT INTO VIEWS (screenname,fieldname,"order","top","left",height,width) VALUES
  ('IRFID','HDR_ID',1,0,120,300,6000),('IRFID','IRF4',2,400,120,600,3000),('IRFID','IRF5A',3,400,3300,600,3500),
  ('IRFID','IRF5B',4,1100,120,600,1500),('IRFID','IRF3',5,1100,3300,600,2500),('IRFID','IRF8',6,1800,120,1000,2500),
- ('IRFID','IRF6',7,1800,3300,600,2500),('IRFID','IRF7',8,2900,120,600,2000),
+ ('IRFID','IRF6',7,1800,3300,600,2500),('IRFID','IRF7',8,2900,120,600,2000),('IRFID','IRF2',9,2900,3300,600,2500),
  ('IRFADM','HDR_ADM',1,0,120,300,6000),('IRFADM','IRF12',2,400,120,600,2500),('IRFADM','DE_ADM_TM',3,400,3300,600,2000),
  ('IRFADM','IRF13',4,1100,120,600,2500),('IRFADM','IRF21',5,1800,120,900,5000),('IRFADM','DE_IMPAIR',6,2800,120,600,5000),
  ('IRFADM','IRF22',7,3500,120,1200,4000),
