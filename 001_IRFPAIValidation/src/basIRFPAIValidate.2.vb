@@ -168,7 +168,7 @@ ErrorHandler:
 
     ''' <summary>
     ''' Fields are keyed by their upper-cased location, so a duplicate location makes Add raise and
-    ''' the handler exits with a partly filled collection.
+    ''' the handler passes the error on to the caller.
     ''' </summary>
     Public Sub Build_IRF_PAI_Header_Trailer_Set_Collection(ByVal ModuleDictConn As String, ByVal loctablename As String, ByRef loc_IRFPAI_header_trailer_record_set As Collection, ByVal isheader As Boolean)
         On Error GoTo ErrorHandler
@@ -226,7 +226,7 @@ ErrorHandler:
 
 Exit Sub
 ErrorHandler:
-    Exit Sub
+    Err.Raise(Err.Number, Err.Source, Err.Description)
 
     End Sub
 
