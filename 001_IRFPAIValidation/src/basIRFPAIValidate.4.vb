@@ -250,6 +250,8 @@ OnlyUTD_error:
 							' becomes 12 AM, and hour 14 becomes 02 PM.
 							If Val(loctime) = 0 Then
 								loctime = "12"
+							ElseIf Val(loctime) = 12 Then
+								locmod = "PM"
 							ElseIf Val(loctime) > 12 Then 
 								locmod = "PM"
 								loctime = Trim(Str(Val(loctime) - 12))
