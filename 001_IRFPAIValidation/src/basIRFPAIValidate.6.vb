@@ -70,8 +70,8 @@ Partial Module basIRFPAIValidate
                             End If
                         Else
                             If ((Mid$(data_tmp, 1, 1) = "-") And ((OnlyUTD(data_tmp)))) Then
-                                ' UTD is accepted when the range list contains '-' anywhere.
-                                If (InStr("," & Trim$(IRFPAI_vars(i).range) & ",", "-") > 0) Or (InStr("," & Trim$(IRFPAI_vars(i).range) & ",", ",-") > 0) Then
+                                ' UTD is accepted when an entry of the range list starts with '-'.
+                                If (InStr("," & Trim$(IRFPAI_vars(i).range) & ",", ",-,") > 0) Or (InStr("," & Trim$(IRFPAI_vars(i).range) & ",", ",-") > 0) Then
                                 Else
                                     Call Build_Error_Collection(IRFPAI_vars(i).fieldname, i, _
                                         "The '-' (UTD) character is not allowed for this field. (" _
@@ -231,9 +231,9 @@ Partial Module basIRFPAIValidate
                                     ' acceptable.
                                     If InStr(checklist_tmp, "1") > 0 Then
                                     Else
-                                        ' This test is case-sensitive, unlike the "SP" test for
+                                        ' This test is case-insensitive, like the "SP" test for
                                         ' empty fields.
-                                        If InStr(IRFPAI_vars(i).range, "sp") = 0 Then 'If at least one of the others is checked, then N/A is OK; Assumes no N/A option when N/A isn't possible
+                                        If InStr(UCase(IRFPAI_vars(i).range), "SP") = 0 Then 'If at least one of the others is checked, then N/A is OK; Assumes no N/A option when N/A isn't possible
                                             Call Build_Error_Collection(IRFPAI_vars(i).fieldname, i, "There are no values for the checklist; at least one option must be checked.' (" & data_tmp & ")", "ERROR", loc_IRFPAI_error_set, IRFPAI_vars(i).location, IRFPAI_vars(i).form_desc)
                                         End If
                                     End If
