@@ -168,7 +168,8 @@ ErrorHandler:
                             ' Here the span counts as start-exclusive and end-inclusive, so a new
                             ' field 40 may equal another assessment's irf12.
                             If CDate(loctest_date) > CDate(.Item("irf12")) And _
-                               CDate(loctest_date) <= CDate(.Item("irf40")) Then
+                               (CDate(loctest_date) <= CDate(.Item("irf40")) Or _
+                                CDate(locprevious_date) < CDate(.Item("irf12"))) Then
                                 Build_Error_Collection("40", IRFPAI_vars.Item("40").ExportOrder, _
                                                "Value conflicts with previous dates of " & _
                                                Trim(.Item("irf13") & vbNullString) & _
