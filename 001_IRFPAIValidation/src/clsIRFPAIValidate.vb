@@ -7,12 +7,12 @@ Public Class clsIRFPAIValidate
     Public TrailerVars As Collection
 
     ''' <summary>
-    ''' All three collections are replaced on every call. Under Resume Next, a failing build leaves
-    ''' its collection empty or part-filled and the next build still runs.
+    ''' All three collections are replaced on every call. An error in the header or trailer build is
+    ''' raised to the caller, and the builds after it do not run; BuildIRF_PAIVars shows its own errors.
     ''' </summary>
     Public Sub LoadCollections(ByVal ModuleDictConn As String, ByVal loctablename As String)
         ' build and save the class object collection of IRF-PAI variables
-        On Error Resume Next
+        On Error GoTo 0
         IRFPAIVars = New Collection
         TrailerVars = New Collection
         HeaderVars = New Collection
