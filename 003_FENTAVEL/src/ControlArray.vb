@@ -85,7 +85,7 @@ Public Class ControlArray
             If verticaloption = "MEDQUEST" Then
                 thenewlabel.AutoSize = False
             Else
-                thenewlabel.Size = New System.Drawing.Size(width, height)
+                If height <> -1 Then thenewlabel.Size = New System.Drawing.Size(width, height)
                 ' For a Single, Nothing is 0, so 0 keeps the inherited font. A value of 12 gives a
                 ' 12-point font with the same face and style.
                 If newfontsize <> Nothing Then
@@ -234,7 +234,7 @@ Public Class ControlArray
             thenewcheckbox.AccessibleName = thecombadexter & ", " & title
             If verticaloption = "MEDQUEST" Then
             Else
-                thenewcheckbox.Size = New System.Drawing.Size(width, height)
+                If height <> -1 Then thenewcheckbox.Size = New System.Drawing.Size(width, height)
                 If Not (newfontsize = Nothing) Then
                     thenewcheckbox.Font = New System.Drawing.Font(thenewcheckbox.Font.Name, newfontsize, thenewcheckbox.Font.Style)
                 End If
@@ -270,7 +270,7 @@ Public Class ControlArray
                                             title & ", this item is read only"
             If verticaloption = "MEDQUEST" Then
             Else
-                thenewroCheckbox.Size = New System.Drawing.Size(width, height)
+                If height <> -1 Then thenewroCheckbox.Size = New System.Drawing.Size(width, height)
                 If Not (newfontsize = Nothing) Then
                     thenewroCheckbox.Font = New System.Drawing.Font(thenewroCheckbox.Font.Name, newfontsize, thenewroCheckbox.Font.Style)
                 End If
@@ -573,6 +573,7 @@ Public Class ControlArray
                     ' Every GetHdc must be paired with ReleaseHdc before the Graphics object is
                     ' used again.
                     new_graphic.ReleaseHdc()
+                    new_graphic.Dispose()
                     new_graphic = Nothing
                 End If
             End If
