@@ -397,7 +397,8 @@ PROC_ERR:
 								' them.
 								If InStr(Varcollection.Item(i).additional_properties, "ENABLEONLY:") > 0 Then
 									temp_string = Mid(Varcollection.Item(i).additional_properties, InStr(Varcollection.Item(i).additional_properties, "ENABLEONLY:"))
-									temp_string = Mid(temp_string, 12, InStr(Varcollection.Item(i).additional_properties, ";") - 2)
+									temp_string = Mid(temp_string, 12)
+									If InStr(temp_string, ";") > 0 Then temp_string = Mid(temp_string, 1, InStr(temp_string, ";") - 1)
 								Else
 									temp_string = vbNullString
 								End If
@@ -469,6 +470,7 @@ PROC_ERR:
 ' An error here ends the whole pass, unlike the other routines, which resume; fields not yet
 ' reached keep action_triggered set and are picked up on the next call.
 PROC_ERR:
+		PublicDeclares.de_public.startDataEntryflag = False
 
 	End Sub
 
