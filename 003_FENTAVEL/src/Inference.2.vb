@@ -25,7 +25,7 @@ Partial Module Inference
         Dim v As Object
         Dim idx As Integer
         Dim datasethandle As DataSet = Nothing
-        ' Keeps the entry depth, because a FIRERULE chain is handed a copy of it rather than the
+        ' Keeps the entry depth; a FIRERULE chain is handed a copy of it, one lower, rather than the
         ' shared counter.
         cascaderule = cascade_rule_number
         If cascade_rule_number = 0 Then
@@ -39,7 +39,7 @@ Partial Module Inference
         For i = 1 To ubound_rule
             s_rule_type = CStr(v.Rules(i).rule_type)
             If s_rule_type = "FIRERULE" And do_firerule Then
-                idx = cascaderule
+                idx = cascaderule - 1
                 fire_rule_name = CStr(v.Rules(i).fire_rule_id)
                 FireItemSaveRules(dictconn, fire_rule_name, Varcollection, Rulecollection, idx, do_firerule, fired_by_dataentry)
             ElseIf s_rule_type = "SAVE" Then
