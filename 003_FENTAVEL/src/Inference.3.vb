@@ -9,7 +9,7 @@ Partial Module Inference
     ''' Returns the left side of a condition as text. That is a field's value, a day count between
     ''' two fields, or the text itself, with "@" standing for an empty value.
     ''' </summary>
-    Public Function GetLeftSideValue(ByVal Varcollection As Collection, ByVal leftside As String, ByVal value_type As Integer, ByVal do_english As Boolean, ByVal english As String, ByVal english_only As Boolean, ByVal english_values As String, ByVal right_side_value_for_date_time As String) As String
+    Public Function GetLeftSideValue(ByVal Varcollection As Collection, ByVal leftside As String, ByVal value_type As Integer, ByVal do_english As Boolean, ByRef english As String, ByVal english_only As Boolean, ByRef english_values As String, ByVal right_side_value_for_date_time As String) As String
         Dim begin_pos, end_pos As Integer
         Dim match As String
         Dim ret_val As String
@@ -117,6 +117,9 @@ Partial Module Inference
 
                 'strip out from open paren 
                 string1 = Mid(leftside, InStr(leftside, "(") + 1, 9999)
+                If Right(string1, 1) = ")" Then
+                    string1 = Mid(string1, 1, Len(string1) - 1)
+                End If
                 'go from closing paren to minus sign
                 calendar_end_date = Mid(string1, 1, InStr(string1, "-") - 1)
                 'go from minus sign to end
