@@ -7,9 +7,9 @@ Partial Module Inference
                              , ByVal rightside As String _
                              , ByVal value_type As Integer _
                              , ByVal do_english As Boolean _
-                             , ByVal english As String _
+                             , ByRef english As String _
                              , ByVal english_only As Boolean _
-                             , ByVal english_values As String _
+                             , ByRef english_values As String _
                              , ByVal left_side_value_for_date_time As String) As String
     Dim datestr1, datestr2, startstr, endstr As String
     datestr1 = Nothing : datestr2 = Nothing : startstr = Nothing : endstr = Nothing
@@ -51,7 +51,7 @@ Partial Module Inference
           datestr2 = Varcollection.Item(endstr).value
           datetype1 = Varcollection.Item(startstr).edittype
           datetype2 = Varcollection.Item(endstr).edittype
-          If ValidDate(datestr1, datetype1) = True And ValidDate(datestr2, datetype2) = True Then rightsidevar = Trim(Str(DateDiff("w", DateValue(datestr1), DateValue(datestr2), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)))
+          If ValidDate(datestr1, datetype1) = True And ValidDate(datestr2, datetype2) = True Then rightsidevar = Trim(Str(BizDays(DateValue(datestr1), DateValue(datestr2))))
         End If
         value_type = 7
         If do_english = True Then
@@ -63,6 +63,7 @@ Partial Module Inference
           rightsidevar = "BADVALUE"
           Dim strspstr As String
           strspstr = Mid(rightside, InStr(rightside, "(") + 1, 9999)
+          If Right(strspstr, 1) = ")" Then strspstr = Mid(strspstr, 1, Len(strspstr) - 1)
           startstr = Mid(strspstr, 1, InStr(strspstr, "-") - 1)
           endstr = Mid(strspstr, InStr(strspstr, "-") + 1, 9999)
           datestr1 = Varcollection.Item(startstr).value
