@@ -11,7 +11,7 @@ Module PublicDeclares
     ''' Win32 locks only one window at a time; passing zero unlocks it, so every lock needs a
     ''' matching zero call.
     ''' </summary>
-    Declare Function LockWindowUpdate Lib "user32" (ByVal hwndLock As Long) As Long
+    Declare Function LockWindowUpdate Lib "user32" (ByVal hwndLock As IntPtr) As Integer
     ''' <summary>
     ''' Untyped, so it is Object and its calls bind late under Option Strict Off.
     ''' </summary>
