@@ -94,9 +94,8 @@ Update_Controls_After_Item_Entry_err:
         End If
         Exit Function
 update_value_err:
-        ' An error resumes at the following statement; False is returned unless a Return True is
-        ' reached.
-        Resume Next
+        ' Any error ends the function and returns False.
+        Return False
 
     End Function
 
