@@ -19,8 +19,8 @@ Module Share
         For Z = 1 To ScreenControls.Count
             For m = 1 To ScreenControls(Z).controls.Count
                 cont = ScreenControls(Z).controls(m).screencontrol
-                ' constr is not cleared between controls, so a control of another type shows the
-                ' last matched type.
+                ' constr is cleared for each control, so a control of another type shows no type.
+                constr = Nothing
                 If TypeOf cont Is Label Then
                     constr = "LABEL"
                 ElseIf TypeOf cont Is RadioButton Then
@@ -247,8 +247,10 @@ Err_QualifyPath:
     Public Function ReplaceChars(ByVal cString As String, ByVal cFrom As String, ByVal cTo As String) As String
         'This function allows you to replace character(s) 
         If cFrom <> Nothing And cString <> Nothing Then
-            While InStr(cString, cFrom)
-                cString = Mid(cString, 1, InStr(cString, cFrom) - 1) & cTo & Mid(cString, InStr(cString, cFrom) + 1, 9999)
+            Dim pos As Integer = InStr(cString, cFrom)
+            While pos > 0
+                cString = Mid(cString, 1, pos - 1) & cTo & Mid(cString, pos + 1, 9999)
+                pos = InStr(pos + Len(cTo), cString, cFrom)
             End While
         End If
         ReplaceChars = cString
