@@ -29,7 +29,7 @@ Public Class StartDataEntry
 		
 ErrorHandler: 
         Share.MsgBox("Error in BeginDataEntry:  " & Err.Description, MessageBoxIcon.Hand)
-		tempform.Dispose()
+		If Not tempform Is Nothing Then tempform.Dispose()
 		Exit Sub
 		
 	End Sub
