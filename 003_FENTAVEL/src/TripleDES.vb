@@ -40,14 +40,22 @@ Public Class TripleDES
         Dim memoryStream As New System.IO.MemoryStream()       ' Create the streams used for decryption.
 
         Dim cryptStream As New System.Security.Cryptography.CryptoStream(memoryStream, cryptoTransform, System.Security.Cryptography.CryptoStreamMode.Write)
-        cryptStream.Write(inputInBytes, 0, inputInBytes.Length)
-        cryptStream.FlushFinalBlock()
-        memoryStream.Position = 0
-        Dim result(memoryStream.Length - 1) As Byte
+        Try
+            cryptStream.Write(inputInBytes, 0, inputInBytes.Length)
+            cryptStream.FlushFinalBlock()
+            memoryStream.Position = 0
+            Dim result(memoryStream.Length - 1) As Byte
 
-        memoryStream.Read(result, 0, memoryStream.Length)
-        cryptStream.Close()
-        Dim utfD As New UTF8Encoding()
-        Return utfD.GetString(result)
+            memoryStream.Read(result, 0, memoryStream.Length)
+            Dim utfD As New UTF8Encoding()
+            Return utfD.GetString(result)
+        Finally
+            Try
+                cryptStream.Close()
+            Finally
+                cryptoTransform.Dispose()
+                tdesProvider.Clear()
+            End Try
+        End Try
     End Function
 End Class
