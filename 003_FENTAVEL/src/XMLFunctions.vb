@@ -6,7 +6,9 @@ Module XMLFunctions
 
         ' This skips past the opening tag, which is Len(loctag) + 2 characters. Example: tag "ab"
         ' in "<ab>x</ab>" gives start 5 and end 6, which returns "x".
-        bindex = InStr(xmlstr, "<" & loctag & ">") + Len(loctag) + 2
+        bindex = InStr(xmlstr, "<" & loctag & ">")
+        If bindex = 0 Then Return Nothing
+        bindex = bindex + Len(loctag) + 2
         ' Only the first occurrence is used, and the opening tag must have no attributes.
         eindex = InStr(xmlstr, "</" & loctag & ">")
         ' If the closing tag is missing or comes first, the length is negative. The error is
