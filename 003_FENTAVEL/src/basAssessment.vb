@@ -44,7 +44,7 @@ Module basAssessment
                 errmsg = "The assessment is in use and cannot be deleted."
             Else
                 'if the assessment has been exported, is completed, or is hidden then exit.
-                Select Case locdr("actionrs")
+                Select Case locdr("actionrs") & vbNullString
                     ' These are ASMT_EXPORTED, ASMT_HIDDEN and ASMT_COMPLETED.
                     Case "3", "4", "6"
                         errmsg = "Exported, Completed, and Hidden assessments cannot be deleted."

@@ -20,7 +20,7 @@ Module basIRFPAIprint
             With rs.Tables("BASE").Rows(0)
                 ' Concatenating vbNullString turns a null column into an empty string.
                 pr_exportstring = .Item("IRFEXPRT") & vbNullString
-                Dim actionval = .Item("ACTIONRS")
+                Dim actionval = .Item("ACTIONRS") & vbNullString
                 ' Any ACTIONRS other than 3, 5 or 6 shows a warning, and printing still goes
                 ' ahead.
                 If Not (actionval = "3" Or actionval = "5" Or actionval = "6") Then
@@ -157,12 +157,12 @@ Module basIRFPAIprint
             With startinfo
                 ' The printer path, printer name and version are each wrapped in quotes so values
                 ' containing spaces stay single arguments.
-                .Arguments = " /t " & ctemppath & "ACROIRF.FDF" & Space(1) & """" & printerPath & """" & " " & """" & printer_name & """" & " " & """" & acrobat_version & """"
+                .Arguments = " /t " & """" & ctemppath & "ACROIRF.FDF" & """" & Space(1) & """" & printerPath & """" & " " & """" & printer_name & """" & " " & """" & acrobat_version & """"
                 .WindowStyle = ProcessWindowStyle.Hidden
             End With
         Else
             With startinfo
-                .Arguments = " /p " & ctemppath & "ACROIRF.FDF"
+                .Arguments = " /p " & """" & ctemppath & "ACROIRF.FDF" & """"
                 .WindowStyle = ProcessWindowStyle.Normal
             End With
         End If
