@@ -99,7 +99,8 @@ Module basInferenceOld
 						' After "#", an "S" means a list lookup. Anything else means a range from
 						' "!" to "}".
 						If Mid(locitmstr, InStr(locitmstr, "#") + 1, 1) = "S" Then
-							If InStr(Mid(locitmstr, InStr(locitmstr, ","), Len(locitmstr)), locreq & ",") > 0 Or InStr(Mid(locitmstr, InStr(locitmstr, ","), Len(locitmstr)), locreq & "}") > 0 Then
+							secondvalue = Mid(locitmstr, InStr(locitmstr, ","), Len(locitmstr))
+							If InStr(secondvalue, "," & locreq & ",") > 0 Or InStr(secondvalue, "{" & locreq & "}") > 0 Or InStr(secondvalue, "{" & locreq & ",") > 0 Or InStr(secondvalue, "," & locreq & "}") > 0 Then
 								If InStr(locitmstr, "=") > 0 Then locans = "-1" Else locans = "0"
 							End If
 						Else
@@ -211,6 +212,7 @@ Module basInferenceOld
 				typeno = varsrcearry(Val(Mid(firstsw, tsw + 1, 2)) - 1)
 				loczz = Nothing
 				If eqresultarry(Val(Mid(firstsw, tsw + 1, 2)) - 1) <> Nothing Then
+					If tsw > 1 Then loczz = Mid(firstsw, 1, tsw - 1)
 					loczz = loczz + eqresultarry(Val(Mid(firstsw, tsw + 1, 2)) - 1)
 					If tsw + 2 <> Len(firstsw) Then loczz = loczz & Mid(firstsw, tsw + 3, Len(firstsw))
 				Else
@@ -308,8 +310,8 @@ Module basInferenceOld
 		End If
 		Exit Function
 error2: 
-		Resume
 		System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+		Exit Function
 	End Function
 	
 	Private Function Equation_Convert_Date(ByVal locstrin As String) As String
@@ -361,10 +363,10 @@ L2:
 		If Len(date2) = 10 Then
 			jugkey = Val(Mid(date2, 7, 4))
 			' A 10-character date with a year of 0 to 99 has character 8 set to "1". "03/15/0095"
-			' becomes "03/15/0195", and 100 is then taken off the day count.
+			' becomes "03/15/0195", and the length of those 100 years is then taken off the count.
 			If jugkey >= 0 And jugkey <= 99 Then
 				datestr = Mid(date2, 1, 7) & "1" & Mid(date2, 9, 2)
-				FuDateDiff = DateDiff(dtfmt, date1, datestr) - 100
+				FuDateDiff = DateDiff(dtfmt, date1, datestr) - DateDiff(dtfmt, DateAdd("yyyy", -100, datestr), datestr)
 				Exit Function
 			End If
 		End If
