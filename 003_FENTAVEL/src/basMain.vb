@@ -22,7 +22,7 @@ Module basMain
         If My.Settings.SAPI = True Then AccessOptions.UsingSAPI = My.Settings.SAPI
 
         If My.Settings.SAPI = True Then
-            Voice = CreateObject("SAPI.SpVoice")
+            Voice = CreateVoice()
             If Voice Is Nothing Then
                 Share.MsgBox("Voice SAPI is not installed", MessageBoxIcon.Hand)
             End If
@@ -132,6 +132,14 @@ err_handler:
             frmEncrypt.Dispose()
         End If
     End Sub
+
+    Public Function CreateVoice() As Object
+        Try
+            Return CreateObject("SAPI.SpVoice")
+        Catch
+            Return Nothing
+        End Try
+    End Function
 
     Public Sub SetDataConnVars()
         ModuleDictConn = "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Share.QualifyPath(Application.StartupPath) & ModuleName & "dict.mdb"

@@ -64,7 +64,7 @@ Public Class frmPreferences
             .Save()
         End With
         AccessOptions.UsingSAPI = My.Settings.SAPI
-        If My.Settings.SAPI And Voice Is Nothing Then Voice = CreateObject("SAPI.SpVoice")
+        If My.Settings.SAPI And Voice Is Nothing Then Voice = CreateVoice()
         Me.DialogResult = DialogResult.OK
     End Sub
 
