@@ -61,6 +61,8 @@ Module basModuleDataReport
             ' Apostrophes in the QID are doubled so the value stays inside the SQL literal.
             xwalkrecset = Transaction.OpenRecordset("SELECT * FROM " & ModuleName & " WHERE qid = '" & Replace(QID, "'", "''") & "'", ModuleDataConn)
 
+            pt_name = Nothing
+            dt = Nothing
             If xwalkrecset.Tables("BASE").Rows.Count > 0 Then
                 With xwalkrecset.Tables("BASE").Rows(0)
                     pt_name = .Item("IRF5A") & ""
@@ -240,6 +242,11 @@ errorhandler:
 
 
                             If Len(Trim(pcfile)) = 3 Then
+                                If CurrVar <> Nothing Then
+                                    xwalkrecset.Dispose()
+                                    xwalkrecset = Transaction.OpenRecordset("SELECT * FROM " & ModuleName & " WHERE qid = '" & Replace(CurrentCase, "'", "''") & "'", ModuleDataConn)
+                                    CurrVar = Nothing
+                                End If
                                 displaystr = Trim(xwalkrecset.Tables("BASE").Rows(0).Item(.Item("b.fieldname") & "") & "")
                             Else
                                 ' A pcfile of 4 characters, or fewer than 3, keeps whichever
