@@ -82,6 +82,7 @@ Module basModuleFormReport
                 tSQL1 = tSQL1 & " ORDER BY screenlevel_xwalktest.order,views.order;"
 
                 Screenstbl = Transaction.OpenRecordset(tSQL1, ModuleDictConn)
+                lcnt = 0
 
                 For j = 0 To Screenstbl.Tables("BASE").Rows.Count - 1
                     If worker.CancellationPending = True Then
@@ -206,7 +207,7 @@ Module basModuleFormReport
                             rsNext.Dispose()
                         End With
                         ' Uses the count before incrementing. For example, 50 of 200 rows gives
-                        ' 25. lcnt is not reset between passes.
+                        ' 25. lcnt restarts at zero for each pass.
                         startValue = CInt(lcnt / Screenstbl.Tables("BASE").Rows.Count * 100)
                         worker.ReportProgress(startValue)
                         lcnt = lcnt + 1
