@@ -47,7 +47,7 @@ Module basModuleHistoryReport
                 ' four types above reach this line.
                 rsCAARD = Transaction.OpenRecordset("SELECT * FROM " & n.ObjectType & " WHERE " & varID & " = " & "'" & Replace(n.ObjectIDs(varIndex) & vbNullString, "'", "''") & "' ORDER BY EVENT_DATE", ModuleTrackConn)
 
-                If rsCAARD.Tables("BASE").Rows.Count > 0 Then
+                If rsCAARD IsNot Nothing AndAlso rsCAARD.Tables("BASE").Rows.Count > 0 Then
 
                     For l As Integer = 0 To rsCAARD.Tables("BASE").Rows.Count - 1
 
@@ -59,9 +59,9 @@ Module basModuleHistoryReport
                             'eventid - lookup table conversion to readable event
                             rptitem.EventID = .Item("EVENT_ID").ToString
 
-                            ' The string is compared as a number. An empty EVENT_ID fails the
-                            ' conversion and goes to DB_ERROR. Codes 6–9 and 23 map to UNKNOWN.
-                            Select Case rptitem.EventID
+                            ' The string is read as a number with Val. An empty EVENT_ID reads as 0
+                            ' and maps to UNKNOWN, as do codes 6–9 and 23.
+                            Select Case Val(rptitem.EventID)
                                 Case 1
                                     rptitem.EventName = "PAT_ADD"
                                 Case 2
@@ -133,7 +133,7 @@ Module basModuleHistoryReport
                 End If
 
 
-                rsCAARD.Dispose()
+                If rsCAARD IsNot Nothing Then rsCAARD.Dispose()
 
 
                 ' Fraction of ids done. For example, 1 of 3 gives 33.
