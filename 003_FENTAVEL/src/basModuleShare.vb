@@ -186,6 +186,7 @@ ERROR_LABEL:
                     request.Credentials = System.Net.CredentialCache.DefaultCredentials
 
                     response = CType(request.GetResponse(), System.Net.HttpWebResponse)
+                    response.Close()
 
                     TestURLConnection = True
 
@@ -208,6 +209,7 @@ ERROR_LABEL:
                                 locError = "Protocol error:  " & val.ToString + " - " & resp.StatusCode.ToString()
                             End If
 
+                            resp.Close()
                             resp = Nothing
                         Case System.Net.WebExceptionStatus.CacheEntryNotFound
                             locError = "Cache entry not found"
@@ -251,6 +253,7 @@ ERROR_LABEL:
                     End Select
                 Catch ex As Exception
                     TestURLConnection = False
+                    locError = ex.Message
                 End Try
 
                 request = Nothing
@@ -274,6 +277,7 @@ ERROR_LABEL:
 
         sSQL = "SELECT IsInUse FROM " & ModuleName & " WHERE isinuse = '*'"
         p_oRs = Transaction.OpenRecordset(sSQL, basModuleShare.ModuleDataConn)
+        If p_oRs Is Nothing Then Exit Function
 
         If p_oRs.Tables("BASE").Rows.Count > 0 Then
             p_oRs.Dispose()
@@ -294,7 +298,7 @@ ERROR_HANDLER:
             Resume Next
         End If
 
-        p_oRs.Dispose()
+        If p_oRs IsNot Nothing Then p_oRs.Dispose()
 
         Exit Function
 
