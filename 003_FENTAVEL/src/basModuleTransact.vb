@@ -23,7 +23,7 @@ Module basModuleTransact
         If FromClause <> Nothing Then FromClause = " FROM " & FromClause
         If WhereClause <> Nothing Then WhereClause = " WHERE " & WhereClause
         If OrderClause <> Nothing Then
-            If QueryKey = "MODULEDICTGROUP" Then
+            If QueryKey = ModuleName & "DICTGROUP" Then
                 OrderClause = " GROUP BY " & OrderClause
             Else
                 OrderClause = " ORDER BY " & OrderClause
@@ -123,6 +123,7 @@ Public Sub GetTableSchemaDataSet(ByVal QueryKey As String, ByRef locDataTable As
 
     Exit Sub
 ErrorHandler:
+    If lObjConnection IsNot Nothing Then lObjConnection.Close()
     If ShowErrors = True Then MsgBox(Err.Description, MsgBoxStyle.Critical) Else Resume Next
 End Sub
 
@@ -146,6 +147,7 @@ Public Sub GetIndexSchemaDataSet(ByVal QueryKey As String, ByRef locDataTable As
 
     Exit Sub
 ErrorHandler:
+    If lObjConnection IsNot Nothing Then lObjConnection.Close()
     If ShowErrors = True Then MsgBox(Err.Description, MsgBoxStyle.Critical) Else Resume Next
 End Sub
 
@@ -159,7 +161,7 @@ Public Sub OpenADODBConnection(ByVal QueryKey As String, ByRef locADODBconn As A
             ' main table
             locADODBconn.Open("Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & QualifyPath(locMDBpath) & ModuleName & ".mdb", "", "")
 
-        Case ModuleName & "DICT", ModuleName & "DICTGROUP", "SCREENSETS"
+        Case ModuleName & "DICT", ModuleName & "DICTGROUP", "SCREENSETS", "FIELDSCOLLECTION", "DATAREPORT"
             'dict table
             locADODBconn.Open("Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & QualifyPath(locMDBpath) & ModuleName & "dict.mdb", "", "")
         Case Else
