@@ -114,7 +114,7 @@ Module basPaint
             str = Nothing
             controltop = _ExtraHorizontalMargin + TwipsToPixels(gDpiX, gDpiY, varcollection(counter).top, "Y", theform)
             controlleft = TwipsToPixels(gDpiX, gDpiY, varcollection(counter).left, "X", theform)
-            controlheight = TwipsToPixels(gDpiX, gDpiY, varcollection(counter).height, "X", theform)
+            controlheight = TwipsToPixels(gDpiX, gDpiY, varcollection(counter).height, "Y", theform)
             controlwidth = TwipsToPixels(gDpiX, gDpiY, varcollection(counter).width, "X", theform)
 
             'label paint
@@ -224,7 +224,8 @@ Module basPaint
                 ' character paints a disabled radio. With no key present, every item is enabled.
                 If InStr(varcollection(counter).additional_properties, "ENABLEONLY:") > 0 Then
                     maxdescrsinplace = Mid(varcollection(counter).additional_properties, InStr(varcollection(counter).additional_properties, "ENABLEONLY:"))
-                    maxdescrsinplace = Mid(maxdescrsinplace, 12, InStr(varcollection(counter).additional_properties, ";") - 2)
+                    maxdescrsinplace = Mid(maxdescrsinplace, 12)
+                    If InStr(maxdescrsinplace, ";") > 0 Then maxdescrsinplace = Mid(maxdescrsinplace, 1, InStr(maxdescrsinplace, ";") - 1)
                 Else
                     maxdescrsinplace = Nothing
                 End If
@@ -358,7 +359,8 @@ Module basPaint
                 ' ENABLEONLY is parsed as for radios; read-only check boxes ignore it.
                 If InStr(varcollection(counter).additional_properties, "ENABLEONLY:") > 0 Then
                     maxdescrsinplace = Mid(varcollection(counter).additional_properties, InStr(varcollection(counter).additional_properties, "ENABLEONLY:"))
-                    maxdescrsinplace = Mid(maxdescrsinplace, 12, InStr(varcollection(counter).additional_properties, ";") - 2)
+                    maxdescrsinplace = Mid(maxdescrsinplace, 12)
+                    If InStr(maxdescrsinplace, ";") > 0 Then maxdescrsinplace = Mid(maxdescrsinplace, 1, InStr(maxdescrsinplace, ";") - 1)
                 Else
                     maxdescrsinplace = Nothing
                 End If
@@ -434,9 +436,11 @@ Module basPaint
 getout:
         Next counter
 
+        g.Dispose()
         Exit Sub
 ErrorPaint:
         MsgBox("Error painting vertical", MessageBoxIcon.Hand)
+        g.Dispose()
 
     End Sub
 
@@ -504,8 +508,8 @@ ErrorPaint:
             controlleft = TwipsToPixels(gDpiX, gDpiY, varcollection(counter).left, "X", theform)
             loc_controlleft = controlleft
 
-            controlheight = TwipsToPixels(gDpiX, gDpiY, varcollection(counter).height, "X", theform)
-            controlwidth = TwipsToPixels(gDpiX, gDpiY, varcollection(counter).width, "Y", theform)
+            controlheight = TwipsToPixels(gDpiX, gDpiY, varcollection(counter).height, "Y", theform)
+            controlwidth = TwipsToPixels(gDpiX, gDpiY, varcollection(counter).width, "X", theform)
             labelwidth = controlwidth
 
             lookupstringwidth = GetStringWidth(varcollection(counter).title, g.GetHDC)
@@ -562,7 +566,8 @@ ErrorPaint:
             ElseIf varcollection(counter).edittype = 1 Then
                 If InStr(varcollection(counter).additional_properties, "ENABLEONLY:") > 0 Then
                     maxdescrsinplace = Mid(varcollection(counter).additional_properties, InStr(varcollection(counter).additional_properties, "ENABLEONLY:"))
-                    maxdescrsinplace = Mid(maxdescrsinplace, 12, InStr(varcollection(counter).additional_properties, ";") - 2)
+                    maxdescrsinplace = Mid(maxdescrsinplace, 12)
+                    If InStr(maxdescrsinplace, ";") > 0 Then maxdescrsinplace = Mid(maxdescrsinplace, 1, InStr(maxdescrsinplace, ";") - 1)
                 Else
                     maxdescrsinplace = Nothing
                 End If
@@ -587,7 +592,7 @@ ErrorPaint:
                         labelheight = GetRadioHeight(16, controlheight, controlwidth, GetStringWidth(varcollection(counter).lookup(i).golookup, g.GetHDC))
                         g.ReleaseHdc()
 
-                        PlaceAtInvisibleLabel(varcollection(counter).invisible_label, controlleft, controltop, loc_controlleft, loc_controltop, labelheight, labelwidth)
+                        PlaceAtInvisibleLabel(varcollection(counter).invisible_label, loc_controlleft, loc_controltop, loc_controlleft, loc_controltop, labelheight, labelwidth)
 
                         If maxdescrsinplace <> Nothing Then
                             If Mid(maxdescrsinplace, i, 1) = "1" Then
@@ -611,7 +616,8 @@ ErrorPaint:
             ElseIf varcollection(counter).edittype = 2 Then
                 If InStr(varcollection(counter).additional_properties, "ENABLEONLY:") > 0 Then
                     maxdescrsinplace = Mid(varcollection(counter).additional_properties, InStr(varcollection(counter).additional_properties, "ENABLEONLY:"))
-                    maxdescrsinplace = Mid(maxdescrsinplace, 12, InStr(varcollection(counter).additional_properties, ";") - 2)
+                    maxdescrsinplace = Mid(maxdescrsinplace, 12)
+                    If InStr(maxdescrsinplace, ";") > 0 Then maxdescrsinplace = Mid(maxdescrsinplace, 1, InStr(maxdescrsinplace, ";") - 1)
                 Else
                     maxdescrsinplace = Nothing
                 End If
@@ -632,7 +638,7 @@ ErrorPaint:
                         labelheight = GetCheckBoxHeight(16, controlheight, controlwidth, GetStringWidth(varcollection(counter).lookup(i).golookup, g.GetHDC))
                         g.ReleaseHdc()
 
-                        PlaceAtInvisibleLabel(varcollection(counter).invisible_label, controlleft, controltop, loc_controlleft, loc_controltop, labelheight, labelwidth)
+                        If i = 1 Then PlaceAtInvisibleLabel(varcollection(counter).invisible_label, controlleft, controltop, loc_controlleft, loc_controltop, labelheight, labelwidth)
 
                         If varcollection(counter).svreadonly Or view_only Then
                             VarControlArray.AddNewControl("rocheckbox", Nothing, loc_controltop, loc_controlleft, labelheight, labelwidth, varcollection(counter).lookup(i).golookup, varcollection(counter).fieldname, i & "", varcollection, counter, maxlength, verticaloption, 0, controlname)
@@ -676,6 +682,7 @@ ErrorPaint:
 
 ErrorPaint:
         MsgBox("Painting medquest:" & Err.Description, MessageBoxIcon.Hand)
+        g.Dispose()
 
     End Sub
 
