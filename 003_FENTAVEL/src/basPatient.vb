@@ -113,6 +113,14 @@ ErrProcError:
                 Exit Sub
             End If
             dtsTemp.Dispose()
+            dtsArchive = OpenRecordset("SELECT * FROM archives WHERE isactive = '*'", ModuleDataConn)
+            If dtsArchive.Tables("BASE").Rows.Count <= 0 Then
+                MsgBox("An active archive could not be found.", MessageBoxIcon.Hand)
+                dtsArchive.Dispose()
+                Cursor.Current = Cursors.Default
+                Exit Sub
+            End If
+            dtsArchive.Dispose()
         End If
 
         ' The size warning applies only when archiving out. It counts every assessment in the
@@ -352,9 +360,9 @@ ErrProcError:
                     Else
                         dtsTemp.Dispose()
 
-                        ' In a Jet LIKE pattern each "?" matches one character. So "03/??/1950"
+                        ' In this LIKE pattern each "_" matches one character. So "03/__/1950"
                         ' matches any day in March 1950, and this step ignores the day of birth.
-                        strSQL = "select * from patients where IRF6 LIKE '" & Replace(strMonth & "/??/" & strYear, "'", "''") & "' and IRF4='" & Replace(Trim(IRFPAI_vars("4").data), "'", "''") & "' and IRF5A='" & Replace(Trim(IRFPAI_vars("5A").data), "'", "''") & "' and IRF8='" & Replace(Trim(IRFPAI_vars("8").data), "'", "''") & "'"
+                        strSQL = "select * from patients where IRF6 LIKE '" & Replace(strMonth & "/__/" & strYear, "'", "''") & "' and IRF4='" & Replace(Trim(IRFPAI_vars("4").data), "'", "''") & "' and IRF5A='" & Replace(Trim(IRFPAI_vars("5A").data), "'", "''") & "' and IRF8='" & Replace(Trim(IRFPAI_vars("8").data), "'", "''") & "'"
                         dtsTemp = OpenRecordset(strSQL, ModuleDataConn)
                         If dtsTemp.Tables("BASE").Rows.Count > 0 Then
                             strPatientID = dtsTemp.Tables("BASE").Rows(0).Item("fu_patid")
@@ -465,7 +473,6 @@ ErrProcError:
 
 ErrProcError:
         MsgBox(Err.Description, MessageBoxIcon.Hand)
-        Resume Next
         Cursor.Current = Cursors.Default
         Return (strPatientID)
 
@@ -559,6 +566,7 @@ ErrProcError:
         End If
         dtsAssessment = Nothing
         dtsTemp.Dispose()
+        UpdatePatientDataInAsmt = True
 
         Cursor.Current = Cursors.Default
         Exit Function
