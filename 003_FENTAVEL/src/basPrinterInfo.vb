@@ -5,8 +5,8 @@ Module basPrinterInfo
 
     Public Sub GetPrinterInfo(ByRef PrinterName As String, ByRef DriverName As String, ByRef PortName As String)
         Try
-            Dim query As ManagementObjectSearcher = New ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_Printer")
-            Dim queryCollection As ManagementObjectCollection = query.Get()
+            Using query As ManagementObjectSearcher = New ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_Printer")
+            Using queryCollection As ManagementObjectCollection = query.Get()
 
             ' Define variables to be used later in script
             Dim mo As ManagementObject
@@ -22,6 +22,7 @@ Module basPrinterInfo
             Dim strPrinterPort As String
 
             For Each mo In queryCollection
+              Using mo
                 ' Display Printer Capabilities
                 If mo("CapabilityDescriptions") Is Nothing Then
                 Else
@@ -64,10 +65,12 @@ Module basPrinterInfo
                     strPrinterPort = mo("PortName")
 
                 End If
+              End Using
             Next
 
-            ' Release query (collection) variable
-            query = Nothing
+            ' Release query (collection) objects
+            End Using
+            End Using
 
         Catch e As ManagementException
             MessageBox.Show("An error occurred while querying for WMI data: " & e.Message)

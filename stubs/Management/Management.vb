@@ -1,11 +1,14 @@
 ' Stand-in for WMI (System.Management), which Mono does not implement: the printer query of basPrinterInfo.vb
 ' ("SELECT * FROM Win32_Printer") answered from the printers this machine has, as System.Drawing.Printing knows them,
-' one object a printer with its Name and whether it is the Default; what cannot be known here is Nothing.
+' one object a printer with its Name and whether it is the Default; what cannot be known here is Nothing;
+' the objects hold nothing to release.
 Imports System.Drawing.Printing
 
 Namespace Global.System.Management
 
     Public Class ManagementObjectSearcher
+        Implements IDisposable
+
         Private ReadOnly queryString As String
 
         Public Sub New(ByVal scope As String, ByVal queryString As String)
@@ -24,19 +27,27 @@ Namespace Global.System.Management
             Next
             Return found
         End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
     End Class
 
     Public Class ManagementObjectCollection
-        Implements IEnumerable
+        Implements IEnumerable, IDisposable
 
         Friend ReadOnly items As New List(Of ManagementObject)
 
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return items.GetEnumerator()
         End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
     End Class
 
     Public Class ManagementObject
+        Implements IDisposable
+
         Friend ReadOnly properties As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
         Default Public ReadOnly Property Item(ByVal propertyName As String) As Object
@@ -46,6 +57,9 @@ Namespace Global.System.Management
                 Return value
             End Get
         End Property
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
     End Class
 
     Public Class ManagementException
