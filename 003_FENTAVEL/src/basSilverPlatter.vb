@@ -59,6 +59,7 @@ Module basSilverPlatter
 
         On Error GoTo MyError
         For I = 1 To ScreensetRecordSets.Count
+            ScreensetRecordSets.Item(I).zDataTable.Clear()
             ScreensetRecordSets.Item(I).zobjAdapter.Fill(ScreensetRecordSets.Item(I).zDataTable)
         Next I
 
@@ -246,7 +247,12 @@ MyError:
 
         'Call the data adapters Fill function to populate the DataTable object which
         'serves as a "Data Buffer".
-        zobjAdapter.Fill(zDataTable)
+        Try
+            zobjAdapter.Fill(zDataTable)
+        Catch
+            zobjConn.Close()
+            Throw
+        End Try
 
     End Sub
 
