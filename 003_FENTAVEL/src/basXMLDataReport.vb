@@ -52,6 +52,7 @@ Module basXMLDataReport
         ' report. XMLRptColl is new each time, so reused keys cannot collide.
         locrptordr = 0
         locgrporder = 0
+        CurrentCase = n.SelectedQID
 
 
         If (worker.CancellationPending) Then
@@ -220,6 +221,13 @@ ModuleRptErr:
                         ' loaded above. Any other pcfile names an external table keyed by QID.
                         If Len(VB.Trim(tblName)) = 3 Then
 
+                            ' After an external table was loaded, the module table row is loaded again.
+                            If prevmodkey <> Nothing Then
+                                tempdyna.Dispose()
+                                tempdyna = Transaction.OpenRecordset("SELECT * FROM " & ModuleName & " WHERE QID = '" & Replace(CurrentCase, "'", "''") & "'", ModuleDataConn)
+                                prevmodkey = Nothing
+                            End If
+
                             locstr = VB.Trim((tempdyna.Tables("BASE").Rows(0).Item(currentRow.Item("b.fieldname") & Nothing) & Nothing))
 
                         Else  '--- External table
@@ -289,7 +297,9 @@ ProcessXMLSectionsErr:
             Resume Next
         End If
 
-        tempdyna1.Dispose()
+        If Not (tempdyna1 Is Nothing) Then
+            tempdyna1.Dispose()
+        End If
         If Not (tempdyna Is Nothing) Then
             tempdyna.Dispose()
         End If
@@ -1102,6 +1112,8 @@ GetModuleDataErr:
         RptXML.FieldName = "pbpver"
         RptXML.FieldValues = Nothing
         RptXML.FieldData = Nothing
+
+        RptCollection.Add(RptXML, CStr(RptXML.OrderID) & Nothing)
         RptXML = Nothing
 
 
@@ -1337,7 +1349,8 @@ ErrorHandler:
             rptpath = rptpath & "\"
         End If
 
-        ' Uses the module field CurrentCase, the QID of the last plan row processed. QID
+        ' Uses the module field CurrentCase, the QID of the last plan row processed, or the
+        ' selected QID when no row was processed. QID
         ' "AAAAABBBCCC" gives "PBPXMLData_AAAAABBBCCC.xml".
         rptpath = rptpath & "PBPXMLData_" & Mid(CurrentCase, 1, 5) & Mid(CurrentCase, 6, 3) & Mid(CurrentCase, 9, 3) & ".xml"
 
@@ -1425,7 +1438,7 @@ ErrorHandler:
                         indentstr = indentstr & vbTab & vbTab & "<ReptDisplayData>" & rpterstr & "</ReptDisplayData>" & vbLf
                     End If
                     If (IsNothing(inRptcollection.Item(rowcnt).ReptRawData)) Then
-                        indentstr = indentstr & vbTab & vbTab & "<ReptRawData></ReptData>"
+                        indentstr = indentstr & vbTab & vbTab & "<ReptRawData></ReptRawData>"
                     Else
                         valstr = inRptcollection.Item(rowcnt).ReptRawData.ToString
                         rpterstr = ReplaceXMLCharacters(valstr)
@@ -1438,10 +1451,10 @@ ErrorHandler:
                 indentstr = "</PBPReportData>"
                 streamWrObj.WriteLine(indentstr)
 
-                streamWrObj.Close()
-                fileStreamObj.Close()
-
             End If
+
+            streamWrObj.Close()
+            fileStreamObj.Close()
 
             ' inRptcollection is ByRef, so the caller's collection is swapped for this two-string
             ' message (text, then path). GenerateXMLDataReport returns that message, not the
@@ -1461,6 +1474,9 @@ ErrorHandler:
 ErrorHandler:
         Share.MsgBox("An error has occurred while writing the XML PBP Data Report File.  Error = " & Err.Description & " (" & Err.Number & ")", MessageBoxIcon.Hand)
         streamWrObj = Nothing
+        If Not (fileStreamObj Is Nothing) Then
+            fileStreamObj.Close()
+        End If
         fileStreamObj = Nothing
 
     End Sub
