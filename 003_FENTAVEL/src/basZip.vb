@@ -25,11 +25,12 @@ Public Sub ZipDirectory(ByVal SourceDir As String, ByVal ZipFileName As string)
     Dim strFiles() As String = Directory.GetFiles(SourceDir)
     Dim objCrc32 As New Crc32()
     Dim strFile As String
+    Dim objFileStream As FileStream = Nothing
     Dim objZipStream As New ZipOutputStream(File.Create(ZipFileName))
     objZipStream.SetLevel(6)                 ' 0 - store only to 9 - means best compression
     Try
         For Each strFile In strFiles
-            Dim objFileStream As FileStream = File.OpenRead(strFile)
+            objFileStream = File.OpenRead(strFile)
 
             Dim arrData(CInt(objFileStream.Length - 1)) As Byte
             objFileStream.Read(arrData, 0, arrData.Length)
@@ -50,6 +51,9 @@ Public Sub ZipDirectory(ByVal SourceDir As String, ByVal ZipFileName As string)
         objZipStream.Close()
     Catch objException As Exception
         Throw objException
+    Finally
+        If Not objFileStream Is Nothing Then objFileStream.Close()
+        objZipStream.Close()
     End Try
 End Sub
 
@@ -74,9 +78,11 @@ Public Sub ZipFiles(ByVal FilesToZip As Collection, ByVal strZippedFile As Strin
     Dim objZipStream As New ZipOutputStream(File.Create(strZippedFile))
     Dim fzfToZip As clsFilesToZip
     Dim strZippedFileOnly As String
+    Dim objFileStream As FileStream = Nothing
     objZipStream.SetLevel(6)                 ' 0 - store only to 9 - means best compression
+    Try
     For Each fzfToZip In FilesToZip
-        Dim objFileStream As FileStream = File.OpenRead(fzfToZip.FileName)
+        objFileStream = File.OpenRead(fzfToZip.FileName)
 
         Dim arrData(CInt(objFileStream.Length - 1)) As Byte
         objFileStream.Read(arrData, 0, arrData.Length)
@@ -94,6 +100,10 @@ Public Sub ZipFiles(ByVal FilesToZip As Collection, ByVal strZippedFile As Strin
     Next ' For
     objZipStream.Finish()
     objZipStream.Close()
+    Finally
+        If Not objFileStream Is Nothing Then objFileStream.Close()
+        objZipStream.Close()
+    End Try
 End Sub
 
 Public Sub GetZipContents(ByVal ZipFileName As String, _
@@ -119,6 +129,8 @@ Public Sub GetZipContents(ByVal ZipFileName As String, _
 
     Dim objZipFileStream As New ZipInputStream(File.OpenRead(ZipFileName))
     Dim objCurrentEntry As ZipEntry
+    Dim strKeySuffix As String = String.Empty
+    Dim intEntryCount As Integer = 0
     Try
 
         ZipContents = New Collection
@@ -126,17 +138,21 @@ Public Sub GetZipContents(ByVal ZipFileName As String, _
 
         Do Until IsNothing(objCurrentEntry)
 
-            ZipContents.Add(objCurrentEntry.Name.ToString, "NAME")
-            ZipContents.Add(objCurrentEntry.DateTime.ToString, "DATE")
-            ZipContents.Add(objCurrentEntry.Size.ToString, "SIZE_UNCOMPRESSED")
-            ZipContents.Add(objCurrentEntry.CompressedSize.ToString, "SIZE_COMPRESSED")
+            ZipContents.Add(objCurrentEntry.Name.ToString, "NAME" & strKeySuffix)
+            ZipContents.Add(objCurrentEntry.DateTime.ToString, "DATE" & strKeySuffix)
+            ZipContents.Add(objCurrentEntry.Size.ToString, "SIZE_UNCOMPRESSED" & strKeySuffix)
+            ZipContents.Add(objCurrentEntry.CompressedSize.ToString, "SIZE_COMPRESSED" & strKeySuffix)
 
+            intEntryCount += 1
+            strKeySuffix = intEntryCount.ToString
             objCurrentEntry = objZipFileStream.GetNextEntry
         Loop
 
         objZipFileStream.Close()
     Catch objException As Exception
         Throw objException
+    Finally
+        objZipFileStream.Close()
     End Try
 End Sub
 
@@ -173,9 +189,10 @@ Public Sub UnzipFile(ByVal ZipFileName As String, _
     Dim objCurrentEntry As ZipEntry
     Dim strDirName As String
     Dim strFileName As String
+    Dim strTargetDir As String
     Dim arrData() As Byte
     Dim size As Integer
-    Dim objEntryFileStream As System.IO.FileStream
+    Dim objEntryFileStream As System.IO.FileStream = Nothing
     Try
         objCurrentEntry = objZipFileStream.GetNextEntry()
         Do Until IsNothing(objCurrentEntry)
@@ -183,13 +200,17 @@ Public Sub UnzipFile(ByVal ZipFileName As String, _
             strDirName = Path.GetDirectoryName(objCurrentEntry.Name)
             strFileName = Path.GetFileName(objCurrentEntry.Name)
 
+            strTargetDir = ZipPath
             If ZipPath = vbNullString Then
-                If UseZipDirectory Then Directory.CreateDirectory(strDirName)
-                ZipPath = strDirName
+                If Path.IsPathRooted(objCurrentEntry.Name) OrElse Not strDirName Is Nothing AndAlso Array.IndexOf(strDirName.Split(Path.DirectorySeparatorChar, Path.AltDirectorySeparatorChar), "..") >= 0 Then
+                    Throw New IOException("Entry path is outside the extraction folder: " & objCurrentEntry.Name)
+                End If
+                If UseZipDirectory AndAlso strDirName <> String.Empty Then Directory.CreateDirectory(strDirName)
+                strTargetDir = strDirName
             End If
 
             If Not strFileName = String.Empty Then
-                objEntryFileStream = File.Create(Path.Combine(ZipPath, strFileName))
+                objEntryFileStream = File.Create(Path.Combine(strTargetDir, strFileName))
 
                 size = 2048
                 ReDim arrData(2048)
@@ -211,6 +232,9 @@ Public Sub UnzipFile(ByVal ZipFileName As String, _
 
     Catch objException As Exception
         Throw objException
+    Finally
+        If Not objEntryFileStream Is Nothing Then objEntryFileStream.Close()
+        objZipFileStream.Close()
     End Try
 
 End Sub
