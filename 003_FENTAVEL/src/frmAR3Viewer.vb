@@ -309,8 +309,8 @@ handle:
     End Sub
     Private Sub ExcelToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExcelToolStripMenuItem.Click
         Dim filename As String
-        ' Proposes the report name with ".xls"; the check below requires ".XLS", which a name
-        ' ending in .xlsx also contains.
+        ' Proposes the report name with ".xls"; the check below requires ".XLS" and turns away a
+        ' name ending in .xlsx.
         SaveFileDialog1.FileName = Replace(pubdatafile, ".pdf", ".xls")
         Dim retval As System.Windows.Forms.DialogResult = SaveFileDialog1.ShowDialog
         Select Case retval
@@ -324,7 +324,7 @@ handle:
             MsgBox("You must enter a file name (and path if applicable) to save the report as.", MsgBoxStyle.Critical)
             Exit Sub
         End If
-        If InStr(UCase(filename), ".XLS") = 0 Then
+        If InStr(UCase(filename), ".XLS") = 0 Or UCase(filename).EndsWith(".XLSX") Then
             MsgBox("You can only save the file in XLS format.  The file must have an extension of XLS.", MsgBoxStyle.Critical)
             Exit Sub
         End If
