@@ -8,9 +8,10 @@ Public Class frmAddEditEmp
   ''' <param name="emp">The UserName</param>
   ''' <param name="eOrV">0 for edit mode, 1 for view mode</param>
   Public Sub openEmp(ByVal emp As String, ByVal eOrV As Integer)
+    Dim objConn As OleDbConnection
+    Dim ObjConn2 As OleDbConnection = Nothing
+    Dim objDR As OleDbDataReader = Nothing
     Try
-      Dim objConn, ObjConn2 As OleDbConnection
-      Dim objDR As OleDbDataReader
       Dim objCMD As OleDbCommand
       Dim userName As String
       Dim pw As String = Nothing
@@ -158,6 +159,9 @@ Public Class frmAddEditEmp
       objConn.Close()
     Catch ex As Exception
       MessageBox.Show("Error: " & vbCrLf & ex.Message)
+    Finally
+      If objDR IsNot Nothing Then objDR.Close()
+      If ObjConn2 IsNot Nothing Then ObjConn2.Close()
     End Try
   End Sub
 
@@ -302,10 +306,10 @@ Public Class frmAddEditEmp
               whatsHappening = CurrentUserName & " updated employee information: " & username
             End If
 
+            Dim conn As New OleDbConnection(ModuleDataConn)
             Try
               Dim userConn As OleDbConnection
               Dim userCMD As OleDbCommand
-              Dim conn As New OleDbConnection(ModuleDataConn)
               conn.Open()
               userConn = conn
               userCMD = New OleDbCommand(sql, userConn)
@@ -327,6 +331,8 @@ Public Class frmAddEditEmp
               Me.Close()
             Catch ex As Exception
               Call MessageBox.Show("An error occurred.  Probably duplicate username.  Check the information entered and try again.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Finally
+              conn.Close()
             End Try
           ElseIf basEncrypt.oldEmpTabExists = False Then
             Dim p As OleDbParameter
@@ -342,10 +348,10 @@ Public Class frmAddEditEmp
                     "MIDDLEINIT = ?, TITLE = ?, TAG = ?, SPECIALFLAG = ? WHERE LOGNAME LIKE ?"
               whatsHappening = CurrentUserName & " updated employee information: " & username
             End If
+            Dim conn As New OleDbConnection(ModuleEmpConn)
             Try
               Dim userConn As OleDbConnection
               Dim userCMD As OleDbCommand
-              Dim conn As New OleDbConnection(ModuleEmpConn)
               conn.Open()
               userConn = conn
               userCMD = New OleDbCommand(sql, userConn)
@@ -367,6 +373,8 @@ Public Class frmAddEditEmp
               Me.Close()
             Catch ex As Exception
               Call MessageBox.Show(ex.Message & ex.ToString)
+            Finally
+              conn.Close()
             End Try
           End If
         End If
