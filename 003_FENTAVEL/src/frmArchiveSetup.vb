@@ -195,13 +195,13 @@ Partial Public Class frmArchiveSetup
         Dim sTransSQL As String
 
         Try
-            Dim dbConnAccess As New OleDb.OleDbConnection(ModuleDataConn)
+            Using dbConnAccess As New OleDb.OleDbConnection(ModuleDataConn)
             dbConnAccess.Open()
             Dim conn As OleDb.OleDbConnection = dbConnAccess
             sTransSQL = ""
             ' Name and path identify the row. If several match, the last one read decides; if none
             ' match, both values stay Nothing and the checks below let the delete continue.
-            sTransSQL = "SELECT * FROM ARCHIVES WHERE ARCNAME LIKE '" & fileNam & "' AND ARCPATH LIKE '" & fileArch & "'"
+            sTransSQL = "SELECT * FROM ARCHIVES WHERE ARCNAME = '" & fileNam & "' AND ARCPATH = '" & fileArch & "'"
             Dim command As OleDb.OleDbCommand = New OleDb.OleDbCommand(sTransSQL, conn)
             Dim reader As OleDb.OleDbDataReader = command.ExecuteReader()
             While reader.Read()
@@ -209,8 +209,11 @@ Partial Public Class frmArchiveSetup
                 tmpActive = reader("ISACTIVE").ToString()
             End While
             conn.Close()
+            End Using
         Catch ex As Exception 'Catch any OS generated exceptions.
             MessageBox.Show("Error: " & ControlChars.NewLine & ex.Message)
+            Windows.Forms.Cursor.Current = Cursors.Default
+            Exit Sub
         End Try
         ' Only the exact tag "READONLY;" blocks deletion.
         If tmpTag = "READONLY;" Then
@@ -232,15 +235,16 @@ Partial Public Class frmArchiveSetup
         If MessageBox.Show("Are you sure you wish to remove this archive from the list?", "Are you sure?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
             Dim sSQL As String
             Try
-                Dim dbConnAccess As New OleDb.OleDbConnection(ModuleDataConn)
+                Using dbConnAccess As New OleDb.OleDbConnection(ModuleDataConn)
                 dbConnAccess.Open()
                 Dim conn As OleDb.OleDbConnection = dbConnAccess
 
                 ' Only the ARCHIVES row is removed; the .MDB file itself is left on disk.
-                sSQL = "DELETE FROM ARCHIVES WHERE ARCNAME LIKE '" & fileNam & "' AND ARCPATH LIKE '" & fileArch & "'"
+                sSQL = "DELETE FROM ARCHIVES WHERE ARCNAME = '" & fileNam & "' AND ARCPATH = '" & fileArch & "'"
                 Dim command As OleDb.OleDbCommand = New OleDb.OleDbCommand(sSQL, conn)
                 Dim reader As OleDb.OleDbDataReader = command.ExecuteReader()
                 conn.Close()
+                End Using
                 MessageBox.Show("The archive entry was successfully deleted.", "Archive deleted", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 archiveSearch()
             Catch ex As Exception 'Catch any OS generated exceptions.
@@ -274,7 +278,8 @@ Partial Public Class frmArchiveSetup
                     Windows.Forms.Cursor.Current = Cursors.Default
                     Exit Sub
                 End If
-            ElseIf Trim(txtArcPath.Text) = Nothing Then
+            End If
+            If Trim(txtArcPath.Text) = Nothing Then
                 MessageBox.Show("Please enter a File Path.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Windows.Forms.Cursor.Current = Cursors.Default
                 Exit Sub
@@ -291,7 +296,7 @@ Partial Public Class frmArchiveSetup
                 For I = .Items.Count - 1 To 0 Step -1
                     ' Duplicates are matched on location plus name, ignoring case, against the
                     ' rows currently in the list.
-                    If UCase(.Items(I).SubItems(3).Text & .Items(I).SubItems(1).Text) = UCase(fileArch & fileNam) Then
+                    If UCase(.Items(I).SubItems(3).Text & .Items(I).SubItems(1).Text) = UCase(txtArcPath.Text & txtArcName.Text) Then
                         MessageBox.Show("Duplicate filename and path detected.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Windows.Forms.Cursor.Current = Cursors.Default
                         Exit Sub
@@ -300,9 +305,9 @@ Partial Public Class frmArchiveSetup
             End With
             ' Check that the file structure exists
             Try
-                If Not System.IO.Directory.Exists(fileArch) Then
+                If Not System.IO.Directory.Exists(txtArcPath.Text) Then
                     If MessageBox.Show("Directory does not exist, create it?", "Error", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
-                        System.IO.Directory.CreateDirectory(fileArch)
+                        System.IO.Directory.CreateDirectory(txtArcPath.Text)
                         ' The directory was just created, so the destination file cannot exist yet
                         ' and the template copy will not collide.
                         System.IO.File.Copy(QualifyPath(Application.StartupPath) & "IRFempty.MDB", fileList)
@@ -390,7 +395,7 @@ Partial Public Class frmArchiveSetup
         archDB.Items.Clear()
         archDB.BeginUpdate()
         Try
-            Dim dbConnAccess As New OleDb.OleDbConnection(ModuleDataConn)
+            Using dbConnAccess As New OleDb.OleDbConnection(ModuleDataConn)
             dbConnAccess.Open()
             Dim conn As OleDb.OleDbConnection = dbConnAccess
             Dim command As OleDb.OleDbCommand = New OleDb.OleDbCommand("SELECT * FROM ARCHIVES", conn)
@@ -412,7 +417,7 @@ Partial Public Class frmArchiveSetup
                 ' folder the program runs from.
                 If arcName = "IRFARCH" Then
                     path = QualifyPath(Application.StartupPath)
-                    sTransSQL = "UPDATE archives SET arcpath = '" & path & "' WHERE arcname = 'IRFARCH'"
+                    sTransSQL = "UPDATE archives SET arcpath = '" & Replace(path, "'", "''") & "' WHERE arcname = 'IRFARCH'"
                     TransactionExecute(ModuleDataConn, sTransSQL)
                 End If
                 item.SubItems.Add(path)
@@ -427,7 +432,9 @@ Partial Public Class frmArchiveSetup
             archDB.EndUpdate()
             archiveItems = Nothing
             archives = Nothing
+            End Using
         Catch ex As Exception 'Catch any OS generated exceptions.
+            archDB.EndUpdate()
             MessageBox.Show("Error: " & ControlChars.NewLine & ex.Message)
         End Try
         ' Scanning from the end highlights and selects the last row marked "*". Selecting it fires
@@ -464,6 +471,10 @@ Partial Public Class frmArchiveSetup
     End Sub
 
     Private Sub ButtonActive_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonActive.Click
+        If archDB.SelectedItems.Count = 0 Then
+            MessageBox.Show("Please select an archive database entry to set as active.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
         ' The file must exist before any flag changes; if it is missing, the current active
         ' archive and the saved setting stay as they were.
         Dim filename As String = QualifyPath(txtArcPath.Text) & "\" & Trim(txtArcName.Text) & ".MDB"
@@ -473,7 +484,7 @@ Partial Public Class frmArchiveSetup
             Exit Sub
         End If
         Try
-            Dim dbConnAccess As New OleDb.OleDbConnection(ModuleDataConn)
+            Using dbConnAccess As New OleDb.OleDbConnection(ModuleDataConn)
             dbConnAccess.Open()
             Dim conn As OleDb.OleDbConnection = dbConnAccess
             Dim command As OleDb.OleDbCommand = New OleDb.OleDbCommand("SELECT * FROM ARCHIVES WHERE ISACTIVE LIKE '*'", conn)
@@ -495,6 +506,7 @@ Partial Public Class frmArchiveSetup
             commandPathSearch.Parameters.AddWithValue("@ArcId", If(CurrentArchiveID, ""))
             Dim readerSearch As OleDb.OleDbDataReader = commandPathSearch.ExecuteReader()
             conn.Close()
+            End Using
             MessageBox.Show("The archive was set as active.", "Active archive set", MessageBoxButtons.OK, MessageBoxIcon.Information)
             ' The setting is the path, name and ".MDB" joined directly. ModuleArchiveConn is
             ' rebuilt from it so the two match.
