@@ -60,6 +60,8 @@ Public Class frmDiag
             ' Reset so the next print job starts again from the top of the text.
             h = 0
         End If
+        Fmt.Dispose()
+        aFont.Dispose()
     End Sub
 
     'PRINT THE LIST OF ERRORS AND WARNINGS
@@ -79,6 +81,7 @@ Public Class frmDiag
         End If
         Exit Sub
 PrintErrorHandler:
+        MsgBox(Err.Description)
         Resume Next
     End Sub
 
