@@ -29,7 +29,7 @@ Public Class frmAddEditEmp
       End If
       ObjConn2.Open()
       objConn = ObjConn2
-      objCMD = New OleDbCommand("SELECT * FROM EMPLOYEE WHERE LOGNAME LIKE ?", objConn)
+      objCMD = New OleDbCommand("SELECT * FROM EMPLOYEE WHERE LOGNAME = ?", objConn)
       objCMD.Parameters.AddWithValue("@logname", If(emp, ""))
       objDR = objCMD.ExecuteReader()
       Dim pWord() As Byte
@@ -302,7 +302,7 @@ Public Class frmAddEditEmp
               whatsHappening = CurrentUserName & " added new employee: " & username
             ElseIf modeLab.Text = "EDIT" Then
               sql = "UPDATE EMPLOYEE SET LOGNAME = ?, [PASSWORD] = ?, FIRSTNAME = ?, LASTNAME = ?, " & _
-                    "MIDDLEINIT = ?, TITLE = ?, TAG = ?, SPECIALFLAG = ? WHERE LOGNAME LIKE ?"
+                    "MIDDLEINIT = ?, TITLE = ?, TAG = ?, SPECIALFLAG = ? WHERE LOGNAME = ?"
               whatsHappening = CurrentUserName & " updated employee information: " & username
             End If
 
@@ -345,7 +345,7 @@ Public Class frmAddEditEmp
               whatsHappening = CurrentUserName & " added new employee: " & username
             ElseIf Me.modeLab.Text = "EDIT" Then
               sql = "UPDATE EMPLOYEE SET LOGNAME = ?, [PASSWORD] = ?, FIRSTNAME = ?, LASTNAME = ?, " & _
-                    "MIDDLEINIT = ?, TITLE = ?, TAG = ?, SPECIALFLAG = ? WHERE LOGNAME LIKE ?"
+                    "MIDDLEINIT = ?, TITLE = ?, TAG = ?, SPECIALFLAG = ? WHERE LOGNAME = ?"
               whatsHappening = CurrentUserName & " updated employee information: " & username
             End If
             Dim conn As New OleDbConnection(ModuleEmpConn)

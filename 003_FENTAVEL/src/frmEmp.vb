@@ -5,6 +5,7 @@
 ''' </summary>
 Public Class frmEmp
     Private empSort As clsListViewColumnSorter
+    Private lastSortMenu As ContextMenuStrip
 
     ''' <summary>
     ''' Every field and check box on the shared add/edit form is blanked before it is shown modally,
@@ -134,7 +135,7 @@ Public Class frmEmp
     End Sub
 
     Private Sub emp_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-
+        If lastSortMenu IsNot Nothing Then lastSortMenu.Dispose()
     End Sub
 
     Private Sub emp_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -194,9 +195,11 @@ Public Class frmEmp
             empDBList.Items.Clear()
 
 
+            Dim cn As OleDb.OleDbConnection = Nothing
+            Dim returnpatientvalue As OleDb.OleDbDataReader = Nothing
             Try
                 empDBList.BeginUpdate()
-                Dim cn As New OleDb.OleDbConnection(ModuleDataConn)
+                cn = New OleDb.OleDbConnection(ModuleDataConn)
                 cn.Open()
 
                 'This holds the variable data coming back from the database.
@@ -204,7 +207,6 @@ Public Class frmEmp
 
                 ' This sets the starting order by logname until a column header is clicked.
                 Dim cmdpatient As OleDb.OleDbCommand = New OleDb.OleDbCommand("SELECT * FROM EMPLOYEE ORDER BY logname", cn)
-                Dim returnpatientvalue As OleDb.OleDbDataReader
 
                 returnpatientvalue = cmdpatient.ExecuteReader()
                 Dim list As New System.Collections.ArrayList
@@ -253,11 +255,14 @@ Public Class frmEmp
                 listEmpItemsArray = list.ToArray(GetType(ListViewItem))
                 empDBList.Items.AddRange(CType(listEmpItemsArray, ListViewItem()))
 
-                empDBList.EndUpdate()
                 listEmpItemsArray = Nothing
                 list = Nothing
             Catch ex As Exception
                 MessageBox.Show("Error: " & vbNewLine & ex.Message)
+            Finally
+                empDBList.EndUpdate()
+                If returnpatientvalue IsNot Nothing Then returnpatientvalue.Close()
+                If cn IsNot Nothing Then cn.Dispose()
             End Try
 
             'Now check to see if someone is logged on. If so, do something.
@@ -280,16 +285,17 @@ Public Class frmEmp
 
             ' This block mirrors the one above except for the connection string. Changes must be
             ' made in both.
+            Dim cn As OleDb.OleDbConnection = Nothing
+            Dim returnpatientvalue As OleDb.OleDbDataReader = Nothing
             Try
                 empDBList.BeginUpdate()
-                Dim cn As New OleDb.OleDbConnection(ModuleEmpConn)
+                cn = New OleDb.OleDbConnection(ModuleEmpConn)
                 cn.Open()
 
                 'This holds the variable data coming back from the database.
                 Dim sLoginName, sIsOn, sLoginTime, sLocation, sPhone, sCurrCase, sSavBy, sTag As String
 
                 Dim cmdpatient As OleDb.OleDbCommand = New OleDb.OleDbCommand("SELECT * FROM EMPLOYEE ORDER BY logname", cn)
-                Dim returnpatientvalue As OleDb.OleDbDataReader
 
                 returnpatientvalue = cmdpatient.ExecuteReader()
                 Dim list As New System.Collections.ArrayList
@@ -334,11 +340,14 @@ Public Class frmEmp
                 listEmpItemsArray = list.ToArray(GetType(ListViewItem))
                 empDBList.Items.AddRange(CType(listEmpItemsArray, ListViewItem()))
 
-                empDBList.EndUpdate()
                 listEmpItemsArray = Nothing
                 list = Nothing
             Catch ex As Exception
                 MessageBox.Show("Error: " & vbNewLine & ex.Message)
+            Finally
+                empDBList.EndUpdate()
+                If returnpatientvalue IsNot Nothing Then returnpatientvalue.Close()
+                If cn IsNot Nothing Then cn.Dispose()
             End Try
 
             'Now check to see if someone is logged on. If so, do something.
@@ -421,8 +430,8 @@ Public Class frmEmp
                 ' Every guard above has to pass before the user is asked to confirm.
                 If MessageBox.Show("Are you sure you wish to delete " & empLab.Text & "?", "Delete?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                     ' Ok - we have permissions to delete the record.
+                    Dim cn As OleDb.OleDbConnection = Nothing
                     Try
-                        Dim cn As OleDb.OleDbConnection = Nothing
 
                         '------------------------------------------------------------------------------------
                         ' Check - do we want to use the old empdata.mdb or empnew.mdb
@@ -439,9 +448,9 @@ Public Class frmEmp
                         Dim cmd As OleDb.OleDbCommand
                         cn.Open()
 
-                        cmd = New OleDb.OleDbCommand("DELETE FROM EMPLOYEE WHERE LOGNAME LIKE ?", cn)
+                        cmd = New OleDb.OleDbCommand("DELETE FROM EMPLOYEE WHERE LOGNAME = ?", cn)
                         cmd.Parameters.AddWithValue("@LOGNAME", empLab.Text)
-                        cmd.ExecuteReader()
+                        cmd.ExecuteNonQuery()
 
                         cn.Close()
 
@@ -457,6 +466,8 @@ Public Class frmEmp
                         refreshEmpList()
                     Catch ex As Exception
                         MessageBox.Show("Error: " & vbNewLine & ex.Message)
+                    Finally
+                        If cn IsNot Nothing Then cn.Dispose()
                     End Try
                 Else
                     Cursor.Current = Cursors.Default
@@ -489,8 +500,8 @@ Public Class frmEmp
             Cursor.Current = Cursors.Default
             Exit Sub
         End If
+        Dim cn As OleDb.OleDbConnection = Nothing
         Try
-            Dim cn As OleDb.OleDbConnection = Nothing
 
             '------------------------------------------------------------------------------------
             ' Check - do we want to use the old empdata.mdb or empnew.mdb
@@ -510,7 +521,7 @@ Public Class frmEmp
             cmd = New OleDb.OleDbCommand("UPDATE EMPLOYEE SET LOGINTIME = null, " _
                                 & "LOGOUTTIME = null, " _
                                 & "ISON = null " _
-                                & "WHERE LOGNAME LIKE ?", cn)
+                                & "WHERE LOGNAME = ?", cn)
             cmd.Parameters.AddWithValue("@LOGNAME", empLab.Text)
             cmd.ExecuteNonQuery()
 
@@ -520,6 +531,8 @@ Public Class frmEmp
             changesMade = False
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
+        Finally
+            If cn IsNot Nothing Then cn.Dispose()
         End Try
     End Sub
 
@@ -561,6 +574,8 @@ Public Class frmEmp
         If e.Alt = True AndAlso e.Control = True AndAlso e.KeyValue = Keys.Z Then
             ' A new menu is built on each request, so it reflects the columns as they are now.
             Dim cxmColHead As New ContextMenuStrip
+            If lastSortMenu IsNot Nothing Then lastSortMenu.Dispose()
+            lastSortMenu = cxmColHead
             createSortMenu("Employee List", empDBList, empSort, Me, cxmColHead)
             cxmColHead.AccessibleName = jawsColMsg
             cxmColHead.Show(empDBList, empDBList.Location)
@@ -571,6 +586,8 @@ Public Class frmEmp
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' The right-click sort menu opens at the mouse position within the list.
             Dim cntxtMnuHist As New ContextMenuStrip
+            If lastSortMenu IsNot Nothing Then lastSortMenu.Dispose()
+            lastSortMenu = cntxtMnuHist
             createSortMenu("Employee List", empDBList, empSort, Me, cntxtMnuHist)
             cntxtMnuHist.AccessibleName = jawsColMsg
             cntxtMnuHist.Show(empDBList, New Point(e.X, e.Y))

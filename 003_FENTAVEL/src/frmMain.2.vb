@@ -51,7 +51,7 @@ Partial Public Class frmMain
                                 Dim tmp As String
                                 ' OleDb binds "?" markers by position, not by name. The two
                                 ' AddWithValue calls must stay in the same order as the markers.
-                                tmp = "UPDATE EMPLOYEE SET LOGOUTTIME = ?, ISON = ' ' WHERE LOGNAME LIKE ?"
+                                tmp = "UPDATE EMPLOYEE SET LOGOUTTIME = ?, ISON = ' ' WHERE LOGNAME = ?"
                                 cmd = New OleDbCommand(tmp, cnnEmp)
                                 ' The logout time is stored as a short time string in the current
                                 ' culture with no date, for example "2:45 PM".
@@ -92,7 +92,7 @@ Partial Public Class frmMain
                             cnnEmp.Open()
                             With cnnEmp
                                 Dim tmp As String
-                                tmp = "UPDATE EMPLOYEE SET LOGOUTTIME = ?, ISON = ' ' WHERE LOGNAME LIKE ?"
+                                tmp = "UPDATE EMPLOYEE SET LOGOUTTIME = ?, ISON = ' ' WHERE LOGNAME = ?"
                                 cmd = New OleDbCommand(tmp, cnnEmp)
                                 cmd.Parameters.AddWithValue("@LOGOUTTIME", Now.ToShortTimeString)
                                 cmd.Parameters.AddWithValue("@LOGNAME", CurrentUserName)

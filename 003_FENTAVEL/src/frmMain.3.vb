@@ -352,7 +352,7 @@ Partial Public Class frmMain
                 Try
                     Dim EmpConn As New OleDb.OleDbConnection(ModuleDataConn)
                     EmpConn.Open()
-                    Dim empCmd As New OleDb.OleDbCommand("UPDATE EMPLOYEE SET LOGOUTTIME = ?, ISON = ' ' WHERE LOGNAME LIKE ?", EmpConn)
+                    Dim empCmd As New OleDb.OleDbCommand("UPDATE EMPLOYEE SET LOGOUTTIME = ?, ISON = ' ' WHERE LOGNAME = ?", EmpConn)
                     ' LOGOUTTIME receives only the short time of day, with no date, and ISON is
                     ' set to a single space. OLE DB parameters are positional, so the order of the
                     ' AddWithValue calls must match the placeholders.
@@ -442,7 +442,7 @@ Partial Public Class frmMain
                 Try
                     Dim EmpConn As New OleDb.OleDbConnection(ModuleEmpConn)
                     EmpConn.Open()
-                    Dim empCmd As New OleDb.OleDbCommand("UPDATE EMPLOYEE SET LOGOUTTIME = ?, ISON = ' ' WHERE LOGNAME LIKE ?", EmpConn)
+                    Dim empCmd As New OleDb.OleDbCommand("UPDATE EMPLOYEE SET LOGOUTTIME = ?, ISON = ' ' WHERE LOGNAME = ?", EmpConn)
                     empCmd.Parameters.AddWithValue("?", Now.ToShortTimeString)
                     empCmd.Parameters.AddWithValue("?", CStr(CurrentUserName))
                     empCmd.ExecuteNonQuery()
