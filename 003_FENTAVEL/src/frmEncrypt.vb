@@ -259,6 +259,8 @@ Public Class frmEncrypt
       localCon.Close()
     Catch ex As Exception
       MessageBox.Show("Error: " & ControlChars.CrLf & ex.Message & ex.ToString)
+      rdPat.Close()
+      localCon.Close()
       Exit Sub
     End Try
 
@@ -323,8 +325,8 @@ Public Class frmEncrypt
 
     strSQL = "CREATE TABLE EMPLOYEE (LOGNAME varChar(8), [PASSWORD] OLEObject, FULLNAME varChar(25), LOCATION varChar(6), LOGINTIME varChar(8), PHONE varChar(8), PRIORITY varChar(1), ISON varChar(1), CFGFILE varChar(8), LOGOUTTIME varChar(8), DOSTIME varChar(8), IV_REVIEW varChar(1), LASTCASE varChar(12), CURRCASE varChar(12), SPECIALFLAG Number, TAG Memo, FIRSTNAME varChar(12), MIDDLEINIT varChar(1), LASTNAME varChar(18), TITLE varChar(20))"
     Dim cmd As OleDb.OleDbCommand
+    Dim con As OleDb.OleDbConnection = Nothing
     Try
-      Dim con As OleDb.OleDbConnection
       con = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Share.QualifyPath(My.MySettings.Default.DataPath) & EmpModuleName & ".mdb")
       con.Open()
 
@@ -334,6 +336,7 @@ Public Class frmEncrypt
       con.Close()
 
     Catch ex As Exception
+      If con IsNot Nothing Then con.Close()
       Share.MsgBox(ex.Message & ControlChars.CrLf & ControlChars.CrLf & ex.ToString, MessageBoxIcon.Error)
       Exit Sub
     End Try
@@ -426,6 +429,9 @@ Public Class frmEncrypt
           conEmp.Close()
         Catch ex As Exception
           Share.MsgBox(ex.Message & ControlChars.CrLf & ControlChars.CrLf & ex.ToString, MessageBoxIcon.Error)
+          conEmp.Close()
+          rdIRF.Close()
+          CurrentConnection.Close()
           Exit Sub
         End Try
       End While
@@ -434,6 +440,7 @@ Public Class frmEncrypt
 
     Catch ex As Exception
       MessageBox.Show("Error: " & ControlChars.CrLf & ex.Message)
+      Exit Sub
     End Try
 
     Try
