@@ -89,9 +89,10 @@ Public Class frmExport
         Cursor.Current = Cursors.WaitCursor
         Me.expList.Items.Clear()
         If chkNewExport.Checked = True Then
+            Dim conn As OleDbConnection = Nothing
             Try
                 Me.expList.BeginUpdate()
-                Dim conn As New OleDbConnection(ModuleDataConn)
+                conn = New OleDbConnection(ModuleDataConn)
                 conn.Open()
                 Dim cmd As New OleDbCommand _
                     ("SELECT QID,IRF4,IRF5A,IRFSYSDT,CMG FROM " & ModuleName & " WHERE ACTIONRS = '5'", conn)
@@ -116,7 +117,7 @@ Public Class frmExport
                     cmg = reader("CMG").ToString
                     ' The # column is the second hyphen-separated part of the QID with leading
                     ' zeros removed, for example "X-000123-7" gives "123". A QID without a hyphen
-                    ' raises an error, and the Catch only resets the cursor.
+                    ' raises an error, and the Catch reports it and leaves the list empty.
                     internalID = Split(Qid, "-")(1)
                     internalID = internalID.TrimStart("0")
                     itemVar = New ListViewItem(internalID)
@@ -137,7 +138,11 @@ Public Class frmExport
                 itemArray = Nothing
                 ItemList = Nothing
             Catch ex As Exception
+                Me.expList.EndUpdate()
                 Cursor.Current = Cursors.Default
+                Call MsgBox(ex.Message, MsgBoxStyle.Critical)
+            Finally
+                If conn IsNot Nothing Then conn.Dispose()
             End Try
         End If
         Cursor.Current = Cursors.Default
@@ -458,6 +463,7 @@ Public Class frmExport
 ErrHandler:
         Call MsgBox(Err.Description, MsgBoxStyle.Critical)
         Cursor.Current = Cursors.Default
+        If fileWriter IsNot Nothing Then fileWriter.Close()
 
     End Sub
 
@@ -516,9 +522,10 @@ ErrHandler:
     Private Sub loadPrevExp()
         lvPrevExp.Items.Clear()
         If chkPrevExport.Checked = True Then
+            Dim conn As OleDbConnection = Nothing
             Try
                 lvPrevExp.BeginUpdate()
-                Dim conn As New OleDbConnection(ModuleExportConn)
+                conn = New OleDbConnection(ModuleExportConn)
                 conn.Open()
                 Dim cmd As New OleDbCommand _
                     ("SELECT * FROM exports ORDER BY exportid DESC", conn)
@@ -555,10 +562,13 @@ ErrHandler:
                 itemArray = Nothing
                 ItemList = Nothing
             Catch ex As Exception
+                lvPrevExp.EndUpdate()
                 Call MsgBox(Err.Description, MsgBoxStyle.Critical)
                 Cursor.Current = Cursors.Default
 
                 Exit Sub
+            Finally
+                If conn IsNot Nothing Then conn.Dispose()
             End Try
         End If
 
@@ -842,6 +852,7 @@ ErrHandler:
     ''' </summary>
     Private Sub lvPrevExp_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvPrevExp.SelectedIndexChanged
         On Error GoTo ErrHandler
+        Dim inUpdate As Boolean = False
 
         expList.Items.Clear()
         With lvPrevExp
@@ -855,6 +866,7 @@ ErrHandler:
                 txtDesc.Text = .SelectedItems(0).SubItems(1).Text
 
                 Me.expList.BeginUpdate()
+                inUpdate = True
                 Dim myDataSet1 As DataSet = Nothing
                 Dim myDataSet2 As DataSet = Nothing
                 Dim sqlstr As String
@@ -939,7 +951,9 @@ ErrHandler:
         End With
         Exit Sub
 ErrHandler:
-        Resume
+        If inUpdate Then Me.expList.EndUpdate()
+        Call MsgBox(Err.Description, MsgBoxStyle.Critical)
+        Cursor.Current = Cursors.Default
     End Sub
 
     Private Sub frmExport_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
