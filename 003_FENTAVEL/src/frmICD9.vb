@@ -238,7 +238,7 @@ PROC_ERR:
     End Function
 
     Private Sub ButtonCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonCancel.Click
-        ReturnCode = "&Cancel"
+        ReturnCode = "CANCEL"
         Me.Close()
     End Sub
 
@@ -254,8 +254,17 @@ PROC_ERR:
             Exit Sub
         ElseIf lbICD9.SelectedItems.Count > 0 Then
             locdash = InStr(lbICD9.SelectedItems(0).ToString, vbTab)
+            locICD9 = Trim(Mid(lbICD9.SelectedItems(0).ToString, 1, locdash - 1))
+            If Mid(locICD9, 1, 1) = "E" And Me.IncludeECodes = False Then
+                Share.MsgBox("E codes are not valid for this data item.", Windows.Forms.MessageBoxIcon.Error)
+                Exit Sub
+            End If
+            If Mid(locICD9, 1, 1) = "V" And Me.IncludeVCodes = False Then
+                Share.MsgBox("V codes are not valid for this data item.", Windows.Forms.MessageBoxIcon.Error)
+                Exit Sub
+            End If
             ' For example, "401.9" & vbTab & "HYPERTENSION" becomes "(401.9) HYPERTENSION". List
-            ' selections skip the E, V and format checks below.
+            ' selections skip the format checks below.
             ReturnCode = "(" & Mid(lbICD9.SelectedItems(0).ToString, 1, locdash - 1) & ") " & Trim(Mid(lbICD9.SelectedItems(0).ToString, locdash + 1))
         ElseIf Trim(txtICD9Entry.Text) <> Nothing Then
             If InStr(txtICD9Entry.Text, ".") = 0 Then
