@@ -69,18 +69,7 @@ Public Class frmImport
             ' CancelAsync only requests a stop. RunWorkerCompleted still fires later and enables
             ' the controls again.
             BackgroundWorker1.CancelAsync()
-            txtLocation.Enabled = True
-            browseButton.Enabled = True
-            GroupBox1.Enabled = True
-            GroupBox2.Enabled = True
-            chkSkipHeader.Enabled = True
-            chkIgnoreData.Enabled = True
-            ButtonErrChk.Enabled = True
-            ButtonClose.Enabled = True
-            ButtonImport.Text = "&Import"
-
-            ToolStripStatusLabel1.Text = "Ready"
-            ToolStripProgressBar1.Value = 0
+            ButtonImport.Enabled = False
         End If
 
         Cursor.Current = Cursors.Default
@@ -153,19 +142,8 @@ ButtonImportClick_Error:
             End If
         ElseIf ButtonErrChk.Text = "&Cancel" Then
             BackgroundWorker1.CancelAsync()
+            ButtonErrChk.Enabled = False
             Share.MsgBox("The error check was cancelled by the user.", MessageBoxIcon.Hand)
-            txtLocation.Enabled = True
-            browseButton.Enabled = True
-            GroupBox1.Enabled = True
-            GroupBox2.Enabled = True
-            chkSkipHeader.Enabled = True
-            chkIgnoreData.Enabled = True
-            ButtonImport.Enabled = True
-            ButtonClose.Enabled = True
-            ButtonErrChk.Text = "&Error Check File"
-
-            ToolStripStatusLabel1.Text = "Ready"
-            ToolStripProgressBar1.Value = 0
         End If
 
         Cursor.Current = Cursors.Default
@@ -213,12 +191,11 @@ ButtonImportClick_Error:
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
-        ' A cancelled run skips both branches; the Cancel click has already restored the captions.
-        If e.Cancelled = True Then
-        ElseIf ReportType = "IMPORT" Then
+        ' A cancelled error check, or one that left no results file, shows no results.
+        If ReportType = "IMPORT" Then
             ButtonErrChk.Enabled = True
             ButtonImport.Text = "&Import"
-        ElseIf ReportType = "ERRCHK" Then
+        ElseIf ReportType = "ERRCHK" AndAlso e.Cancelled = False AndAlso System.IO.File.Exists(Share.QualifyPath(My.Settings.ImportPath) & "ASMTERRS.TXT") Then
             ' Results are read from the import folder, not from the folder of the checked file,
             ' one diagnostic item per line.
             Dim objReader As New System.IO.StreamReader(Share.QualifyPath(My.Settings.ImportPath) & "ASMTERRS.TXT")
@@ -242,9 +219,13 @@ ButtonImportClick_Error:
 
             ButtonImport.Enabled = True
             ButtonErrChk.Text = "&Error Check File"
+        ElseIf ReportType = "ERRCHK" Then
+            ButtonErrChk.Text = "&Error Check File"
         End If
 
         ' Runs after every outcome, including cancellation, so the form always ends unlocked.
+        ButtonImport.Enabled = True
+        ButtonErrChk.Enabled = True
         ToolStripStatusLabel1.Text = "Ready:"
         ToolStripProgressBar1.Value = 0
         txtLocation.Enabled = True
