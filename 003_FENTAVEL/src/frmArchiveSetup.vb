@@ -2,6 +2,7 @@ Option Strict Off
 Option Explicit On
 Imports ADODB
 Partial Public Class frmArchiveSetup
+	Private lastSortMenu As ContextMenuStrip
 	Public Sub New()
 		MyBase.New()
 		'This call is required by the Windows Form Designer.
@@ -132,7 +133,9 @@ Partial Public Class frmArchiveSetup
     Private Sub archDB_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles archDB.KeyDown
         'Ctrl-alt-z
         If e.Alt = True AndAlso e.Control = True AndAlso e.KeyValue = 90 Then
+            If lastSortMenu IsNot Nothing Then lastSortMenu.Dispose()
             Dim sortmenu As New ContextMenuStrip
+            lastSortMenu = sortmenu
             createSortMenu("Assessment List", archDB, archSort, Me, sortmenu)
             sortmenu.AccessibleName = jawsColMsg
             sortmenu.Show(archDB, archDB.Location)
@@ -141,7 +144,9 @@ Partial Public Class frmArchiveSetup
 
     Private Sub archDB_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles archDB.MouseUp
         If e.Button = Windows.Forms.MouseButtons.Right Then
+            If lastSortMenu IsNot Nothing Then lastSortMenu.Dispose()
             Dim sortmenu As New ContextMenuStrip
+            lastSortMenu = sortmenu
             createSortMenu("Archive List", archDB, archSort, Me, sortmenu)
             sortmenu.AccessibleName = jawsColMsg
             sortmenu.Show(archDB, New Point(e.X, e.Y))

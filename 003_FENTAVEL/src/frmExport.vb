@@ -6,6 +6,7 @@ Imports IRF_PAI_Validation
 Imports System.Windows.Forms
 
 Public Class frmExport
+    Private lastSortMenu As ContextMenuStrip
     Dim fontInfo As New Font("Courier New", 10)
     Dim color = Brushes.Black
     Dim PrintTxt As String
@@ -828,7 +829,9 @@ ErrHandler:
         If e.Alt Then
             If e.Control Then
                 If e.KeyValue = Keys.Z Then
+                    If lastSortMenu IsNot Nothing Then lastSortMenu.Dispose()
                     Dim jawsMenu As New ContextMenuStrip
+                    lastSortMenu = jawsMenu
                     createSortMenu("Previous Export List", lvPrevExp, prevExpSort, Me, jawsMenu)
                     jawsMenu.AccessibleName = jawsColMsg
                     jawsMenu.Show(SplitContainer1.Panel2, lvPrevExp.Location)
@@ -839,7 +842,9 @@ ErrHandler:
 
     Private Sub lvPrevExp_MouseUp(sender As Object, e As MouseEventArgs) Handles lvPrevExp.MouseUp
         If e.Button = MouseButtons.Right Then
+            If lastSortMenu IsNot Nothing Then lastSortMenu.Dispose()
             Dim jawsMenu As New ContextMenuStrip
+            lastSortMenu = jawsMenu
             createSortMenu("Previous Export List", lvPrevExp, prevExpSort, Me, jawsMenu)
             jawsMenu.AccessibleName = jawsColMsg
             jawsMenu.Show(lvPrevExp, New Point(e.X, e.Y))
@@ -1017,7 +1022,9 @@ ErrHandler:
         If e.Alt Then
             If e.Control Then
                 If e.KeyValue = Keys.Z Then
+                    If lastSortMenu IsNot Nothing Then lastSortMenu.Dispose()
                     Dim jawsMenu As New ContextMenuStrip
+                    lastSortMenu = jawsMenu
                     createSortMenu("Export List", expList, expSort, Me, jawsMenu)
                     jawsMenu.AccessibleName = jawsColMsg
                     jawsMenu.Show(SplitContainer1.Panel2, expList.Location)
@@ -1029,7 +1036,9 @@ ErrHandler:
 
     Private Sub expList_MouseUp(sender As Object, e As MouseEventArgs) Handles expList.MouseUp
         If e.Button = MouseButtons.Right Then
+            If lastSortMenu IsNot Nothing Then lastSortMenu.Dispose()
             Dim jawsMenu As New ContextMenuStrip
+            lastSortMenu = jawsMenu
             createSortMenu("Export List", expList, expSort, Me, jawsMenu)
             jawsMenu.AccessibleName = jawsColMsg
             jawsMenu.Show(expList, New Point(e.X, e.Y))

@@ -271,7 +271,9 @@ Partial Public Class frmMain
             ' Sort Columns
             Dim jawsMenu As System.Windows.Forms.ContextMenuStrip
 
+            If lastSortMenu IsNot Nothing Then lastSortMenu.Dispose()
             jawsMenu = New System.Windows.Forms.ContextMenuStrip
+            lastSortMenu = jawsMenu
 
             Call createSortMenu("Patient List", patientDBList, patSort, Me, jawsMenu)
             jawsMenu.AccessibleName = jawsColMsg
@@ -324,7 +326,9 @@ Partial Public Class frmMain
 
             Dim jawsMenu As System.Windows.Forms.ContextMenuStrip
 
+            If lastSortMenu IsNot Nothing Then lastSortMenu.Dispose()
             jawsMenu = New System.Windows.Forms.ContextMenuStrip
+            lastSortMenu = jawsMenu
 
             Call createSortMenu("Patient List", patientDBList, patSort, Me, jawsMenu)
             jawsMenu.AccessibleName = jawsColMsg

@@ -4,6 +4,8 @@ Imports ICSharpCode.SharpZipLib.Core
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
+    Private lastSortMenu As ContextMenuStrip
+
     Private Sub setTexts()
         searchTextField.Text = STFT
         ' Puts the caret after the preset text so typing appends to it.
@@ -43,7 +45,9 @@ Partial Public Class frmMain
 
     Private Sub assDBList_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles assDBList.MouseUp
         If e.Button = Windows.Forms.MouseButtons.Right Then
+            If lastSortMenu IsNot Nothing Then lastSortMenu.Dispose()
             Dim menu As New ContextMenuStrip
+            lastSortMenu = menu
             createSortMenu("Assessment List", assDBList, assSort, Me, menu)
             menu.AccessibleName = jawsColMsg
             menu.Show(assDBList, New Point(e.X, e.Y))
@@ -52,7 +56,9 @@ Partial Public Class frmMain
 
     Private Sub assDBList_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles assDBList.KeyDown
         If e.Alt AndAlso e.Control AndAlso e.KeyValue = Keys.Z Then
+            If lastSortMenu IsNot Nothing Then lastSortMenu.Dispose()
             Dim menu As New ContextMenuStrip
+            lastSortMenu = menu
             createSortMenu("Assessment List", assDBList, assSort, Me, menu)
             menu.AccessibleName = jawsColMsg
             ' The keyboard shortcut has no mouse point, so the menu opens at the list's position

@@ -1,6 +1,7 @@
 Imports System.Data.OleDb
 
 Public Class frmPatients
+  Private lastSortMenu As ContextMenuStrip
   Dim patSort As clsListViewColumnSorter
   ''' <summary>
   ''' Holds the WHERE fragment from the last non-empty search, with quotes already doubled, or
@@ -334,7 +335,9 @@ Err__:
   End Sub
   Private Sub patientDBList_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles patientDBList.KeyDown
     If e.Alt AndAlso e.Control AndAlso e.KeyValue = 90 Then ' ctrl alt z
+      If lastSortMenu IsNot Nothing Then lastSortMenu.Dispose()
       Dim mnu As New ContextMenuStrip
+      lastSortMenu = mnu
       createSortMenu("Patient List", patientDBList, patSort, Me, mnu)
       mnu.AccessibleName = jawsColMsg
       mnu.Show(patientDBList, patientDBList.Location)
@@ -350,7 +353,9 @@ Err__:
   End Sub
   Private Sub patientDBList_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles patientDBList.MouseUp
     If e.Button = Windows.Forms.MouseButtons.Right Then
+      If lastSortMenu IsNot Nothing Then lastSortMenu.Dispose()
       Dim cont As New ContextMenuStrip
+      lastSortMenu = cont
       createSortMenu("Patient List", patientDBList, patSort, Me, cont)
       cont.AccessibleName = jawsColMsg
       cont.Show(patientDBList, New Point(e.X, e.Y))

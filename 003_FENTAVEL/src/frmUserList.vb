@@ -5,6 +5,7 @@ Option Explicit On
 ''' </summary>
 Public Class frmUserList
     Inherits System.Windows.Forms.Form
+    Private lastSortMenu As ContextMenuStrip
     ''' <summary>
     ''' Created in Load and shared by the header click, keyboard and right-click sort handlers.
     ''' </summary>
@@ -161,7 +162,9 @@ Public Class frmUserList
         ' mouse.
         If e.Alt = True AndAlso e.Control = True AndAlso e.KeyValue = Keys.Z Then
             'Alt control key + Z is pressed
+            If lastSortMenu IsNot Nothing Then lastSortMenu.Dispose()
             Dim sortOpt As New ContextMenuStrip
+            lastSortMenu = sortOpt
             createSortMenu(Me.Text, Me.empDBList, uLstSort, Me, sortOpt)
             sortOpt.AccessibleName = jawsColMsg
             ' The menu opens at the list's Location, taken as a point inside the list itself.
@@ -171,7 +174,9 @@ Public Class frmUserList
 
     Private Sub empDBList_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles empDBList.MouseUp
         If e.Button = Windows.Forms.MouseButtons.Right Then
+            If lastSortMenu IsNot Nothing Then lastSortMenu.Dispose()
             Dim sortOpt As New ContextMenuStrip
+            lastSortMenu = sortOpt
             createSortMenu("User List", Me.empDBList, uLstSort, Me, sortOpt)
             sortOpt.AccessibleName = jawsColMsg
             sortOpt.Show(Me.empDBList, New Point(e.X, e.Y))
