@@ -103,7 +103,7 @@ Public Class frmPathPick
                 Next
 
             Else
-                _MDBDirectorieslst.AddRange(Directory.GetFiles(_StrPathName, "*.MDB", System.IO.SearchOption.AllDirectories))
+                AddMdbFiles(_StrPathName, _MDBDirectorieslst)
 
             End If
 
@@ -117,7 +117,7 @@ Public Class frmPathPick
             Dim _currFileStr As String = Nothing
             For j = 0 To _MDBDirectorieslst.Count - 1
                 ' Only the two required names are kept; every other .MDB file is ignored.
-                If Path.GetFileName(_MDBDirectorieslst.Item(j).ToString) = "IRF.MDB" Or Path.GetFileName(_MDBDirectorieslst.Item(j).ToString) = "IRFTRACK.MDB" Then
+                If Path.GetFileName(_MDBDirectorieslst.Item(j).ToString).ToUpperInvariant() = "IRF.MDB" Or Path.GetFileName(_MDBDirectorieslst.Item(j).ToString).ToUpperInvariant() = "IRFTRACK.MDB" Then
                     _mdbFoundLst.Add(_MDBDirectorieslst.Item(j).ToString)
                 End If
             Next
@@ -126,11 +126,13 @@ Public Class frmPathPick
                 MessageBox.Show("Files not found.  Please specify another location, or contact your system administrator.", "File not found.", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             Else
-                ' Exactly two matches are taken as the pair, and the first match's folder is used.
-                If _mdbFoundLst.Count = 2 Then 'found the mdbs
+                ' Exactly two matches in one folder are taken as the pair, and that folder is used.
+                If _mdbFoundLst.Count = 2 AndAlso Path.GetDirectoryName(_mdbFoundLst.Item(0).ToString) = Path.GetDirectoryName(_mdbFoundLst.Item(1).ToString) Then 'found the mdbs
                     MessageBox.Show("Both files were found.  The directory has automatically been entered into your location field.", "One File Found.", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     _currFileStr = _mdbFoundLst.Item(0).ToString
                     Me.DataLocationTxt.Text = Path.GetDirectoryName(_currFileStr)
+                ElseIf _mdbFoundLst.Count = 1 Then
+                    MessageBox.Show("Only one of the required files was found: " & _mdbFoundLst.Item(0).ToString, "One File Found.", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 ElseIf _mdbFoundLst.Count > 1 Then
                     Dim x As Integer
                     Dim _tmpStr As String
@@ -187,5 +189,20 @@ Public Class frmPathPick
         Else
             prefSaveButton.Enabled = True
         End If
+    End Sub
+
+    Private Sub AddMdbFiles(ByVal folder As String, ByVal found As ArrayList)
+        Try
+            found.AddRange(Directory.GetFiles(folder, "*.MDB"))
+        Catch ex As UnauthorizedAccessException
+        End Try
+        Dim _subFolders As String() = New String() {}
+        Try
+            _subFolders = Directory.GetDirectories(folder)
+        Catch ex As UnauthorizedAccessException
+        End Try
+        For Each _subFolder As String In _subFolders
+            AddMdbFiles(_subFolder, found)
+        Next
     End Sub
 End Class
