@@ -409,8 +409,9 @@ Err__:
           Exit Sub
         Else
           'HERE IS WHERE PATIENT DELETION TAKES PLACE
+          Dim dbCon3 As OleDbConnection = Nothing
           Try
-            Dim dbCon3 As OleDbConnection = New OleDbConnection(ModuleDataConn)
+            dbCon3 = New OleDbConnection(ModuleDataConn)
             dbCon3.Open()
             Dim dbCmd3 As OleDbCommand
             Dim conn3 As OleDbConnection = dbCon3
@@ -431,7 +432,10 @@ Err__:
           Catch Ex As Exception
             MessageBox.Show("Patient Deletion encountered an error: " + _
                         vbCr + vbLf + Ex.Message)
+          Finally
+            If dbCon3 IsNot Nothing Then dbCon3.Dispose()
           End Try
+          loaded = True
         End If
       Else
         'ELSE PATIENT DELETION CANCELED
@@ -578,6 +582,7 @@ Err__:
       Dim tmpDec As New TripleDES
       Dim lv As ListViewItem
       Dim customerArray As ArrayList = New System.Collections.ArrayList
+      Try
 
 
       While (patRS.Read)
@@ -739,7 +744,13 @@ Err__:
         End If
       End While
 
-      dbCon2.Close()
+      Catch
+        patientDBList.EndUpdate()
+        Throw
+      Finally
+        patRS.Close()
+        dbCon2.Close()
+      End Try
 
       ' Rows are gathered first and added in one AddRange between BeginUpdate and EndUpdate, so
       ' the list is not redrawn for each row.
