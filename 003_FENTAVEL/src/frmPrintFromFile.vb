@@ -41,7 +41,7 @@ Public Class frmPrintFromFile
 
     Private Sub ButtonPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonPrint.Click
         ' Any runtime error, such as a read failure or an exception from Print_IRFPAI, jumps to
-        ' lDone. That path closes the stream and re-enables the buttons without showing any
+        ' lDone. That path closes the stream, re-enables the buttons and shows the error
         ' message.
         On Error GoTo lDone
 
@@ -158,6 +158,11 @@ lDone:
         If strm IsNot Nothing Then
             strm.Close()
         End If
+        MessageBox.Show(
+            "Printing from the file stopped because of an error: " & Err.Description, _
+            "Error", _
+            MessageBoxButtons.OK, _
+            MessageBoxIcon.Error)
         Me.browseButton.Enabled = True
         Me.ButtonPrint.Enabled = True
         Me.ButtonClose.Enabled = True
