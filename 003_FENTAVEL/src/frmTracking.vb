@@ -45,6 +45,7 @@ Public Class frmTracking
     End Sub
 
     Private Sub paramComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles paramComboBox.SelectedIndexChanged
+        paramLab.Text = "None"
         refreshList()
     End Sub
 
@@ -153,7 +154,7 @@ Public Class frmTracking
 
         'This routine looks up the events for a given object and lists them with their status.
         Try
-            Dim myDictConn As OleDbConnection = New OleDbConnection(ModuleDictConn)
+            Using myDictConn As OleDbConnection = New OleDbConnection(ModuleDictConn)
 
             myDictConn.Open()
             Dim sqliteCN As OleDb.OleDbConnection
@@ -189,7 +190,9 @@ Public Class frmTracking
 
             Loop
 
+            pReader.Close()
             sqliteCN.Close()
+            End Using
 
         Catch ex As Exception
             MessageBox.Show("Error: " & vbCrLf & ex.Message)
@@ -201,8 +204,8 @@ Public Class frmTracking
         Dim myCommand As OleDbCommand
 
         ' "None" only holds until the first row is selected. After that, paramLab keeps the last
-        ' selected name, even after refreshList clears the list. The button caption must match one
-        ' of the two strings below exactly, or nothing happens.
+        ' selected name until the object type changes, even after refreshList clears the list. The
+        ' button caption must match one of the two strings below exactly, or nothing happens.
         If paramLab.Text = "None" Then
             MessageBox.Show("Nothing to work with.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Cursor.Current = Cursors.Default
@@ -212,7 +215,7 @@ Public Class frmTracking
             If Button1.Text = "&Disable this Event" Then
 
                 Try
-                    Dim myDictConn As OleDbConnection = New OleDbConnection(ModuleDictConn)
+                    Using myDictConn As OleDbConnection = New OleDbConnection(ModuleDictConn)
 
                     myDictConn.Open()
                     Dim sqliteCN As OleDb.OleDbConnection
@@ -224,6 +227,7 @@ Public Class frmTracking
                     myCommand.Parameters.AddWithValue("?", paramLab.Text)
                     myCommand.ExecuteNonQuery()
                     sqliteCN.Close()
+                    End Using
                     If My.Settings.comp508 = True Then 'temporory fix for window ballooner.  When this turns off there are problems because the ballooner works too quickly when screen readers are not present.  
                         MessageBox.Show(paramLab.Text & " has been set to disabled.", "Tracking status for " & paramLab.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End If
@@ -238,7 +242,7 @@ Public Class frmTracking
                 End Try
             ElseIf Button1.Text = "&Enable this Event" Then
                 Try
-                    Dim myDictConn As OleDbConnection = New OleDbConnection(ModuleDictConn)
+                    Using myDictConn As OleDbConnection = New OleDbConnection(ModuleDictConn)
 
                     myDictConn.Open()
                     Dim sqliteCN As OleDb.OleDbConnection
@@ -248,6 +252,7 @@ Public Class frmTracking
                     myCommand.Parameters.AddWithValue("?", paramLab.Text)
                     myCommand.ExecuteNonQuery()
                     sqliteCN.Close()
+                    End Using
                     If My.Settings.comp508 = True Then 'temporory fix for window ballooner.  When this turns off there are problems because the ballooner works too quickly when screen readers are not present.  
                         MessageBox.Show(paramLab.Text & " has been set to enabled.", "Tracking status for " & paramLab.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End If
