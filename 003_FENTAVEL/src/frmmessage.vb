@@ -93,7 +93,7 @@ Public Class frmmessage
 
     Private Sub _cmd_2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles _cmd_2.Click
 
-        ' Any failure while building the text or printing resets the cursor and returns without a
+        ' Any failure while building the text or printing resets the cursor and shows the error
         ' message.
         On Error GoTo cmdError_Click_Error
 
@@ -128,11 +128,11 @@ Public Class frmmessage
 
 cmdError_Click_Error:
         Cursor.Current = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, Me.Text)
     End Sub
 
 
     Private Sub _cmd_0_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles _cmd_0.Click
-        PublicDeclares.de_public.accessoptions.UsingSAPI = False
         pubcancel = False
         Me.Close()
     End Sub
@@ -239,6 +239,8 @@ cmdError_Click_Error:
         e.Graphics.MeasureString(Mid(RichTextBox1.Text, nPrintingStart + 1), my_font, New SizeF(sngRight, sngTop), format, chars, lines)
         ' At this step we print out those lines to the page.
         e.Graphics.DrawString(Mid(RichTextBox1.Text, nPrintingStart + 1), my_font, System.Drawing.Brushes.Black, rect_bounds, format)
+        my_font.Dispose()
+        format.Dispose()
         ' LineLimit keeps a partly fitting last line out of the count, so that line starts the
         ' next page. Mid is 1-based, hence the +1 above.
         nPrintingStart = nPrintingStart + chars
