@@ -106,9 +106,9 @@ ErrHandler:
             For Current_Var = 1 To .Rules.Count
                 ReturnString = .Rules(Current_Var).rule_type
                 If ReturnString = "FIRERULE" Then
-                    ' The fired rule starts with the count this call received, for example 3. Its
+                    ' The fired rule starts with the already decremented count, for example 2. Its
                     ' own decrement lands in ret, not in cascade_rule_number.
-                    ret = orig_number
+                    ret = cascade_rule_number
                     FireItemDisableRules(dictconn, .Rules(Current_Var).fire_rule_id, Varcollection, Rulecollection, clear_values, ret, do_firerule)
                 ElseIf ReturnString = "DISABLE" Or ReturnString = "ENABLE" Then
 
