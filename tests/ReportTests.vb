@@ -199,7 +199,8 @@ Public Class ReportTests
         Assert.Equal({"The XML PBP Data Report for 1-1 has been saved to " & dir & "\PBPXMLData_1-1.xml"}, said)
         Dim xml = File.ReadAllText(dir & "PBPXMLData_1-1.xml")
         For Each part In {"<FieldName>ABSTDATE</FieldName>", "<ReptDisplayData>01/20/2024   </ReptDisplayData>", "<ReptHeadr>IDENTIFICATION: 1. IDENTIFICATION</ReptHeadr>",
-                          "<FieldName>IRF8</FieldName>", "<ReptDisplayData>Female</ReptDisplayData>", "<ReptRawData>Walks with a cane</ReptRawData>"}
+                          "<FieldName>IRF8</FieldName>", "<ReptDisplayData>Female</ReptDisplayData>", "<ReptRawData>Walks with a cane</ReptRawData>",
+                          "<FieldName>pbpver</FieldName>"}
             Assert.Contains(part, xml)
         Next
         Directory.Delete(dir, True)

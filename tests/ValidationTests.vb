@@ -126,6 +126,7 @@ Public Class ValidationTests
         Assert.Equal({"ERROR:  The value must be alphanumeric. (PC-1" & Space(14) & ") (2.Medicare number)"}, check("2=PC-1"))
         Assert.Equal({"ERROR:  The '-' (UTD) character is not allowed for this field. (--) (20A.Discharged to)"}, check("20A=--"))
         Assert.Equal({"ERROR:  The value is not a valid ICD-9 code. (1234   ) (21.Main diagnosis)"}, check("21=1234"))
+        Assert.Equal({"ERROR:  The '-' (UTD) character is not allowed for this field. (-------) (21.Main diagnosis)"}, check("21=-------"))
         Assert.Equal({"ERROR:  The numeric value must contain leading zeros. (  1) (30.Days of therapy)"}, check("30=  1"))
         Assert.Equal("ERROR:  The value is not a valid date. (13/01/2024) (12.Admission date)", check("12=20241301")(0))
         Assert.Equal({"ERROR:  Date Discharge date(01/01/2024) must be >= date Admission date(01/02/2024)."}, check("40=20240101"))
@@ -221,6 +222,9 @@ Public Class ValidationTests
         errs = New Collection
         dict.Compare_IRFPAI_Dates(DataRecord("12=20231201", "40=20240105"), "P1-00001", conn2, "IRF", dict.IRFPAIVars, errs)
         Assert.Empty(errs)
+        errs = New Collection
+        dict.Compare_IRFPAI_Dates(DataRecord("12=20231201", "40=20240120"), "P1-00003", conn2, "IRF", dict.IRFPAIVars, errs)
+        Assert.Equal({"ERROR:  Value conflicts with previous dates of 01/03/2024 assessment for this patient. (40.Discharge date)"}, ErrorTexts(errs))
         IO.File.Delete(file)
     End Sub
 
