@@ -418,7 +418,7 @@ Public Class MainWindowTests
     Public Sub AsTheUserStartsItF1ShowsHelpAndExitAsksBacksUpAndEndsTheProgram()
         ' A copy of the program's folder, with its shipped data files, and settings of its own: the first start.
         Dim dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "program_" & Guid.NewGuid().ToString("N"))).FullName
-        For Each f In Directory.GetFiles(Path.Combine(BinFolder, "../../../../003_FENTAVEL/src/bin/Debug/net48"))
+        For Each f In Directory.GetFiles(Path.Combine(BinFolder, "../../../../FENTAVEL/src/bin/Debug/net48"))
             File.Copy(f, Path.Combine(dir, Path.GetFileName(f)))
         Next
         Dim backup = Directory.CreateDirectory(Path.Combine(dir, "backup")).FullName
