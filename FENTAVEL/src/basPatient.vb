@@ -170,7 +170,7 @@ ErrProcError:
                 strSQL = "UPDATE patients SET archived = '0', arc_id = NULL WHERE fu_patid = '" & Replace(CurrentPatient, "'", "''") & "'"
                 TransactionExecute(ModuleArchiveConn, strSQL)
                 If My.Settings.trackingEnabled Then
-                    InsertEvent(28, CurrentPatient & ";", Nothing)
+                    InsertEvent(PAT_REST, CurrentPatient & ";", Nothing)
                 End If
             Else
                 ' The first row with isactive = '*' supplies the arc_id. By this point the
@@ -193,7 +193,7 @@ ErrProcError:
                 strSQL = "UPDATE patients SET archived = '1', arc_id = '" & CStr(lngArchiveID) & "' WHERE fu_patid = '" & Replace(CurrentPatient, "'", "''") & "'"
                 TransactionExecute(ModuleDataConn, strSQL)
                 If My.Settings.trackingEnabled Then
-                    InsertEvent(10, CurrentPatient & ";", Nothing)
+                    InsertEvent(PAT_ARCH, CurrentPatient & ";", Nothing)
                 End If
             End If
 
@@ -255,7 +255,7 @@ ErrProcError:
                     TransactionExecute(ModuleDataConn, strSQL)
                     If My.Settings.trackingEnabled Then
                         ' The ";0;" suffix is recorded with each hidden QID in event 16.
-                        Call InsertEvent(16, Trim(CStr(.Item("qid") & Nothing)) & ";0;", Nothing)
+                        Call InsertEvent(ASMT_HIDE, Trim(CStr(.Item("qid") & Nothing)) & ";0;", Nothing)
                     End If
                 End With
             Next
@@ -466,7 +466,7 @@ ErrProcError:
 
         strPatientID = strNewPatID
         If My.Settings.trackingEnabled Then
-            InsertEvent(1, strNewPatID & ";", Trim(IRFPAI_vars("5A").data))
+            InsertEvent(PAT_ADD, strNewPatID & ";", Trim(IRFPAI_vars("5A").data))
         End If
         Cursor.Current = Cursors.Default
         Return (strPatientID)
@@ -562,7 +562,7 @@ ErrProcError:
         strSQL = strSQL & " WHERE qid = '" & Replace(locQID, "'", "''") & "'"
         TransactionExecute(ModuleDataConn, strSQL)
         If My.Settings.trackingEnabled Then
-            Call InsertEvent(3, Mid(locQID, 1, InStr(locQID, "-") - 1) & ";", CStr(dtsAssessment.Item("irf5a") & Nothing))
+            Call InsertEvent(PAT_EDIT, Mid(locQID, 1, InStr(locQID, "-") - 1) & ";", CStr(dtsAssessment.Item("irf5a") & Nothing))
         End If
         dtsAssessment = Nothing
         dtsTemp.Dispose()

@@ -97,11 +97,11 @@ Public Class frmActionReason
                 Or (Trim(nrst("irf20b") & vbNullString) = "02" Or Trim(nrst("irf20b") & vbNullString) = "51") Then
                     'transfered to central registry
                     tempactionrs = "5"
-                    If My.Settings.trackingEnabled Then basTracking.InsertEvent(24, CurrentQID & ";0;", Nothing)
+                    If My.Settings.trackingEnabled Then basTracking.InsertEvent(ASMT_DONE, CurrentQID & ";0;", Nothing)
                 Else
                     'refused
                     tempactionrs = "6"
-                    If My.Settings.trackingEnabled Then basTracking.InsertEvent(22, CurrentQID & ";0;", Nothing)
+                    If My.Settings.trackingEnabled Then basTracking.InsertEvent(ASMT_COMP, CurrentQID & ";0;", Nothing)
                 End If
                 nrst = Nothing
             End If

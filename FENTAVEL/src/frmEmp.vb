@@ -458,7 +458,7 @@ Public Class frmEmp
                         If CType(My.Settings.trackingEnabled, Boolean) = True Then
                             ' The event is recorded only after the delete succeeds and only when
                             ' tracking is on.
-                            InsertEvent(26, empLab.Text, Nothing)
+                            InsertEvent(EMP_DEL, empLab.Text, Nothing)
                         End If
 
                         ' The list is rebuilt from the database, so the deleted row disappears and

@@ -423,7 +423,7 @@ Err__:
             ' The event is built from patIDlab and nameLab, so it must run before those labels are
             ' cleared below.
             If My.Settings.trackingEnabled Then
-              InsertEvent(2, patIDlab.Text + ";", nameLab.Text)
+              InsertEvent(PAT_DEL, patIDlab.Text + ";", nameLab.Text)
             End If
             MessageBox.Show("The patient has been deleted.", "Confirmation", MessageBoxButtons.OK, MessageBoxIcon.Information)
             patIDlab.Text = ""
