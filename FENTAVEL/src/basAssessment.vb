@@ -45,8 +45,7 @@ Module basAssessment
             Else
                 'if the assessment has been exported, is completed, or is hidden then exit.
                 Select Case locdr("actionrs") & vbNullString
-                    ' These are ASMT_EXPORTED, ASMT_HIDDEN and ASMT_COMPLETED.
-                    Case "3", "4", "6"
+                    Case ASMT_EXPORTED, ASMT_HIDDEN, ASMT_COMPLETED
                         errmsg = "Exported, Completed, and Hidden assessments cannot be deleted."
                     Case Else
                         'Confirm that the user actually wants to delete the assessment.
@@ -103,7 +102,7 @@ ErrHandler:
         DSet = Transaction.OpenRecordset(strsql, ModuleDataConn)
         If DSet.Tables("BASE").Rows.Count > 0 Then
             With DSet.Tables("BASE").Rows(0)
-                If Trim(.Item("actionrs") & vbNullString) = "4" Then
+                If Trim(.Item("actionrs") & vbNullString) = ASMT_HIDDEN Then
                     'The selected assessment is being unhidden.
                     problem = Trim(.Item("irf20a") & vbNullString) = "02" Or _
                               Trim(.Item("irf20a") & vbNullString) = "51" Or _
@@ -119,7 +118,7 @@ ErrHandler:
                     If My.MySettings.Default.trackingEnabled Then InsertEvent(EventType.unhide, locQID & ";0;", Nothing)
                 Else
                     'the selected assessment is being hidden.
-                    problem = Trim(.Item("actionrs") & vbNullString) = "3" Or Trim(.Item("actionrs") & vbNullString) = "6"
+                    problem = Trim(.Item("actionrs") & vbNullString) = ASMT_EXPORTED Or Trim(.Item("actionrs") & vbNullString) = ASMT_COMPLETED
                     If problem Then
                         strsql = "UPDATE " & ModuleName & " SET actionrs='4', abstraid='" & SqlLiteral(CurrentUserName) & "' where qid='" & SqlLiteral(locQID) & "'"
                         TransactionExecute(ModuleDataConn, strsql)

@@ -350,16 +350,16 @@ Public Class frmExport
                 ' and its trimmed irfexprt is 1258 or 1260 characters long. Either way only the
                 ' first 1258 characters go into the file.
                 If (((myDataRow("actionrs") & vbNullString) = "5" Or (myDataRow("actionrs") & vbNullString) = "3") And _
-                    (Len(Trim(myDataRow("irfexprt") & Nothing)) = 1258 Or Len(Trim(myDataRow("irfexprt") & Nothing)) = 1260)) Then
+                    (Len(Trim(myDataRow("irfexprt") & Nothing)) = IRFPAISTRINGLENGTH Or Len(Trim(myDataRow("irfexprt") & Nothing)) = IRFPAISTRINGLENGTH_CRLF)) Then
                     If myDataRow("corr_num") <> "99" Then
                         'write export string to file
-                        fileWriter.WriteLine(Mid(myDataRow("irfexprt"), 1, 1258))
+                        fileWriter.WriteLine(Mid(myDataRow("irfexprt"), 1, IRFPAISTRINGLENGTH))
                     Else
                         'Get the inactivation record and write to submission file
-                        tempCorrLoc = Mid(myDataRow("irfexprt"), 1, 1258)
+                        tempCorrLoc = Mid(myDataRow("irfexprt"), 1, IRFPAISTRINGLENGTH)
                         ' Assessments with corr_num "99" are written as the record built by
                         ' GetInactivationRecord, not as their stored export string.
-                        fileWriter.WriteLine(Mid(GetInactivationRecord(tempCorrLoc), 1, 1258))
+                        fileWriter.WriteLine(Mid(GetInactivationRecord(tempCorrLoc), 1, IRFPAISTRINGLENGTH))
                     End If
 
                     ' If export is successful, insert the record into the exportlist
@@ -371,7 +371,7 @@ Public Class frmExport
                     Call TransactionExecute(ModuleExportConn, sqlstr)
                     irecnumb = irecnumb + 1
                     If My.Settings.trackingEnabled Then
-                        Call InsertEvent(21, qid & ";0;", Nothing)
+                        Call InsertEvent(ASMT_EXPT, qid & ";0;", Nothing)
                     End If
                     ' If this is a production submission, update the assessment status.
                     If chkProductSub.Checked = True Then
@@ -381,8 +381,8 @@ Public Class frmExport
                         Call TransactionExecute(ModuleDataConn, sqlstr)
                     End If
                 Else
-                    If ((Not (Len(Trim(myDataRow("irfexprt") & Nothing)) = 1260)) And _
-                        (Not (Len(Trim(myDataRow("irfexprt") & Nothing)) = 1258))) Then
+                    If ((Not (Len(Trim(myDataRow("irfexprt") & Nothing)) = IRFPAISTRINGLENGTH_CRLF)) And _
+                        (Not (Len(Trim(myDataRow("irfexprt") & Nothing)) = IRFPAISTRINGLENGTH))) Then
                         Call MsgBox("The assessment cannot be exported because the submission string is not the correct length (" & myDataRow("qid") & " for patient " & _
                                     Trim(myDataRow("irf5a") & Nothing) & ")  ", MsgBoxStyle.Critical)
                         errrecnumb = errrecnumb + 1
@@ -691,7 +691,7 @@ ErrHandler:
     Private Function Export_Header(ByVal writer As StreamWriter)
         Dim i As Integer
         Dim facilitydata As String
-        Dim exportstring As String = "A2"
+        Dim exportstring As String = IRFPAIHEADER
         Dim mydataset As DataSet
         Dim myField As DataColumn
         Dim mydoit As Boolean
@@ -781,7 +781,7 @@ ErrHandler:
         Dim locnumb As String
         Dim exportstring As String  'string to write to file
         On Error Resume Next
-        exportstring = "Z2"
+        exportstring = IRFPAITRAILER
         locnumb = Trim(Str(locrecnumb))
         If Len(locnumb) < 6 Then
             locnumb = StrDup(6 - Len(locnumb), "0") & locnumb
@@ -803,7 +803,7 @@ ErrHandler:
     ''' </summary>
     Private Function GetInactivationRecord(ByVal locdatastring As String) As String
         On Error Resume Next
-        Return "X2" & Space(39) & Mid(locdatastring, 42, 16) & Space(188) & _
+        Return IRFPAIINACTIVATION & Space(39) & Mid(locdatastring, 42, 16) & Space(188) & _
                Mid(locdatastring, 246, 48) & Space(13) & Mid(locdatastring, 307, 8) & _
                Space(289) & Mid(locdatastring, 604, 8) & Space(646) & "%" & vbNewLine
 

@@ -82,7 +82,7 @@ Public Class frmPrintFromFile
             ' The first two characters give the record type. Only B2 records prompt and print. A2,
             ' Z2 and X2 only set strExpr, and all other types are skipped.
             Select Case Mid(expr, 1, 2)
-                Case "B2"
+                Case IRFPAIBODY
                     ' Fields are 1-based and inclusive, so the length is endpos - startpos + 1.
                     ' For example, startpos 10 and endpos 11 takes 2 characters. A correction
                     ' number of "00" marks an original assessment; any other value marks a
@@ -120,11 +120,11 @@ Public Class frmPrintFromFile
 
                     End Select
 
-                Case "A2"
+                Case IRFPAIHEADER
                     strExpr = "Header"
-                Case "Z2"
+                Case IRFPAITRAILER
                     strExpr = "Trailer"
-                Case "X2"
+                Case IRFPAIINACTIVATION
                     strExpr = "Inactivation request for patient " & _
                               Mid(expr, IRFPAI_vars("5A").startpos, IRFPAI_vars("5A").endpos - IRFPAI_vars("5A").startpos + 1)
                 Case Else

@@ -41,11 +41,11 @@ Public Class clsEasyValidate
             MyIRFPAIObject.LoadCollections("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & QualifyPath(Path_To_IRFPAIDICT_MDB) & "IRFDICT.MDB", Nothing)
         End If
 
-        If Mid(DataString, 1, 2) = "A2" Then
+        If Mid(DataString, 1, 2) = IRFPAIHEADER Then
             locHeaderVars = MyIRFPAIObject.HeaderVars
             MyIRFPAIObject = Nothing
             EasyIRFPAIErrorCheck = Errorcheck_IRF_PAI_Header(DataString, locHeaderVars, locErrorSet)
-        ElseIf Mid(DataString, 1, 2) = "Z2" Then
+        ElseIf Mid(DataString, 1, 2) = IRFPAITRAILER Then
             locTrailerVars = MyIRFPAIObject.TrailerVars
             MyIRFPAIObject = Nothing
             EasyIRFPAIErrorCheck = Errorcheck_IRF_PAI_Trailer(-1, DataString, locTrailerVars, locErrorSet)
@@ -93,7 +93,7 @@ Public Class clsEasyValidate
             MyIRFPAIObject.LoadCollections("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & QualifyPath(Path_To_IRFPAIDICT_MDB) & "IRFDICT.MDB", Nothing)
         End If
 
-        If Mid(DataString, 1, 2) = "A2" Then
+        If Mid(DataString, 1, 2) = IRFPAIHEADER Then
             ' With SkipHeaderCheck set, a header line is not checked and the return value stays
             ' Nothing.
             If Not SkipHeaderCheck Then
@@ -101,7 +101,7 @@ Public Class clsEasyValidate
                 MyIRFPAIObject = Nothing
                 EasyIRFPAIErrorCheck2 = Errorcheck_IRF_PAI_Header(DataString, locHeaderVars, locErrorSet)
             End If
-        ElseIf Mid(DataString, 1, 2) = "Z2" Then
+        ElseIf Mid(DataString, 1, 2) = IRFPAITRAILER Then
             locTrailerVars = MyIRFPAIObject.TrailerVars
             MyIRFPAIObject = Nothing
             EasyIRFPAIErrorCheck2 = Errorcheck_IRF_PAI_Trailer(-1, DataString, locTrailerVars, locErrorSet)
