@@ -269,7 +269,6 @@ trap:
         ' With exactly one message, the action-reason form is shown directly and its result is
         ' returned. The messages form is not shown.
         If msgcollection.Count = 1 Then
-            'def 10040 - need to also display action reason at this point 8/24/2009
             Dim theActionReason As frmActionReason
             theActionReason = New frmActionReason()
             Validate_All_Items = theActionReason.LoadActionReason(False)

@@ -13,7 +13,7 @@ Module basModuleDataReport
     Dim gpubrpt As String
     Dim pubWhichReportStr As String
 
-    Dim CurrentCase As String      'SUPP-8551
+    Dim CurrentCase As String
 
     Dim prnheadrflg As Boolean
 
@@ -89,7 +89,6 @@ Module basModuleDataReport
             r = Nothing
 
             '''''''''''''''''''''''''''
-            'SUP-8551
             locrptorder = locrptorder + 1
             r = New clsDataRpt
             r.AssessID = QID
@@ -109,7 +108,6 @@ Module basModuleDataReport
             ' Each row of the module table for this QID gets its own date and time rows and a full
             ' pass over the sections.
             For j As Integer = 0 To xwalkrecset.Tables("BASE").Rows.Count - 1
-                ' SUPP-8551
                 CurrentCase = xwalkrecset.Tables("BASE").Rows(j).Item("qid") & ""
 
 
@@ -857,8 +855,7 @@ errorhandler:
             tchar = Mid$(tstr1, Len(tstr1) - 1, 1)
             tchar2 = Mid$(tstr1, Len(tstr1), 1)
 
-            'Fix for SUP-8629 to correct problem with left-justification on 
-            'branch from Design_Standard and not updated in version 3_50_RC_82.
+            ' A trailing CR LF is dropped so that the line stays left-justified.
             If tchar = vbCr And tchar2 = vbLf Then
                 If Len(tstr1) > 2 Then
                     tstr1 = Mid$(tstr1, 1, Len(tstr1) - 2)
@@ -880,8 +877,7 @@ errorhandler:
         tstr1 = tstr
         If tstr1 <> vbNullString Then
 
-            'Fix for SUP-8629 to correct problem with left-justification on 
-            'branch from Design_Standard and not updated in version 3_50_RC_82.
+            ' A trailing CR LF is dropped so that the line stays left-justified.
             If Len(tstr1) > 2 Then
                 tchar = Mid$(tstr1, Len(tstr1) - 1, 1)
                 tchar2 = Mid$(tstr1, Len(tstr1), 1)

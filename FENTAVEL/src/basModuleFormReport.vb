@@ -206,8 +206,8 @@ Module basModuleFormReport
                             locscrname = .Item("thescreen") & vbNullString
                             rsNext.Dispose()
                         End With
-                        ' Uses the count before incrementing. For example, 50 of 200 rows gives
-                        ' 25. lcnt restarts at zero for each pass.
+                        ' Uses the count before incrementing. For example, 50 of 200 rows gives 25.
+                        ' lcnt restarts at zero for each pass.
                         startValue = CInt(lcnt / Screenstbl.Tables("BASE").Rows.Count * 100)
                         worker.ReportProgress(startValue)
                         lcnt = lcnt + 1
