@@ -7,19 +7,19 @@ Partial Public Class frmMain
     Private lastSortMenu As ContextMenuStrip
 
     Private Sub setTexts()
-        searchTextField.Text = STFT
+        searchTextField.Text = savedSearchText
         ' Puts the caret after the preset text so typing appends to it.
         searchTextField.SelectionStart = Len(searchTextField.Text)
-        filterText.Text = FTFT
+        filterText.Text = savedFilterText
         filterText.SelectionStart = Len(filterText.Text)
-        Me.AccessibleName = FMAN
-        Search_TabPage.AccessibleName = STPAN
-        Filter_TabPage.AccessibleName = FTPAN
-        GroupBox1.Text = GTT
-        search_Button.AccessibleName = SBAN
-        filter_button.AccessibleName = FBAN
-        searchTextField.AccessibleName = STFAN
-        filterText.AccessibleName = FTFAN
+        Me.AccessibleName = savedFormAccessibleName
+        Search_TabPage.AccessibleName = savedSearchTabAccessibleName
+        Filter_TabPage.AccessibleName = savedFilterTabAccessibleName
+        GroupBox1.Text = savedGroupBoxText
+        search_Button.AccessibleName = savedSearchButtonAccessibleName
+        filter_button.AccessibleName = savedFilterButtonAccessibleName
+        searchTextField.AccessibleName = savedSearchFieldAccessibleName
+        filterText.AccessibleName = savedFilterFieldAccessibleName
     End Sub
 
     Private Sub assDBList_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles assDBList.GotFocus

@@ -240,16 +240,16 @@ Partial Public Class frmMain
     ''' two lists also describe their keyboard commands to the screen reader.
     ''' </summary>
     Private Sub Set508ForManagementScreen()
-        STFT = searchTextField.Text
-        FTFT = filterText.Text
-        FMAN = Me.AccessibleName
-        STPAN = Search_TabPage.AccessibleName
-        FTPAN = Filter_TabPage.AccessibleName
-        GTT = GroupBox1.Text
-        SBAN = search_Button.AccessibleName
-        FBAN = filter_button.AccessibleName
-        STFAN = searchTextField.AccessibleName
-        FTFAN = filterText.AccessibleName
+        savedSearchText = searchTextField.Text
+        savedFilterText = filterText.Text
+        savedFormAccessibleName = Me.AccessibleName
+        savedSearchTabAccessibleName = Search_TabPage.AccessibleName
+        savedFilterTabAccessibleName = Filter_TabPage.AccessibleName
+        savedGroupBoxText = GroupBox1.Text
+        savedSearchButtonAccessibleName = search_Button.AccessibleName
+        savedFilterButtonAccessibleName = filter_button.AccessibleName
+        savedSearchFieldAccessibleName = searchTextField.AccessibleName
+        savedFilterFieldAccessibleName = filterText.AccessibleName
         If My.Settings.comp508 Then
             patientDBList.AccessibleDescription = "Press control alt Z for the sort menu, control alt Y to turn automatic column sizing on or off, control alt D to hear the database status, enter to view the patient."
             assDBList.AccessibleDescription = "Press control alt Z for the sort menu, control alt Y to turn automatic column sizing on or off, control alt D to hear the database status, enter to open the assessment."

@@ -67,19 +67,20 @@ Partial Public Class frmMain
 #Region "Support Global Variables"
 
     ''' <summary>
-    ''' These strings start as "" rather than Nothing, so they can be compared, concatenated or
-    ''' trimmed before the first selection without a null check.
+    ''' Set508ForManagementScreen saves the search and filter controls' texts and accessible names
+    ''' here, and setTexts puts them back. These strings start as "" rather than Nothing, so they
+    ''' can be compared, concatenated or trimmed before the first selection without a null check.
     ''' </summary>
-    Private STFAN As String = "" 'used to save the selected facility account number from the patient table
-    Private FMAN As String = ""  'used to save the facility medical account number from the patient table
-    Private STPAN As String = "" 'used to save the selected patient account number for the patient
-    Private FTPAN As String = "" 'used to save the patient account number from the assessment table
-    Private GTT As String = "" ' used to tell some selection subs[Form_Activated] how to process
-    Private SBAN As String = ""   ' used to track search by account number
-    Private FBAN As String = "" ' Stores the facility account number from search by account number
-    Private STFT As String = "" ' stores the form type from the assessment table
-    Private FTFT As String = "" ' stores the form type from the cmgdata table
-    Private FTFAN As String = "" ' stores the facility account number
+    Private savedSearchFieldAccessibleName As String = ""
+    Private savedFormAccessibleName As String = ""
+    Private savedSearchTabAccessibleName As String = ""
+    Private savedFilterTabAccessibleName As String = ""
+    Private savedGroupBoxText As String = ""
+    Private savedSearchButtonAccessibleName As String = ""
+    Private savedFilterButtonAccessibleName As String = ""
+    Private savedSearchText As String = ""
+    Private savedFilterText As String = ""
+    Private savedFilterFieldAccessibleName As String = ""
 
     Private userChangedPatCol As Boolean = False
     Private userChangedAssCol As Boolean = False
