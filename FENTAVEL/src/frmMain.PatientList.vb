@@ -118,23 +118,23 @@ Partial Public Class frmMain
             Dim patID As String
             Dim LName As String
             Dim FName As String
-            Dim Midint As String
-            Dim DOB As String
+            Dim middleInitial As String
+            Dim unit As String
             Dim SSN As String
-            Dim street As String
-            Dim cityAddr As String
-            Dim Zipcode As String
-            Dim faciliType As String
+            Dim birthDate As String
+            Dim medicare As String
+            Dim medicaid As String
+            Dim patientId As String
             patID = Me.patientDBList.SelectedItems(0).SubItems(0).Text
             LName = Me.patientDBList.SelectedItems(0).SubItems(1).Text
             FName = Me.patientDBList.SelectedItems(0).SubItems(2).Text
-            Midint = Me.patientDBList.SelectedItems(0).SubItems(3).Text
+            middleInitial = Me.patientDBList.SelectedItems(0).SubItems(3).Text
             SSN = Me.patientDBList.SelectedItems(0).SubItems(4).Text
-            DOB = Me.patientDBList.SelectedItems(0).SubItems(5).Text
-            cityAddr = Me.patientDBList.SelectedItems(0).SubItems(6).Text
-            Zipcode = Me.patientDBList.SelectedItems(0).SubItems(7).Text
-            street = Me.patientDBList.SelectedItems(0).SubItems(8).Text
-            faciliType = Me.patientDBList.SelectedItems(0).SubItems(9).Text
+            unit = Me.patientDBList.SelectedItems(0).SubItems(5).Text
+            medicare = Me.patientDBList.SelectedItems(0).SubItems(6).Text
+            medicaid = Me.patientDBList.SelectedItems(0).SubItems(7).Text
+            birthDate = Me.patientDBList.SelectedItems(0).SubItems(8).Text
+            patientId = Me.patientDBList.SelectedItems(0).SubItems(9).Text
             comp_case = Me.patientDBList.SelectedItems(0).SubItems(10).Text
 
             ' The key is column 10 of the selected row, with quotes doubled so it stays inside the
@@ -162,8 +162,8 @@ Partial Public Class frmMain
                         temp3 = vDataRow.Item("IRFMIDINIT").ToString() 'midint
                         temp4 = PatientText(vDataRow.Item("IRF7")) 'SSN
                         temp5 = vDataRow.Item("UNIT").ToString()
-                        temp7 = PatientText(vDataRow.Item("IRF2")) 'City
-                        temp8 = PatientText(vDataRow.Item("IRF3")) 'Zip
+                        temp7 = PatientText(vDataRow.Item("IRF2")) 'Medicare
+                        temp8 = PatientText(vDataRow.Item("IRF3")) 'Medicaid
                         temp9 = vDataRow.Item("DELETED").ToString()
                         temp10 = vDataRow.Item("ARCHIVED").ToString()
                         temp11 = vDataRow.Item("IRF6").ToString()
@@ -179,7 +179,7 @@ Partial Public Class frmMain
                             patientDBList.SelectedItems(0).SubItems(2).Text = temp2
                         End If
 
-                        If Midint <> temp3 Then
+                        If middleInitial <> temp3 Then
                             patientDBList.SelectedItems(0).SubItems(3).Text = temp3
                         End If
 
@@ -187,23 +187,23 @@ Partial Public Class frmMain
                             patientDBList.SelectedItems(0).SubItems(4).Text = temp4
                         End If
 
-                        If DOB <> temp5 Then
+                        If unit <> temp5 Then
                             patientDBList.SelectedItems(0).SubItems(5).Text = temp5
                         End If
 
-                        If cityAddr <> temp7 Then
+                        If medicare <> temp7 Then
                             patientDBList.SelectedItems(0).SubItems(6).Text = temp7
                         End If
 
-                        If Zipcode <> temp8 Then
+                        If medicaid <> temp8 Then
                             patientDBList.SelectedItems(0).SubItems(7).Text = temp8
                         End If
 
-                        If street <> temp11 Then
+                        If birthDate <> temp11 Then
                             patientDBList.SelectedItems(0).SubItems(8).Text = temp11
                         End If
 
-                        If faciliType <> temp6 Then
+                        If patientId <> temp6 Then
                             patientDBList.SelectedItems(0).SubItems(9).Text = temp6
                         End If
                         vDataRow = Nothing
