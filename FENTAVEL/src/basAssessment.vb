@@ -643,14 +643,14 @@ ErrHandler:
     ''' </summary>
     Public Sub DisplayCMG(ByVal locQID As String)
         Dim DSet As DataSet = Nothing
-        Dim Dioid As String = Nothing
-        Dim Dcmg As String = Nothing
-        Dim Dcmg_cmi As String = Nothing
-        Dim Dcmg_cluster As String = Nothing
-        Dim Dcmg_grouping As String = Nothing
-        Dim Dcmg_func_stat_grp As String = Nothing
-        Dim Dcmg_walk_grp As String = Nothing
-        Dim Dcmg_im_stat_grp As String = Nothing
+        Dim record As String = Nothing
+        Dim cmg As String = Nothing
+        Dim cmgver As String = Nothing
+        Dim cmgerror As String = Nothing
+        Dim motor As String = Nothing
+        Dim cognitive As String = Nothing
+        Dim age As String = Nothing
+        Dim dllver As String = Nothing
 
         On Error GoTo ErrHandler
 
@@ -660,7 +660,7 @@ ErrHandler:
         DSet = Transaction.OpenRecordset("select actionrs, irfexprt from irf where qid='" & SqlLiteral(locQID) & "'", ModuleDataConn)
 
         If DSet.Tables("BASE").Rows.Count > 0 Then
-            Dioid = CStr(DSet.Tables("BASE").Rows(0).Item("irfexprt") & vbNullString)
+            record = CStr(DSet.Tables("BASE").Rows(0).Item("irfexprt") & vbNullString)
             Select Case DSet.Tables("BASE").Rows(0).Item("actionrs") & vbNullString
                 Case ASMT_EXPORTED, ASMT_EXPORT_READY, ASMT_COMPLETED
                     'event occurs.
@@ -669,9 +669,9 @@ ErrHandler:
             End Select
 
             ' Do_CMG fills the ByRef outputs that View_CMG then displays.
-            IRF_PAI_CMG.Do_CMG(Dioid, Dcmg, Dcmg_cmi, Dcmg_cluster, Dcmg_grouping, Dcmg_func_stat_grp, Dcmg_walk_grp, Dcmg_im_stat_grp)
+            IRF_PAI_CMG.Do_CMG(record, cmg, cmgver, cmgerror, motor, cognitive, age, dllver)
             If My.MySettings.Default.comp508 Then Share.MsgBox("The CMG screen will now be displayed for the currently selected assessment.  Use the Tab key to navigate to the different CMG values, then press the OK button to exit the CMG screen.", MessageBoxIcon.Error)
-            IRF_PAI_CMG.View_CMG(Dcmg, Dcmg_cmi, Dcmg_cluster, Dcmg_grouping, Dcmg_func_stat_grp, Dcmg_walk_grp, Dcmg_im_stat_grp)
+            IRF_PAI_CMG.View_CMG(cmg, cmgver, cmgerror, motor, cognitive, age, dllver)
         End If
 
         DSet.Dispose()
