@@ -42,7 +42,7 @@ Public Class ControlArray
         Dim thenewradiobutton As New System.Windows.Forms.RadioButton()
         Dim thenewgroupbox As New System.Windows.Forms.GroupBox()
         Dim thenewlistbox As New System.Windows.Forms.ListBox
-        Dim thecombadexter As String
+        Dim spokenLabel As String
         Dim thenewXboxcombo As New xboXComboBox
         Dim thenewroCheckbox As New readonlyCheckBox
         Dim thenewrolistbox As New readonlyListBox
@@ -50,15 +50,15 @@ Public Class ControlArray
         Dim mynewbutton As New System.Windows.Forms.Button
 
         ' From here on any failing statement is skipped. For example, if fieldname is missing from
-        ' varcollection, thecombadexter stays empty and spoken names carry only their fixed
+        ' varcollection, spokenLabel stays empty and spoken names carry only their fixed
         ' suffixes.
         On Error Resume Next
         ' An empty verttitle compares equal to Nothing, so the spoken name falls back to
         ' label_before + title + label_after.
         If varcollection(fieldname).verttitle <> Nothing Then
-            thecombadexter = varcollection(fieldname).label_before & varcollection(fieldname).verttitle & varcollection(fieldname).label_after
+            spokenLabel = varcollection(fieldname).label_before & varcollection(fieldname).verttitle & varcollection(fieldname).label_after
         Else
-            thecombadexter = varcollection(fieldname).label_before & _
+            spokenLabel = varcollection(fieldname).label_before & _
                             varcollection(fieldname).title & _
                             varcollection(fieldname).label_after
         End If
@@ -101,7 +101,7 @@ Public Class ControlArray
 
         If object_type = "textbox" Or object_type = "memobox" Then
             'associate controlname (fieldname) with accessible name in case a screen reader app is in use
-            thenewtextbox.AccessibleName = thecombadexter
+            thenewtextbox.AccessibleName = spokenLabel
 
             ' MEDQUEST layout keeps the default font here and in every branch below.
             If verticaloption = "MEDQUEST" Then
@@ -170,7 +170,7 @@ Public Class ControlArray
 
         If object_type = "timebox" Or object_type = "datebox" Then
             'associate controlname (fieldname) with accessible name in case a screen reader app is in use
-            thenewmaskedbox.AccessibleName = thecombadexter
+            thenewmaskedbox.AccessibleName = spokenLabel
             ' Only datebox gets the spoken date format; timebox keeps the plain name.
             If object_type = "datebox" Then
                 thenewmaskedbox.AccessibleName = thenewmaskedbox.AccessibleName & " The date format is m m / d d / y y y y."
@@ -202,7 +202,7 @@ Public Class ControlArray
 
         If object_type = "numberbox" Then
             'associate controlname (fieldname) with accessible name in case a screen reader app is in use
-            thenewtextbox.AccessibleName = thecombadexter
+            thenewtextbox.AccessibleName = spokenLabel
 
             If verticaloption = "MEDQUEST" Then
             Else
@@ -231,7 +231,7 @@ Public Class ControlArray
         ' discheckbox is disabled, so it cannot take focus or change.
         If object_type = "checkbox" Or object_type = "discheckbox" Then
             'associate controlname (fieldname) with accessible name in case a screen reader app is in use
-            thenewcheckbox.AccessibleName = thecombadexter & ", " & title
+            thenewcheckbox.AccessibleName = spokenLabel & ", " & title
             If verticaloption = "MEDQUEST" Then
             Else
                 If height <> -1 Then thenewcheckbox.Size = New System.Drawing.Size(width, height)
@@ -266,7 +266,7 @@ Public Class ControlArray
 
         ' Unlike discheckbox this stays enabled and focusable, so a screen reader can land on it.
         If object_type = "rocheckbox" Then
-            thenewroCheckbox.AccessibleName = thecombadexter & ", " & _
+            thenewroCheckbox.AccessibleName = spokenLabel & ", " & _
                                             title & ", this item is read only"
             If verticaloption = "MEDQUEST" Then
             Else
@@ -300,7 +300,7 @@ Public Class ControlArray
         If object_type = "radio" Or object_type = "disradio" Then
             'associate controlname (fieldname) with accessible name in case a screen reader app is in use
             'put this text first so that it's read when the screen loads.
-            thenewradiobutton.AccessibleName = thecombadexter & ", " & title & " To clear the value for this radio button, press asterisk, then enter."
+            thenewradiobutton.AccessibleName = spokenLabel & ", " & title & " To clear the value for this radio button, press asterisk, then enter."
             If verticaloption = "MEDQUEST" Then
             Else
                 thenewradiobutton.Size = New System.Drawing.Size(width, height)
@@ -345,7 +345,7 @@ Public Class ControlArray
 
         If object_type = "combobox" Or object_type = "externalcombobox" Then
             'associate controlname (fieldname) with accessible name in case a screen reader app is in use
-            thenewcombobox.AccessibleName = thecombadexter
+            thenewcombobox.AccessibleName = spokenLabel
             ' DropDownList allows only choices from the list; no typed text.
             thenewcombobox.DropDownStyle = ComboBoxStyle.DropDownList
             If verticaloption = "MEDQUEST" Then
@@ -376,7 +376,7 @@ Public Class ControlArray
         End If
 
         If object_type = "rolistbox" Then
-            thenewrolistbox.AccessibleName = thecombadexter & ", this list box is read only"
+            thenewrolistbox.AccessibleName = spokenLabel & ", this list box is read only"
             If verticaloption = "MEDQUEST" Then
             Else
                 If Not (newfontsize = Nothing) Then
@@ -411,7 +411,7 @@ Public Class ControlArray
         ' falls through to the read-only combo branch, so the two tests never both match.
         If object_type = "listbox" Or (object_type = "externallistbox" And Not de_public.pubviewonly) Then
             'associate controlname (fieldname) with accessible name in case a screen reader app is in use
-            thenewlistbox.AccessibleName = thecombadexter
+            thenewlistbox.AccessibleName = spokenLabel
             If verticaloption = "MEDQUEST" Then
             Else
                 If Not (newfontsize = Nothing) Then
@@ -457,7 +457,7 @@ Public Class ControlArray
 
         If object_type = "checkedlistbox" Then
             'associate controlname (fieldname) with accessible name in case a screen reader app is in use
-            thenewcheckedlistbox.AccessibleName = thecombadexter
+            thenewcheckedlistbox.AccessibleName = spokenLabel
             If verticaloption = "MEDQUEST" Then
             Else
                 If Not (newfontsize = Nothing) Then
@@ -516,7 +516,7 @@ Public Class ControlArray
         If object_type = "roCombobox" Or (object_type = "externallistbox" And de_public.pubviewonly) Then
             'currently used for ikon hx and lookup code, as well as readonly
             'associate controlname (fieldname) with accessible name in case a screen reader app is in use
-            thenewXboxcombo.AccessibleName = thecombadexter & ", this combo box is read only"
+            thenewXboxcombo.AccessibleName = spokenLabel & ", this combo box is read only"
             thenewXboxcombo.DropDownStyle = ComboBoxStyle.DropDownList
             If verticaloption = "MEDQUEST" Then
             Else
@@ -551,7 +551,7 @@ Public Class ControlArray
         ' field.
         If object_type = "button" Then
             'associate controlname (fieldname) with accessible name in case a screen reader app is in use
-            mynewbutton.AccessibleName = thecombadexter
+            mynewbutton.AccessibleName = spokenLabel
             mynewbutton.Text = "ICD9 Dx"
 
 

@@ -46,12 +46,12 @@ Module basIRFPAIprint
 
         Dim AcrobatPath As String
 
-        Dim labiv As IRF_PAI_Validation.clsIRFPAIValidate
-        labiv = New IRF_PAI_Validation.clsIRFPAIValidate()
+        Dim validator As IRF_PAI_Validation.clsIRFPAIValidate
+        validator = New IRF_PAI_Validation.clsIRFPAIValidate()
         ' This loads the export string into IRFPAI_vars, which Print_IRFPAI_Form reads for every
         ' field value. It has to run before the FDF is written.
-        Call labiv.Init_ArrayData_from_1260String(locexportstring, IRFPAI_vars, Public_SAPI)
-        labiv = Nothing
+        Call validator.Init_ArrayData_from_1260String(locexportstring, IRFPAI_vars, Public_SAPI)
+        validator = Nothing
 
         Print_IRFPAI = False
 

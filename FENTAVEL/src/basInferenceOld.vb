@@ -357,14 +357,14 @@ L2:
 	End Function
 	
 	Private Function FuDateDiff(ByVal dtfmt As String, ByVal date1 As String, ByVal date2 As String)
-		Dim jugkey As Integer
+		Dim yearNumber As Integer
 		Dim datestr As String
 		
 		If Len(date2) = 10 Then
-			jugkey = Val(Mid(date2, 7, 4))
+			yearNumber = Val(Mid(date2, 7, 4))
 			' A 10-character date with a year of 0 to 99 has character 8 set to "1". "03/15/0095"
 			' becomes "03/15/0195", and the length of those 100 years is then taken off the count.
-			If jugkey >= 0 And jugkey <= 99 Then
+			If yearNumber >= 0 And yearNumber <= 99 Then
 				datestr = Mid(date2, 1, 7) & "1" & Mid(date2, 9, 2)
 				FuDateDiff = DateDiff(dtfmt, date1, datestr) - DateDiff(dtfmt, DateAdd("yyyy", -100, datestr), datestr)
 				Exit Function

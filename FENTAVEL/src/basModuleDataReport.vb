@@ -406,7 +406,7 @@ errorexit:
         Dim tstr3 As String
         Dim r As clsDataRpt = Nothing
         Dim K As Integer
-        Dim JKL As Integer
+        Dim entryCount As Integer
 
         On Error GoTo errexit
 
@@ -463,7 +463,7 @@ errorexit:
                 End If
 
             Case "2" 'step-up,step-down questions and step-up questions
-                JKL = 0
+                entryCount = 0
                 Dim TITLE0 As String = Nothing
                 optionTitle = Nothing
                 optionText = Nothing
@@ -486,8 +486,8 @@ errorexit:
                             tstr = tstr & ParseChar(tempdict & vbNullString, K - 1, ";") & vbNewLine
                         Else
                             If K = 1 Then
-                                JKL = CountFor(tempdict & vbNullString, ";")
-                                TITLE0 = ParseChar(tempdict & vbNullString, JKL - 1, ";") & vbNewLine
+                                entryCount = CountFor(tempdict & vbNullString, ";")
+                                TITLE0 = ParseChar(tempdict & vbNullString, entryCount - 1, ";") & vbNewLine
                                 tstr = Nothing
                             Else
                                 tstr = tstr & ParseChar(tempdict & vbNullString, K - 2, ";") & vbNewLine

@@ -8,7 +8,7 @@ Module basModuleHistoryReport
     Public Function GenerateModuleHistoryReports(ByVal n As clsHistoryReportArgs, ByVal worker As BackgroundWorker, ByVal e As DoWorkEventArgs) As Collection
         Dim rptcollection As Collection = Nothing, i As Integer
         Dim rptitem As clsHistory = Nothing, maxcnt As Integer, locqual As String
-        Dim rsCAARD As DataSet = Nothing, varID As String       'locPassSCR
+        Dim eventRows As DataSet = Nothing, varID As String       'locPassSCR
         Dim locLine As String, progress As Integer = 0, rptid As String = Nothing
         ' define collection object
         ' New collection
@@ -45,13 +45,13 @@ Module basModuleHistoryReport
 
                 ' The id is quoted with doubled quotes. ObjectType goes in unquoted, and only the
                 ' four types above reach this line.
-                rsCAARD = Transaction.OpenRecordset("SELECT * FROM " & n.ObjectType & " WHERE " & varID & " = " & "'" & Replace(n.ObjectIDs(varIndex) & vbNullString, "'", "''") & "' ORDER BY EVENT_DATE", ModuleTrackConn)
+                eventRows = Transaction.OpenRecordset("SELECT * FROM " & n.ObjectType & " WHERE " & varID & " = " & "'" & Replace(n.ObjectIDs(varIndex) & vbNullString, "'", "''") & "' ORDER BY EVENT_DATE", ModuleTrackConn)
 
-                If rsCAARD IsNot Nothing AndAlso rsCAARD.Tables("BASE").Rows.Count > 0 Then
+                If eventRows IsNot Nothing AndAlso eventRows.Tables("BASE").Rows.Count > 0 Then
 
-                    For l As Integer = 0 To rsCAARD.Tables("BASE").Rows.Count - 1
+                    For l As Integer = 0 To eventRows.Tables("BASE").Rows.Count - 1
 
-                        With rsCAARD.Tables("BASE").Rows(l)
+                        With eventRows.Tables("BASE").Rows(l)
 
                             rptitem = New clsHistory
 
@@ -133,7 +133,7 @@ Module basModuleHistoryReport
                 End If
 
 
-                If rsCAARD IsNot Nothing Then rsCAARD.Dispose()
+                If eventRows IsNot Nothing Then eventRows.Dispose()
 
 
                 ' Fraction of ids done. For example, 1 of 3 gives 33.
@@ -158,8 +158,8 @@ DB_ERROR:
         End If
 
 
-        If rsCAARD IsNot Nothing Then
-            rsCAARD.Dispose()
+        If eventRows IsNot Nothing Then
+            eventRows.Dispose()
         End If
     End Function
 End Module

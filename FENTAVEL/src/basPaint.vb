@@ -76,7 +76,7 @@ Module basPaint
         Dim framesstartvert As Long
         Dim max_stringwidth As Long
         Dim maxdescrsinplace As String = Nothing
-        Dim milheight As Long, sester As Long
+        Dim milheight As Long, savedFrameHeight As Long
         Dim invisible_label As String = Nothing
         Dim RadioSize As System.Drawing.Size
 
@@ -334,10 +334,10 @@ Module basPaint
                         ' When scaled, the frame spans the full form width and gets 5*(size/9)
                         ' extra pixels; two more font heights are added below in every case.
                         If Not newfontsize = False Then
-                            sester = theframe.Height
+                            savedFrameHeight = theframe.Height
                             RadioSize = g.MeasureString(str, theextrafont).ToSize
                             theframe.Width = theform.width
-                            theframe.Height = sester + 5 * (newfontsize / 9)
+                            theframe.Height = savedFrameHeight + 5 * (newfontsize / 9)
                         End If
                         theframe.Height = theframe.Height + (theextrafont.Height * 2)
                     End If
@@ -476,7 +476,7 @@ ErrorPaint:
         Dim max_stringwidth As Long
         Dim maxdescrsinplace As String = Nothing
         Dim loc_labelleft, loc_labeltop As Long
-        Dim milheight As Long, sester As Long
+        Dim milheight As Long, savedFrameHeight As Long
         Dim invisible_label As String = Nothing
         Dim RadioSize As System.Drawing.Size
         Dim lookupstringwidth As Long

@@ -278,7 +278,7 @@ MyError:
         'for each of the public recordsets...even multiple recordsets (they
         'may be part of an e-code that has been added)
         Dim rc As Integer, i As Integer, PCFile As String
-        Dim Zzrec As DataSet = Nothing
+        Dim pcfileRows As DataSet = Nothing
         Dim loadPublicSQL, loadPublicWhere As String
         Dim NEWRecordSet As clsPublicRecordsets
 
@@ -323,12 +323,12 @@ MyError:
 
             'QUICK REALIZED if user creates pc file and forgets to fill in screen....bomb
             If manual Then
-                Zzrec = GetRecordSetsWithWhere("SCREENSETPCFILEALL", screensetname, dictconn)
+                pcfileRows = GetRecordSetsWithWhere("SCREENSETPCFILEALL", screensetname, dictconn)
             Else
-                Zzrec = GetRecordSetsWithWhere("SCREENSETPCFILE", screensetname, dictconn)
+                pcfileRows = GetRecordSetsWithWhere("SCREENSETPCFILE", screensetname, dictconn)
             End If
-            For i = 0 To Zzrec.Tables.Item("BASE").Rows.Count - 1
-                With Zzrec.Tables.Item("BASE").Rows(i)
+            For i = 0 To pcfileRows.Tables.Item("BASE").Rows.Count - 1
+                With pcfileRows.Tables.Item("BASE").Rows(i)
                     If .Item("pcfile") & "" <> Nothing Then
                         NEWRecordSet = New clsPublicRecordsets
                         'It would be nice if each recordset knew what screenset it were part of.
@@ -346,11 +346,11 @@ MyError:
                     End If
                 End With
             Next i
-            Zzrec.Dispose()
+            pcfileRows.Dispose()
 
         Catch ex As Exception
             MsgBox("Cannot load one-to-one public recordset:" & vbCrLf & ex.Message, MsgBoxStyle.Critical)
-            If Zzrec IsNot Nothing Then Zzrec.Dispose()
+            If pcfileRows IsNot Nothing Then pcfileRows.Dispose()
             NEWRecordSet = Nothing
         End Try
     End Sub

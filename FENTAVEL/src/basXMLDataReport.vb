@@ -477,7 +477,7 @@ ErrorHandler:
         Dim localMultstr As String
         Dim locdisplaystring, tcmt As String
         Dim IRFpathstr, parseditem As String
-        Dim llat_dyna As DataSet
+        Dim lookupRows As DataSet
         Dim RptXML As clsXMLDataRpt
 
         On Error GoTo GetModuleDataErr
@@ -787,13 +787,13 @@ ErrorHandler:
 
                 For i = 0 To rowcnt - 1
                     varvalue = ParseChar(fieldval & Nothing, i, ";")
-                    llat_dyna = Transaction.OpenRecordset("SELECT * FROM " & tblName & " WHERE " & locitemcd & " = '" & _
+                    lookupRows = Transaction.OpenRecordset("SELECT * FROM " & tblName & " WHERE " & locitemcd & " = '" & _
                                                           Replace(varvalue, "'", "''") & "'", ModuleDataConn)
-                    If llat_dyna.Tables("BASE").Rows.Count > 0 Then
+                    If lookupRows.Tables("BASE").Rows.Count > 0 Then
                         ' A code with no matching row is shown as stored.
-                        varvalue = llat_dyna.Tables("BASE").Rows(0).Item(temptable)
+                        varvalue = lookupRows.Tables("BASE").Rows(0).Item(temptable)
                     End If
-                    llat_dyna.Dispose()
+                    lookupRows.Dispose()
 
                     If Len(VB.Trim((varvalue))) > MAXRPTLEN Then
                         locentry = locentry & PrintJustify(LJust(VB.Space(1), indent) & ": " & VB.Trim(varvalue) & Nothing, MAXRPTLEN) & vbCrLf

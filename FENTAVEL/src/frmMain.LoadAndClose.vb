@@ -364,16 +364,16 @@ Partial Public Class frmMain
 
         My.Settings.LastUser = CurrentUserName
         My.Settings.Save()
-        Dim aye As Boolean
-        aye = False
+        Dim openBackupTab As Boolean
+        openBackupTab = False
         ' Once allowBlankBackup is True, both backup path checks are skipped on every later start.
         If My.Settings.allowBlankBackup = False Then
             If Trim$(My.Settings.BackupPath) = vbNullString Then
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                 If MessageBox.Show("Backup path is empty.  Would you like to set the backup path?", "Missing Path", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
-                    ' aye marks that the preferences dialog should open on the backup tab after
+                    ' openBackupTab marks that the preferences dialog should open on the backup tab after
                     ' these prompts.
-                    aye = True
+                    openBackupTab = True
                 Else
                     If MessageBox.Show("Would you like to ignore this warning in the future?", "Missing Path", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                         My.Settings.allowBlankBackup = True
@@ -388,7 +388,7 @@ Partial Public Class frmMain
             ElseIf System.IO.Directory.Exists(My.Settings.BackupPath) = False Then
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                 If MessageBox.Show("Backup path stored is missing, invalid, or no longer exists.  Would you like to set the backup path?", "Missing Path", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
-                    aye = True
+                    openBackupTab = True
                 Else
                     If MessageBox.Show("Would you like to ignore this warning in the future?", "Missing Path", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                         My.Settings.allowBlankBackup = True
@@ -402,7 +402,7 @@ Partial Public Class frmMain
             End If
         End If
 
-        If aye = True Then
+        If openBackupTab = True Then
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
             Try
                 frmPreferences.TabPreferences.SelectedTab = frmPreferences.TabPageBackup

@@ -157,12 +157,10 @@ Public Class frmTracking
             Using myDictConn As OleDbConnection = New OleDbConnection(ModuleDictConn)
 
             myDictConn.Open()
-            Dim sqliteCN As OleDb.OleDbConnection
-            sqliteCN = myDictConn
 
             ' The code is passed without wildcards, so LIKE behaves as an exact match on the
             ' ObjectID from refreshList.
-            pCommand = New OleDbCommand("SELECT * FROM EVENTS WHERE ObjectID LIKE ?", sqliteCN)
+            pCommand = New OleDbCommand("SELECT * FROM EVENTS WHERE ObjectID LIKE ?", myDictConn)
             pCommand.Parameters.AddWithValue("?", q)
             pReader = pCommand.ExecuteReader()
 
@@ -191,7 +189,7 @@ Public Class frmTracking
             Loop
 
             pReader.Close()
-            sqliteCN.Close()
+            myDictConn.Close()
             End Using
 
         Catch ex As Exception
@@ -218,15 +216,13 @@ Public Class frmTracking
                     Using myDictConn As OleDbConnection = New OleDbConnection(ModuleDictConn)
 
                     myDictConn.Open()
-                    Dim sqliteCN As OleDb.OleDbConnection
-                    sqliteCN = myDictConn
 
                     ' This matches on Name alone, so every row with this name is updated, whatever
                     ' its ObjectID.
-                    myCommand = New OleDbCommand("UPDATE Events SET Active = False WHERE Name LIKE ?", sqliteCN)
+                    myCommand = New OleDbCommand("UPDATE Events SET Active = False WHERE Name LIKE ?", myDictConn)
                     myCommand.Parameters.AddWithValue("?", paramLab.Text)
                     myCommand.ExecuteNonQuery()
-                    sqliteCN.Close()
+                    myDictConn.Close()
                     End Using
                     If My.Settings.comp508 = True Then 'temporory fix for window ballooner.  When this turns off there are problems because the ballooner works too quickly when screen readers are not present.  
                         MessageBox.Show(paramLab.Text & " has been set to disabled.", "Tracking status for " & paramLab.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -245,13 +241,11 @@ Public Class frmTracking
                     Using myDictConn As OleDbConnection = New OleDbConnection(ModuleDictConn)
 
                     myDictConn.Open()
-                    Dim sqliteCN As OleDb.OleDbConnection
-                    sqliteCN = myDictConn
 
-                    myCommand = New OleDbCommand("UPDATE Events SET Active = True WHERE Name LIKE ?", sqliteCN)
+                    myCommand = New OleDbCommand("UPDATE Events SET Active = True WHERE Name LIKE ?", myDictConn)
                     myCommand.Parameters.AddWithValue("?", paramLab.Text)
                     myCommand.ExecuteNonQuery()
-                    sqliteCN.Close()
+                    myDictConn.Close()
                     End Using
                     If My.Settings.comp508 = True Then 'temporory fix for window ballooner.  When this turns off there are problems because the ballooner works too quickly when screen readers are not present.  
                         MessageBox.Show(paramLab.Text & " has been set to enabled.", "Tracking status for " & paramLab.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -222,10 +222,10 @@ cmdError_Click_Error:
         If MyPrintDocument.DefaultPageSettings.Landscape Then
             ' On landscape, width and height swap. For example, 850 x 1100 paper with 100 margins
             ' gives 650 x 900, which becomes 900 wide by 650 high.
-            Dim Temp_Renamed As Integer
-            Temp_Renamed = sngTop
+            Dim swap As Integer
+            swap = sngTop
             sngTop = sngRight
-            sngRight = Temp_Renamed
+            sngRight = swap
         End If
         ' Determine how many lines of text can be printed per page.
         lines = CInt(sngTop / my_font.Height)

@@ -40,13 +40,13 @@ Partial Module basIRFPAIValidate
         outseq = FreeFile()
         If System.IO.File.Exists(outfile) Then Kill(outfile)
 
-        Dim lclupload As New clsIRFPAIValidate
+        Dim validator As New clsIRFPAIValidate
         ' Only the three collections are kept; the loader object is released straight after.
-        lclupload.LoadCollections("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & QualifyPath(apppath) & "IRFDICT.MDB", Nothing)
-        var_array = lclupload.IRFPAIVars
-        header_array = lclupload.HeaderVars
-        trailer_array = lclupload.TrailerVars
-        lclupload = Nothing
+        validator.LoadCollections("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & QualifyPath(apppath) & "IRFDICT.MDB", Nothing)
+        var_array = validator.IRFPAIVars
+        header_array = validator.HeaderVars
+        trailer_array = validator.TrailerVars
+        validator = Nothing
 
         inrecnum = 1
 

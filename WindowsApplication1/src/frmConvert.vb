@@ -8,7 +8,7 @@ Public Class frmConvert
         Dim DAO_ver As String
         Dim dbs As JetEngine
         Dim NewDB As String
-        Dim MoveFile As String
+        Dim fileName As String
         Dim locstr As String
 
         If Trim(txtSourceLocation.Text) = Nothing Then
@@ -20,11 +20,11 @@ Public Class frmConvert
 
 
             dbs = New JetEngineClass
-            MoveFile = Nothing
-            ' Example: "C:\data\db.mdb" gives locstr "C:\data\" and MoveFile "db.mdb", so NewDB is
+            fileName = Nothing
+            ' Example: "C:\data\db.mdb" gives locstr "C:\data\" and fileName "db.mdb", so NewDB is
             ' "C:\data\new_db.mdb".
-            locstr = Parse_Dir(Trim(txtSourceLocation.Text), MoveFile)
-            NewDB = locstr & "new_" & MoveFile
+            locstr = Parse_Dir(Trim(txtSourceLocation.Text), fileName)
+            NewDB = locstr & "new_" & fileName
 
             ' accessVersion also returns 0, the Integer default, for paths with no "MDB" in them,
             ' so those end here too.
@@ -134,7 +134,7 @@ Public Class frmConvert
 
     Private Function Parse_Dir(ByVal locstr As String, ByRef outfile As String) As String
         Dim indx As Integer
-        Dim liter As String
+        Dim ch As String
         Dim holdindx As Integer
 
 
@@ -144,10 +144,10 @@ Public Class frmConvert
         outfile = "nofile"
         holdindx = 0
         For indx = 1 To Len(locstr)
-            liter = Mid(locstr, indx, 1)
-            If liter = "\" Or liter = "/" Then
+            ch = Mid(locstr, indx, 1)
+            If ch = "\" Or ch = "/" Then
                 holdindx = indx
-            ElseIf liter = Space(1) Then
+            ElseIf ch = Space(1) Then
             End If
         Next indx
         'filename only
