@@ -8,7 +8,7 @@ Module IRF_PAI_CMG
     ''' </summary>
     Public Function Do_CMG(ByVal sStringIn As String, _
                            ByRef locCMG As String, ByRef locCMGVer As String, ByRef locCMGErrorcode As String, ByRef locMotor As String, ByRef locCognitive As String, ByRef locAge As String, ByRef locDLLVer As String) As Boolean
-        Dim UTMPTHREEYEARS As String
+        Dim dischargeDate As String
         Dim CmgCalc As Object
         On Error GoTo L0
         ' The CMG_260Class instance is created before branching because both the blank-date path
@@ -31,12 +31,12 @@ Module IRF_PAI_CMG
         Else
             ' The field at 604 is read as yyyymmdd and rearranged to month/day/year, so "20040502"
             ' at 604 gives the value shown.
-            UTMPTHREEYEARS = Mid$(sStringIn, 608, 2) & "/" & Mid$(sStringIn, 610, 2) & "/" & Mid$(sStringIn, 604, 4) '05/02/2004
-            If IsDate(UTMPTHREEYEARS) Then
+            dischargeDate = Mid$(sStringIn, 608, 2) & "/" & Mid$(sStringIn, 610, 2) & "/" & Mid$(sStringIn, 604, 4) '05/02/2004
+            If IsDate(dischargeDate) Then
                 ' Cases are tested top to bottom and the first cutoff later than the date wins.
                 ' Each branch therefore covers October 1 to September 30, and the cutoffs must
                 ' stay in ascending order.
-                Select Case CDate(UTMPTHREEYEARS)
+                Select Case CDate(dischargeDate)
                     Case Is < CDate("10/01/2005")
                         CmgCalc = New CmgDll.CMG_100Class
                         CmgCalc.IrfPaiRecord = (sStringIn)

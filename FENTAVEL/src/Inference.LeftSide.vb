@@ -10,22 +10,22 @@ Partial Module Inference
     ''' two fields, or the text itself, with "@" standing for an empty value.
     ''' </summary>
     Public Function GetLeftSideValue(ByVal Varcollection As Collection, ByVal leftside As String, ByVal value_type As Integer, ByVal do_english As Boolean, ByRef english As String, ByVal english_only As Boolean, ByRef english_values As String, ByVal right_side_value_for_date_time As String) As String
-        Dim begin_pos, end_pos As Integer
+        Dim start_edittype, end_edittype As Integer
         Dim match As String
         Dim ret_val As String
         Dim temp_string, string1 As String
         Dim biz_day_end_date As String
         Dim biz_day_start_date As String
-        Dim calendar_end_date As String
-        Dim calendar_start_date As String
+        Dim end_field As String
+        Dim start_field As String
         Dim date_value As Date
         Dim Offset As String
-        Dim offset_begin_pos As String = Nothing
+        Dim day_offset As String = Nothing
 
-        offset_begin_pos = Nothing
+        day_offset = Nothing
 
-        calendar_start_date = Nothing
-        calendar_end_date = Nothing
+        start_field = Nothing
+        end_field = Nothing
         biz_day_start_date = Nothing
         biz_day_end_date = Nothing
 
@@ -65,31 +65,29 @@ Partial Module Inference
                     string1 = Mid(leftside, InStr(leftside, "(") + 1, 9999)
                     string1 = Mid(string1, 1, Len(string1) - 1)
                     'go from closing paren to minus sign
-                    calendar_end_date = Mid(string1, 1, InStr(string1, "-") - 1)
+                    end_field = Mid(string1, 1, InStr(string1, "-") - 1)
                     'go from minus sign to end
-                    calendar_start_date = Mid(string1, InStr(string1, "-") + 1, 9999)
-                    'calendar_end_date now is left date.  calendar_start_date is now righht date
+                    start_field = Mid(string1, InStr(string1, "-") + 1, 9999)
+                    'end_field now is left date.  start_field is now righht date
 
-                    If InStr(calendar_start_date, "+") > 0 Then
+                    If InStr(start_field, "+") > 0 Then
                         ' Val reads the leading number, so "+2" adds 2 days and non-numeric text
                         ' after "+" adds 0.
-                        offset_begin_pos = Mid(calendar_start_date, InStr(calendar_start_date, "+") + 1, 999)
-                        calendar_start_date = Mid(calendar_start_date, 1, InStr(calendar_start_date, "+") - 1)
+                        day_offset = Mid(start_field, InStr(start_field, "+") + 1, 999)
+                        start_field = Mid(start_field, 1, InStr(start_field, "+") - 1)
                     End If
                     'a number of days may be added to the start date
                     'IF yes, it is stripped out and put in a variable to add to the date before doing the date diff
-                    biz_day_end_date = Varcollection.Item(calendar_end_date).value
-                    biz_day_start_date = Varcollection.Item(calendar_start_date).value
-                    ' end_pos and begin_pos hold the edittype codes of the two fields here, not
-                    ' string positions.
-                    end_pos = Varcollection.Item(calendar_end_date).edittype
-                    begin_pos = Varcollection.Item(calendar_start_date).edittype
-                    If ValidDate(biz_day_end_date, end_pos) And ValidDate(biz_day_start_date, begin_pos) Then
+                    biz_day_end_date = Varcollection.Item(end_field).value
+                    biz_day_start_date = Varcollection.Item(start_field).value
+                    end_edittype = Varcollection.Item(end_field).edittype
+                    start_edittype = Varcollection.Item(start_field).edittype
+                    If ValidDate(biz_day_end_date, end_edittype) And ValidDate(biz_day_start_date, start_edittype) Then
 
-                        If offset_begin_pos <> "" Then
+                        If day_offset <> "" Then
                             ' The offset moves the start date forward before counting, and the
                             ' result is re-formatted as MM/dd/yyyy.
-                            biz_day_start_date = VB.Format(DateAdd("d", Val(offset_begin_pos), DateValue(biz_day_start_date)), "MM/dd/yyyy")
+                            biz_day_start_date = VB.Format(DateAdd("d", Val(day_offset), DateValue(biz_day_start_date)), "MM/dd/yyyy")
                         End If
 
                         ' The start date is passed first, and the date left of the minus is the
@@ -100,7 +98,7 @@ Partial Module Inference
                 value_type = 7
 
                 If do_english Then
-                    english = "Business Days Between '" & Varcollection.Item(calendar_start_date).title & "' and '" & Varcollection.Item(calendar_end_date).title & "'"
+                    english = "Business Days Between '" & Varcollection.Item(start_field).title & "' and '" & Varcollection.Item(end_field).title & "'"
 
                     If Not english_only Then
                         english_values = "Business Days Between " & biz_day_start_date & " and " & biz_day_end_date
@@ -121,53 +119,53 @@ Partial Module Inference
                     string1 = Mid(string1, 1, Len(string1) - 1)
                 End If
                 'go from closing paren to minus sign
-                calendar_end_date = Mid(string1, 1, InStr(string1, "-") - 1)
+                end_field = Mid(string1, 1, InStr(string1, "-") - 1)
                 'go from minus sign to end
-                calendar_start_date = Mid(string1, InStr(string1, "-") + 1, 9999)
-                'calendar_end_date now is left date.  calendar_start_date is now righht date
+                start_field = Mid(string1, InStr(string1, "-") + 1, 9999)
+                'end_field now is left date.  start_field is now righht date
 
-                biz_day_end_date = Varcollection.Item(calendar_end_date).value
-                biz_day_start_date = Varcollection.Item(calendar_start_date).value
-                end_pos = Varcollection.Item(calendar_end_date).edittype
-                begin_pos = Varcollection.Item(calendar_start_date).edittype
+                biz_day_end_date = Varcollection.Item(end_field).value
+                biz_day_start_date = Varcollection.Item(start_field).value
+                end_edittype = Varcollection.Item(end_field).edittype
+                start_edittype = Varcollection.Item(start_field).edittype
                 'calendar days between, if one date is the old style drop down calender
 
-                If end_pos = 10 Or begin_pos = 10 Then
+                If end_edittype = 10 Or start_edittype = 10 Then
                     'we are using the drop-down calender
-                    If ValidDate(biz_day_end_date, end_pos) And ValidDate(biz_day_start_date, begin_pos) Then
+                    If ValidDate(biz_day_end_date, end_edittype) And ValidDate(biz_day_start_date, start_edittype) Then
                         ' This counts day boundaries from start to end, so 01/01 to 01/05 gives 4
                         ' and an earlier end gives a negative number.
                         temp_string = Trim(Str(DateDiff("d", DateValue(biz_day_start_date), DateValue(biz_day_end_date), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)))
                     End If
 
                     If do_english Then
-                        english = "Calendar Days Between '" & Varcollection.Item(calendar_start_date).title & "' and '" & Varcollection.Item(calendar_end_date).title & "'"
+                        english = "Calendar Days Between '" & Varcollection.Item(start_field).title & "' and '" & Varcollection.Item(end_field).title & "'"
 
                         If Not english_only Then
                             english_values = "Calendar Days Between " & biz_day_start_date & " and " & biz_day_end_date
                         End If
                     End If
-                ElseIf (end_pos = 11 Or begin_pos = 11) And InStr(right_side_value_for_date_time, ".") = 0 Then
+                ElseIf (end_edittype = 11 Or start_edittype = 11) And InStr(right_side_value_for_date_time, ".") = 0 Then
 
                     ' This is reached only when right_side_value_for_date_time has no ".". A
                     ' fractional right side such as 1.5 falls to the hour-precision branch, which
                     ' needs both fields to be date-time (11).
-                    If ValidDate(biz_day_end_date, end_pos) And ValidDate(biz_day_start_date, begin_pos) Then
+                    If ValidDate(biz_day_end_date, end_edittype) And ValidDate(biz_day_start_date, start_edittype) Then
                         temp_string = Trim(Str(DateDiff("d", DateValue(biz_day_start_date), DateValue(biz_day_end_date), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)))
                     End If
 
                     If do_english Then
-                        english = "Calendar Days Between '" & Varcollection.Item(calendar_start_date).title & "' and '" & Varcollection.Item(calendar_end_date).title & "'"
+                        english = "Calendar Days Between '" & Varcollection.Item(start_field).title & "' and '" & Varcollection.Item(end_field).title & "'"
 
                         If Not english_only Then
                             english_values = "Calendar Days Between " & biz_day_start_date & " and " & biz_day_end_date
                         End If
                     End If
                 Else
-                    If end_pos = 7 And begin_pos = 7 Then
-                    ElseIf end_pos = 11 And begin_pos = 11 Then
+                    If end_edittype = 7 And start_edittype = 7 Then
+                    ElseIf end_edittype = 11 And start_edittype = 11 Then
                         'both are date time box
-                        If ValidDate(biz_day_end_date, end_pos) And ValidDate(biz_day_start_date, begin_pos) Then
+                        If ValidDate(biz_day_end_date, end_edittype) And ValidDate(biz_day_start_date, start_edittype) Then
 
                             ' A 10-character date-only value gets noon appended so both sides
                             ' carry a time, e.g. "03/04/2024" becomes "03/04/2024 12:00".
@@ -198,7 +196,7 @@ Partial Module Inference
                         End If
 
                         If do_english Then
-                            english = "Calendar Days Between (including hours) '" & Varcollection.Item(calendar_start_date).title & "' and '" & Varcollection.Item(calendar_end_date).title & "'"
+                            english = "Calendar Days Between (including hours) '" & Varcollection.Item(start_field).title & "' and '" & Varcollection.Item(end_field).title & "'"
 
                             If Not english_only Then
                                 english_values = "Calendar Days Between (including hours) " & biz_day_start_date & " and " & biz_day_end_date

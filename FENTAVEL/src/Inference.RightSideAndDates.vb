@@ -40,13 +40,13 @@ Partial Module Inference
         'must recalculate this on the fly
         rightsidevar = "BADVALUE"
         If InStr(rightside, "-") > 0 Then
-          Dim strspstr As String
+          Dim span_text As String
           ' For "BUSINESS_DAYS(A-B)" this keeps "A-B" after dropping the closing parenthesis. The
           ' split on "-" then gives start "A" and end "B".
-          strspstr = Mid(rightside, InStr(rightside, "(") + 1, 9999)
-          strspstr = Mid(strspstr, 1, Len(strspstr) - 1)
-          startstr = Mid(strspstr, 1, InStr(strspstr, "-") - 1)
-          endstr = Mid(strspstr, InStr(strspstr, "-") + 1, 9999)
+          span_text = Mid(rightside, InStr(rightside, "(") + 1, 9999)
+          span_text = Mid(span_text, 1, Len(span_text) - 1)
+          startstr = Mid(span_text, 1, InStr(span_text, "-") - 1)
+          endstr = Mid(span_text, InStr(span_text, "-") + 1, 9999)
           datestr1 = Varcollection.Item(startstr).value
           datestr2 = Varcollection.Item(endstr).value
           datetype1 = Varcollection.Item(startstr).edittype
@@ -61,11 +61,11 @@ Partial Module Inference
       Else
         If InStr(rightside, "-") > 0 Then
           rightsidevar = "BADVALUE"
-          Dim strspstr As String
-          strspstr = Mid(rightside, InStr(rightside, "(") + 1, 9999)
-          If Right(strspstr, 1) = ")" Then strspstr = Mid(strspstr, 1, Len(strspstr) - 1)
-          startstr = Mid(strspstr, 1, InStr(strspstr, "-") - 1)
-          endstr = Mid(strspstr, InStr(strspstr, "-") + 1, 9999)
+          Dim span_text As String
+          span_text = Mid(rightside, InStr(rightside, "(") + 1, 9999)
+          If Right(span_text, 1) = ")" Then span_text = Mid(span_text, 1, Len(span_text) - 1)
+          startstr = Mid(span_text, 1, InStr(span_text, "-") - 1)
+          endstr = Mid(span_text, InStr(span_text, "-") + 1, 9999)
           datestr1 = Varcollection.Item(startstr).value
           datestr2 = Varcollection.Item(endstr).value
           datetype1 = Varcollection.Item(startstr).edittype
@@ -214,8 +214,8 @@ L1:
   Public Function BizDays(ByVal date1 As Date, ByVal date2 As Date) As Integer
     Dim i, dow As Integer
     Dim bizdaycounter As Long
-    Dim hdate1, savedate1 As String
-    hdate1 = Nothing : savedate1 = Nothing
+    Dim hdate1, prev_month As String
+    hdate1 = Nothing : prev_month = Nothing
     Dim datenow As Date
     Dim numdays As Long
     numdays = DateDiff("d", date1, date2, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
@@ -226,13 +226,13 @@ L1:
     End If
     For i = 1 To numdays
       dow = Weekday(datenow)
-      If CDbl(savedate1) <> Month(datenow) Then hdate1 = Nothing
+      If CDbl(prev_month) <> Month(datenow) Then hdate1 = Nothing
       If dow > 1 And dow < 7 Then
         If IsHoliday(datenow, dow, hdate1) = False Then
           bizdaycounter = bizdaycounter + 1
         End If
       End If
-      savedate1 = Month(datenow)
+      prev_month = Month(datenow)
       datenow = DateAdd("d", 1, datenow)
     Next
     BizDays = bizdaycounter

@@ -15,9 +15,9 @@ Partial Module Inference
         Dim save_column As String
         Dim derive_field_name As String
         Dim fire_rule_name As String
-        Dim do_recursive As Integer
+        Dim expr_index As Integer
         Dim valuev_value As String
-        Dim s_rulename As String
+        Dim derive_sql As String
         Dim s_rule_type As String
         Dim i As Integer
         Dim j As Integer
@@ -44,12 +44,12 @@ Partial Module Inference
                 FireItemSaveRules(dictconn, fire_rule_name, Varcollection, Rulecollection, idx, do_firerule, fired_by_dataentry)
             ElseIf s_rule_type = "SAVE" Then
                 Dim save_rule As Boolean = False
-                ' do_recursive is used afterwards as the index of the expression whose action
-                ' variables get written.
-                save_rule = EvaluateLogic(v.Rules(i).expressions, Varcollection, Rulecollection, do_recursive, False, "", False, s_rule_type, oldlvalue, logic_flag)
+                ' EvaluateLogic sets expr_index to the expression whose action variables get
+                ' written.
+                save_rule = EvaluateLogic(v.Rules(i).expressions, Varcollection, Rulecollection, expr_index, False, "", False, s_rule_type, oldlvalue, logic_flag)
                 If save_rule Then
-                    For j = 1 To v.Rules(i).expressions(do_recursive).action_variables.Count
-                        save_column = CStr(v.Rules(i).expressions(do_recursive).action_variables(j).name)
+                    For j = 1 To v.Rules(i).expressions(expr_index).action_variables.Count
+                        save_column = CStr(v.Rules(i).expressions(expr_index).action_variables(j).name)
                         ' This value remains as a marker only when the field lookup below fails,
                         ' meaning the column is not in Varcollection.
                         valuev_value = "zebraskunk"
@@ -61,17 +61,17 @@ Partial Module Inference
                         If valuev_value <> "zebraskunk" Then
                             ' Writing and cascading only on a change keeps an unchanged value from
                             ' re-firing its own rules.
-                            If Varcollection.Item(save_column).value <> v.Rules(i).expressions(do_recursive).action Then
+                            If Varcollection.Item(save_column).value <> v.Rules(i).expressions(expr_index).action Then
                                 Varcollection.Item(save_column).action_triggered = True
                                 'UPGRADE_WARNING: Couldn't resolve default property of object Save_Item() value. Click for more: 'ms-help://MS.VSCC.v90/dv_common/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                                Varcollection.Item(save_column).value = Save_Item(CStr(v.Rules(i).expressions(do_recursive).action), dictconn, Varcollection, save_column)
+                                Varcollection.Item(save_column).value = Save_Item(CStr(v.Rules(i).expressions(expr_index).action), dictconn, Varcollection, save_column)
                                 SaveData.Save_Item_To_Database(CStr(Varcollection.Item(save_column).value), dictconn, de_public.public_de_dataconn, save_column, Varcollection, de_public.public_de_overridetable, de_public.public_de_qid)
                                 FireItemDisableRules(dictconn, save_column, Varcollection, Rulecollection, True, 1, do_firerule)
                                 FireItemSaveRules(dictconn, save_column, Varcollection, Rulecollection, cascade_rule_number, do_firerule, fired_by_dataentry)
                             End If
                         Else
                             'UPGRADE_WARNING: Couldn't resolve default property of object Save_Item(). Click for more: 'ms-help://MS.VSCC.v90/dv_common/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                            SaveData.Save_Item_To_Database(Save_Item(CStr(v.Rules(i).expressions(do_recursive).action), dictconn, Varcollection, save_column), dictconn, de_public.public_de_dataconn, save_column, Varcollection, de_public.public_de_overridetable, de_public.public_de_qid)
+                            SaveData.Save_Item_To_Database(Save_Item(CStr(v.Rules(i).expressions(expr_index).action), dictconn, Varcollection, save_column), dictconn, de_public.public_de_dataconn, save_column, Varcollection, de_public.public_de_overridetable, de_public.public_de_qid)
                         End If
                     Next j
                 End If
@@ -82,15 +82,15 @@ Partial Module Inference
                 'UPGRADE_WARNING: Couldn't resolve default property of object Varcollection.Item().value. Click for more: 'ms-help://MS.VSCC.v90/dv_common/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 valuev_value = CStr(Varcollection.Item(derive_field_name).fieldname)
                 On Error GoTo errget
-                s_rulename = CStr(v.Rules(i).expressions(1).eqtag)
+                derive_sql = CStr(v.Rules(i).expressions(1).eqtag)
                 ' A derive tag without this prefix ends the whole call, so any rules after it for
                 ' this item are not run.
-                If InStr(s_rulename, "JETENGINE:") = 0 Then Exit Sub
+                If InStr(derive_sql, "JETENGINE:") = 0 Then Exit Sub
                 ' Mid from 11 drops the 10-character prefix. The qid has its quotes doubled and is
                 ' appended as an extra condition, so the tag's statement must end in a WHERE
                 ' clause.
-                s_rulename = VB.Mid(s_rulename, 11) & " AND qid = '" & Replace(de_public.public_de_qid, "'", "''") & "'"
-                Call Transaction.TransactionExecute(ModuleDataConn, s_rulename)
+                derive_sql = VB.Mid(derive_sql, 11) & " AND qid = '" & Replace(de_public.public_de_qid, "'", "''") & "'"
+                Call Transaction.TransactionExecute(ModuleDataConn, derive_sql)
                 datasethandle = Transaction.OpenRecordset("SELECT " & derive_field_name & " FROM " & ModuleName & " WHERE qid = '" & Replace(de_public.public_de_qid, "'", "''") & "'", ModuleDataConn)
                 ' Appending "" turns a DBNull column into an empty string.
                 v.Rules(i).expressions(1).action = Trim(CStr(datasethandle.Tables("BASE").Rows(0).Item(derive_field_name) & ""))

@@ -27,7 +27,7 @@ Module LoadData
 		Dim loctable As DataSet
 		Dim tablesql As String
 		Dim tablename As String
-		Dim locscreen As String
+		Dim cached_pcfile As String
 
 		' The Varcollection field named by each control's Tag receives its value here, one cached
 		' or queried row per field.
@@ -41,11 +41,11 @@ Module LoadData
 			On Error Resume Next
 			' If the table has no cached recordset the lookup fails silently, "z" survives, and
 			' the value is queried from the database instead.
-			locscreen = "z"
-			locscreen = ScreensetRecordSets(tablename).pcfile
+			cached_pcfile = "z"
+			cached_pcfile = ScreensetRecordSets(tablename).pcfile
 			' From here any error jumps to ErrorExit and silently abandons the remaining fields.
 			On Error GoTo ErrorExit
-			If locscreen <> "z" Then
+			If cached_pcfile <> "z" Then
 				tablerows = ScreensetRecordSets(tablename).zDataTable.rows(0)
 				If Varcollection(counter).edittype = 6 Then
 					' Edit type 6 values are stored as "(code) description" rather than the bare

@@ -12,31 +12,31 @@ Module Share
         Dim Z As Integer
         Dim m As Integer
         Dim cont As Control
-        Dim constr As String = Nothing
+        Dim type_name As String = Nothing
         Dim msgstr As String = Nothing
 
 
         For Z = 1 To ScreenControls.Count
             For m = 1 To ScreenControls(Z).controls.Count
                 cont = ScreenControls(Z).controls(m).screencontrol
-                ' constr is cleared for each control, so a control of another type shows no type.
-                constr = Nothing
+                ' type_name is cleared for each control, so a control of another type shows no type.
+                type_name = Nothing
                 If TypeOf cont Is Label Then
-                    constr = "LABEL"
+                    type_name = "LABEL"
                 ElseIf TypeOf cont Is RadioButton Then
-                    constr = "RADIO"
+                    type_name = "RADIO"
                 ElseIf TypeOf cont Is CheckBox Then
-                    constr = "CHECK"
+                    type_name = "CHECK"
                 ElseIf TypeOf cont Is ListBox Then
-                    constr = "LISTBOX"
+                    type_name = "LISTBOX"
                 ElseIf TypeOf cont Is GroupBox Then
-                    constr = "GROUPBOX"
+                    type_name = "GROUPBOX"
                 ElseIf TypeOf cont Is TextBox Then
-                    constr = "TEXTBOX"
+                    type_name = "TEXTBOX"
                 ElseIf TypeOf cont Is MaskedTextBox Then
-                    constr = "MASKBOX"
+                    type_name = "MASKBOX"
                 End If
-                msgstr = msgstr + constr + cont.AccessibleDescription + ":" + _
+                msgstr = msgstr + type_name + cont.AccessibleDescription + ":" + _
                 CStr(cont.TabIndex) + ":" + _
                  CStr(cont.TabStop) + ":" & _
                   cont.Tag & ":" & Chr(13) & Chr(10)
@@ -292,26 +292,26 @@ Err_CountFor:
         '    macthchar = ":" 
         'NOTE: Will return nothing
         Dim m As Integer
-        Dim charno As Integer
-        Dim categl As String
+        Dim sep_count As Integer
+        Dim field_text As String
         Dim currentchar As String
 
         ParseChar = Nothing
         On Error GoTo Err_ParseChar
         If Not Len(Trim(LOCPARS)) > 0 Then Exit Function
 
-        charno = 0
-        categl = Nothing
+        sep_count = 0
+        field_text = Nothing
         For m = 1 To Len(Trim(LOCPARS))
             currentchar = Mid(Trim(LOCPARS), m, 1)
             If currentchar = matchchar Then
-                charno = charno + 1
-                If charno = locnumb + 1 Then
-                    Return (categl)
+                sep_count = sep_count + 1
+                If sep_count = locnumb + 1 Then
+                    Return (field_text)
                 End If
-                categl = Nothing
+                field_text = Nothing
             Else
-                categl = categl & currentchar
+                field_text = field_text & currentchar
             End If
         Next m
         ParseChar = Nothing
@@ -330,9 +330,9 @@ Err_ParseChar:
         On Error GoTo Replace_Error
         Dim ret As String
         Dim Found As Long
-        Dim PV_Template As String
+        Dim original_text As String
 
-        PV_Template = chstr  'Give us the original string
+        original_text = chstr  'Give us the original string
         ret = chstr
         Do
             Found = InStr(UCase(ret), UCase(chfrom))
@@ -351,7 +351,7 @@ Err_ParseChar:
 
 ' On any error the original string is returned unchanged.
 Replace_Error:
-        Replace_String_With = PV_Template
+        Replace_String_With = original_text
     End Function
 
 End Module

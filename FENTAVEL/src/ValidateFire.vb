@@ -7,14 +7,14 @@ Module ValidateFire
     ''' returns whatever the item rules return.
     ''' </summary>
     Public Function Validate_Item(ByRef cmbgoto As System.Windows.Forms.ComboBox, ByVal theindex As Integer, ByVal item_name As String, ByRef Varcollection As Collection, ByRef Rules As Collection, ByVal apppath As String) As Boolean
-        Dim dateformat As String
+        Dim number_format As String
         Dim number_string As String, min_string As String, max_string As String
         Dim minutes_num, month_string, day_string, year_string As String
         Dim numdigits_before_dp, numdigits, idx As Integer
         Dim hour_num As String
         Dim temp_value As String
         '** check for formats
-        Dim first_word As String = vbNullString
+        Dim allowed_codes As String = vbNullString
         Dim lookupvalue_found As Boolean
         ' After any runtime error, execution goes on at the statement after the one that failed.
         On Error GoTo trap
@@ -73,19 +73,19 @@ Module ValidateFire
                         End If
                         ' Example: format "999.99" gives 2 digits after the point and 3 before. So
                         ' "12.345" fails on the decimals and "1234.5" fails on the whole part.
-                        dateformat = Varcollection.Item(item_name).dataformat
-                        If InStr(dateformat, ".") > 0 Then           '3-1-2006  if we specified a decimal point
+                        number_format = Varcollection.Item(item_name).dataformat
+                        If InStr(number_format, ".") > 0 Then           '3-1-2006  if we specified a decimal point
                             ' A format ending in "." sets no digit counts, so both digit checks
                             ' are skipped.
-                            If Mid(dateformat, Len(dateformat), 1) = "." Then
+                            If Mid(number_format, Len(number_format), 1) = "." Then
                                 'skip the formatting since the user did not give us a format as they did not specify the # of digits after the decimal point
                             Else
                                 '*** before the decimal
                                 '*** set the number for displaying the number of digits before the decimal point
                                 '*** this is from the . to the right - i.e. digits after the decimal point in the format
-                                numdigits = Len(dateformat) - InStr(dateformat, ".")
+                                numdigits = Len(number_format) - InStr(number_format, ".")
                                 '*** here is the number of digits in the format before the decimal point
-                                numdigits_before_dp = Len(dateformat) - numdigits - 1
+                                numdigits_before_dp = Len(number_format) - numdigits - 1
                                 If InStr(number_string, ".") > 0 Then  '*** if we found a decimal point
                                     '*** if the number of digits after the decimal point is greater than the number of digits in the format
                                     If Len(number_string) - InStr(number_string, ".") > numdigits Then
@@ -119,13 +119,13 @@ Module ValidateFire
                                 For idx = 1 To Varcollection.Item(item_name).lookup.count
                                     ' This builds the list shown in the message, e.g. "1, 2, 3",
                                     ' with the trailing ", " cut off below.
-                                    first_word = first_word & Varcollection.Item(item_name).lookup(idx).govalue & ", "
+                                    allowed_codes = allowed_codes & Varcollection.Item(item_name).lookup(idx).govalue & ", "
                                     If number_string & vbNullString = Varcollection.Item(item_name).lookup(idx).govalue Then
                                         lookupvalue_found = True
                                     End If
                                 Next
                                 If Not lookupvalue_found Then
-                                    Call Share.MsgBox("Number entered must be equal to: " & Mid$(first_word, 1, Len(first_word) - 2), MsgBoxStyle.Critical)
+                                    Call Share.MsgBox("Number entered must be equal to: " & Mid$(allowed_codes, 1, Len(allowed_codes) - 2), MsgBoxStyle.Critical)
                                     de_public.have_displayed_warning_popup = True
                                     Return True
                                 End If
@@ -258,7 +258,7 @@ trap:
         '* what we are doing is showing a dialog if any errors or warnings.  If the user quits out &
         '   have a dirty flag then show the action reason popup
 
-        Dim msgdisplayed As Boolean = False
+        Dim has_error As Boolean = False
         Dim msgcollection As New Collection
         Dim shouldsave As Boolean
         Dim i As Integer
@@ -277,7 +277,7 @@ trap:
             ' action-reason form receives it.
             For i = 1 To msgcollection.Count
                 If msgcollection.Item(i).type = "ERROR" Then
-                    msgdisplayed = True
+                    has_error = True
                 End If
             Next i
             ' These are cleared so that only a choice made on the messages form comes back to the
@@ -298,7 +298,7 @@ trap:
                 '* encountered, thus they need to fix the error
                 Dim theActionReason As frmActionReason
                 theActionReason = New frmActionReason()
-                Validate_All_Items = theActionReason.LoadActionReason(msgdisplayed)
+                Validate_All_Items = theActionReason.LoadActionReason(has_error)
             End If
         End If
     End Function

@@ -5,11 +5,11 @@ Imports ADODB
 Partial Module Inference
 	
     Public Sub FireAllDisableRules(ByVal dictconn As String, ByRef Varcollection As Collection, ByVal Rulecollection As Collection, ByVal clear_values As Boolean)
-        Dim Current_Var, Expression_count, Assign_var_name, i As Integer
+        Dim rule_index, expr_index, action_var_index, i As Integer
         Dim orig_value As String = vbNullString
-        Dim ruling_thing As Boolean
+        Dim disable_item As Boolean
         Dim logic_flag As Boolean
-        Dim ReturnString As String
+        Dim current_rule_type As String
         Dim name As String
         Dim DisabledLine As String = vbNullString
 
@@ -19,19 +19,19 @@ Partial Module Inference
 
         For i = 1 To Rulecollection.Count
             With Rulecollection.Item(i)
-                For Current_Var = 1 To .Rules.Count
-                    ReturnString = .Rules(Current_Var).rule_type
-                    If ReturnString = "DISABLE" Or ReturnString = "ENABLE" Then
+                For rule_index = 1 To .Rules.Count
+                    current_rule_type = .Rules(rule_index).rule_type
+                    If current_rule_type = "DISABLE" Or current_rule_type = "ENABLE" Then
 
-                        ruling_thing = False
-                        ruling_thing = EvaluateLogic(.Rules(Current_Var).expressions, Varcollection, Rulecollection, Expression_count, False, "", False, ReturnString, DisabledLine, logic_flag)
-                        If ReturnString = "ENABLE" Then
-                            ' For ENABLE the result is inverted, so ruling_thing always means the
+                        disable_item = False
+                        disable_item = EvaluateLogic(.Rules(rule_index).expressions, Varcollection, Rulecollection, expr_index, False, "", False, current_rule_type, DisabledLine, logic_flag)
+                        If current_rule_type = "ENABLE" Then
+                            ' For ENABLE the result is inverted, so disable_item always means the
                             ' item should be disabled.
-                            If ruling_thing = True Then ruling_thing = False Else ruling_thing = True
+                            If disable_item = True Then disable_item = False Else disable_item = True
                         End If
-                        For Assign_var_name = 1 To .Rules(Current_Var).expressions(Expression_count).action_variables.Count
-                            name = .Rules(Current_Var).expressions(Expression_count).action_variables(Assign_var_name).name
+                        For action_var_index = 1 To .Rules(rule_index).expressions(expr_index).action_variables.Count
+                            name = .Rules(rule_index).expressions(expr_index).action_variables(action_var_index).name
 
                             ' The sentinel stays in orig_value only when the lookup below fails,
                             ' which marks a name that is not in Varcollection.
@@ -45,11 +45,11 @@ Partial Module Inference
                                 ' Only items whose state actually changes are flagged and possibly
                                 ' cleared, so items already in the right state are not saved
                                 ' again.
-                                If Varcollection.Item(name).disabled <> ruling_thing Then
+                                If Varcollection.Item(name).disabled <> disable_item Then
                                     Varcollection.Item(name).action_triggered = True
-                                    Varcollection.Item(name).disabled = ruling_thing
+                                    Varcollection.Item(name).disabled = disable_item
 
-                                    If ruling_thing Then
+                                    If disable_item Then
                                         If clear_values Then
                                             ' A save happens only if there was a value to clear.
                                             If Varcollection.Item(name).value <> "" Then
@@ -61,15 +61,15 @@ Partial Module Inference
                                 End If
                             Else
                                 '			State var may not be defined in the current section
-                                If ruling_thing Then
+                                If disable_item Then
                                     If clear_values Then
                                         Call Save_Item_To_Database(Nothing, dictconn, de_public.public_de_dataconn, name, Varcollection, de_public.public_de_overridetable, de_public.public_de_qid)
                                     End If
                                 End If
                             End If
-                        Next Assign_var_name
+                        Next action_var_index
                     End If
-                Next Current_Var
+                Next rule_index
             End With
         Next i
         Exit Sub
@@ -79,11 +79,11 @@ ErrHandler:
     End Sub
 
     Public Sub FireItemDisableRules(ByVal dictconn As String, ByVal item_name As String, ByRef Varcollection As Collection, ByVal Rulecollection As Collection, ByVal clear_values As Boolean, ByRef cascade_rule_number As Integer, ByRef do_firerule As Boolean)
-        Dim Current_Var, Expression_count, Assign_var_name, ret As Integer
+        Dim rule_index, expr_index, action_var_index, ret As Integer
         Dim orig_value As String = vbNullString
-        Dim ruling_thing As Boolean
+        Dim disable_item As Boolean
         Dim logic_flag As Boolean
-        Dim ReturnString As String
+        Dim current_rule_type As String
         Dim name As String
         Dim DisabledLine As String
 
@@ -103,33 +103,33 @@ ErrHandler:
         ' If item_name has no entry in Rulecollection, Item raises an error and the sub exits
         ' through ErrHandler.
         With Rulecollection.Item(item_name)
-            For Current_Var = 1 To .Rules.Count
-                ReturnString = .Rules(Current_Var).rule_type
-                If ReturnString = "FIRERULE" Then
+            For rule_index = 1 To .Rules.Count
+                current_rule_type = .Rules(rule_index).rule_type
+                If current_rule_type = "FIRERULE" Then
                     ' The fired rule starts with the already decremented count, for example 2. Its
                     ' own decrement lands in ret, not in cascade_rule_number.
                     ret = cascade_rule_number
-                    FireItemDisableRules(dictconn, .Rules(Current_Var).fire_rule_id, Varcollection, Rulecollection, clear_values, ret, do_firerule)
-                ElseIf ReturnString = "DISABLE" Or ReturnString = "ENABLE" Then
+                    FireItemDisableRules(dictconn, .Rules(rule_index).fire_rule_id, Varcollection, Rulecollection, clear_values, ret, do_firerule)
+                ElseIf current_rule_type = "DISABLE" Or current_rule_type = "ENABLE" Then
 
-                    ruling_thing = False
-                    ruling_thing = EvaluateLogic(.Rules(Current_Var).expressions, Varcollection, Rulecollection, Expression_count, False, "", False, ReturnString, DisabledLine, logic_flag)
-                    If ReturnString = "ENABLE" Then
-                        If ruling_thing = True Then ruling_thing = False Else ruling_thing = True
+                    disable_item = False
+                    disable_item = EvaluateLogic(.Rules(rule_index).expressions, Varcollection, Rulecollection, expr_index, False, "", False, current_rule_type, DisabledLine, logic_flag)
+                    If current_rule_type = "ENABLE" Then
+                        If disable_item = True Then disable_item = False Else disable_item = True
                     End If
-                    For Assign_var_name = 1 To .Rules(Current_Var).expressions(Expression_count).action_variables.Count
-                        name = .Rules(Current_Var).expressions(Expression_count).action_variables(Assign_var_name).name
+                    For action_var_index = 1 To .Rules(rule_index).expressions(expr_index).action_variables.Count
+                        name = .Rules(rule_index).expressions(expr_index).action_variables(action_var_index).name
                         orig_value = "zebraskunk"
                         On Error Resume Next
                         orig_value = Varcollection.Item(name).fieldname
                         On Error GoTo ErrHandler
                         If orig_value <> "zebraskunk" Then
-                            If Varcollection.Item(name).disabled <> ruling_thing Then
+                            If Varcollection.Item(name).disabled <> disable_item Then
                                 Varcollection.Item(name).action_triggered = True
-                                Varcollection.Item(name).disabled = ruling_thing
+                                Varcollection.Item(name).disabled = disable_item
 
 
-                                If ruling_thing Then
+                                If disable_item Then
                                     If clear_values Then
                                         If Varcollection.Item(name).value <> vbNullString Then
                                             Varcollection.Item(name).value = vbNullString
@@ -148,7 +148,7 @@ ErrHandler:
                             End If
                         Else
                             '			State var may not be defined in the current section
-                            If ruling_thing Then
+                            If disable_item Then
                                 If clear_values Then
                                     ' The name has no entry in Varcollection, yet a disabling rule
                                     ' still saves it.
@@ -156,9 +156,9 @@ ErrHandler:
                                 End If
                             End If
                         End If
-                    Next Assign_var_name
+                    Next action_var_index
                 End If
-            Next Current_Var
+            Next rule_index
         End With
         Exit Sub
 ErrHandler:
