@@ -550,7 +550,7 @@ ErrorHandler:
                     If prnheadrflg = True Then
                         prnheadrflg = False
 
-                        RptXML.ReptHeadr = CType(newHeadrStr, String)
+                        RptXML.ReptHeadr = newHeadrStr
                     Else
                         RptXML.ReptHeadr = Nothing
                     End If
@@ -668,7 +668,7 @@ ErrorHandler:
 
                     If prnheadrflg = True Then
                         prnheadrflg = False
-                        RptXML.ReptHeadr = CType(newHeadrStr, String)
+                        RptXML.ReptHeadr = newHeadrStr
                     Else
                         RptXML.ReptHeadr = Nothing
                     End If
@@ -739,7 +739,7 @@ ErrorHandler:
 
                     If prnheadrflg = True Then
                         prnheadrflg = False
-                        RptXML.ReptHeadr = CType(newHeadrStr, String)
+                        RptXML.ReptHeadr = newHeadrStr
                     Else
                         RptXML.ReptHeadr = Nothing
                     End If
@@ -817,7 +817,7 @@ ErrorHandler:
 
                     If prnheadrflg = True Then
                         prnheadrflg = False
-                        RptXML.ReptHeadr = CType(newHeadrStr, String)
+                        RptXML.ReptHeadr = newHeadrStr
                     Else
                         RptXML.ReptHeadr = Nothing
                     End If
@@ -880,7 +880,7 @@ ErrorHandler:
 
                         If prnheadrflg = True Then
                             prnheadrflg = False
-                            RptXML.ReptHeadr = CType(newHeadrStr, String)
+                            RptXML.ReptHeadr = newHeadrStr
                         Else
                             RptXML.ReptHeadr = Nothing
                         End If
@@ -937,7 +937,7 @@ ErrorHandler:
 
                     If prnheadrflg = True Then
                         prnheadrflg = False
-                        RptXML.ReptHeadr = CType(newHeadrStr, String)
+                        RptXML.ReptHeadr = newHeadrStr
                     Else
                         RptXML.ReptHeadr = Nothing
                     End If
@@ -999,7 +999,7 @@ ErrorHandler:
 
                     If prnheadrflg = True Then
                         prnheadrflg = False
-                        RptXML.ReptHeadr = CType(newHeadrStr, String)
+                        RptXML.ReptHeadr = newHeadrStr
                     Else
                         RptXML.ReptHeadr = Nothing
                     End If

@@ -470,7 +470,7 @@ Partial Public Class frmArchiveSetup
             End If
             .Description = "Select the directory."
             If .ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                txtArcPath.Text = QualifyPath(.SelectedPath.ToString())
+                txtArcPath.Text = QualifyPath(.SelectedPath)
             End If
         End With
     End Sub

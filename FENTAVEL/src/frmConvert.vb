@@ -82,7 +82,7 @@ Public Class frmConvert
             .Filter = "Access Database Files (*.mdb)|*.mdb"
             .Title = "Find an access database."
             If (.ShowDialog = Windows.Forms.DialogResult.OK) Then
-                txtSourceLocation.Text = .FileName.ToString
+                txtSourceLocation.Text = .FileName
             End If
         End With
 
@@ -117,7 +117,7 @@ Public Class frmConvert
             End If
             .Description = "Select the database to convert."
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
-                txtTargetLocation.Text = .SelectedPath.ToString
+                txtTargetLocation.Text = .SelectedPath
             End If
         End With
 

@@ -1057,7 +1057,7 @@ ErrHandler:
             End If
             .Description = "Select the directory."
             If .ShowDialog = DialogResult.OK Then
-                TextBox2.Text = .SelectedPath.ToString
+                TextBox2.Text = .SelectedPath
             End If
         End With
     End Sub

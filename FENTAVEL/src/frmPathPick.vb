@@ -71,7 +71,7 @@ Public Class frmPathPick
                     End If
                     .Description = "Select the main database directory."
                     If .ShowDialog() = Windows.Forms.DialogResult.OK Then
-                        Me.DataLocationTxt.Text = _FileFolderBrowser.SelectedPath.ToString
+                        Me.DataLocationTxt.Text = _FileFolderBrowser.SelectedPath
                     Else
                         Exit Sub
                     End If
@@ -172,7 +172,7 @@ Public Class frmPathPick
             End If
             .Description = "Select the main database directory."
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
-                Me.DataLocationTxt.Text = _FileFolderBrowser.SelectedPath.ToString
+                Me.DataLocationTxt.Text = _FileFolderBrowser.SelectedPath
             End If
         End With
 

@@ -25,7 +25,7 @@ Public Class frmPrintFromFile
             End Try
 
             If (.ShowDialog() = System.Windows.Forms.DialogResult.OK) Then
-                txtSourceLocation.Text = .FileName.ToString()
+                txtSourceLocation.Text = .FileName
             Else
                 ' A cancelled dialog clears the path, so Print then reports a missing file.
                 txtSourceLocation.Text = Nothing

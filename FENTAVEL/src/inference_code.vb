@@ -87,14 +87,10 @@ ErrHandler:
         Dim name As String
         Dim DisabledLine As String
 
-        Dim orig_number As Integer
-
-
         On Error GoTo ErrHandler
 
         DisabledLine = vbNullString
 
-        orig_number = cascade_rule_number
         ' cascade_rule_number is the remaining chain depth, and zero stops the chain. It is
         ' decremented ByRef, so the caller sees the lower count.
         If cascade_rule_number = 0 Then Exit Sub

@@ -13,9 +13,6 @@ Partial Module basIRFPAIValidate
     Private Sub Build_Error_Collection(ByVal locVarName As String, ByVal loclocation As Integer, ByVal locwarnstring As String, ByVal locwarntype As String, ByVal loc_IRFPAI_error_set As Collection, ByVal locwarnlocation As String, ByVal locwarnform_desc As String)
 
         On Error Resume Next
-        Dim iccount As Integer
-        iccount = 0
-        iccount = loc_IRFPAI_error_set.Count
 
         On Error GoTo ErrHandler
         Dim Associated_error As New clsError

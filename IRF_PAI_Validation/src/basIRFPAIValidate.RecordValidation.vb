@@ -14,7 +14,6 @@ Partial Module basIRFPAIValidate
         Dim i, j As Integer
         Dim checklist_tmp, data_tmp As String
         Dim error_flg As Boolean
-        Dim future_error_status As String
         Dim Record_Inactivated As Boolean
 
 
@@ -49,7 +48,7 @@ Partial Module basIRFPAIValidate
                         If (Trim(IRFPAI_vars(i).skipme) = Nothing) And (InStr(UCase(IRFPAI_vars(i).range), "SP") > 0) Then
                         Else
                             error_flg = True
-                            Call Build_Error_Collection(IRFPAI_vars(i).fieldname, i, "A value is required for this field.", future_error_status & "ERROR", loc_IRFPAI_error_set, IRFPAI_vars(i).location, IRFPAI_vars(i).form_desc)
+                            Call Build_Error_Collection(IRFPAI_vars(i).fieldname, i, "A value is required for this field.", "ERROR", loc_IRFPAI_error_set, IRFPAI_vars(i).location, IRFPAI_vars(i).form_desc)
                         End If
                     End If
                 Else

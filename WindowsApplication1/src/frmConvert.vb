@@ -82,7 +82,7 @@ Public Class frmConvert
 
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                 ' txtSourceLocation is read-only, so this dialog is the only way a path gets in.
-                txtSourceLocation.Text = .FileName.ToString
+                txtSourceLocation.Text = .FileName
             End If
         End With
     End Sub
