@@ -82,7 +82,10 @@ Public Class AdministrationTests
                                                    Ctl(f, "pwTxt").Text = "abc123"
                                                    Ctl(f, "LastNameTxt").Text = "Nurse"
                                                End Sub),
-            Press(Of frmEmp)("Btnclose", Sub(f) listed = Rows(f, "empDBList")),
+            Press(Of frmEmp)("Btnclose", Sub(f)
+                                             SelectRow(Ctl(f, "empDBList"), 1, "NURSE1") ' waits for the list that the save refreshes
+                                             listed = Rows(f, "empDBList")
+                                         End Sub),
             Press(Of frmMain)("logOff"),
             SignIn("nurse1", "abc123"),
             Press(Of frmMain)("logOff", Sub(f) signedIn = ModuleField("basFENTAVEL", "CurrentUserName") & If(ModuleField("basFENTAVEL", "DataEntry"), " data entry", "")),
