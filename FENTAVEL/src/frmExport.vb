@@ -349,7 +349,7 @@ Public Class frmExport
                 ' A row is written only when its status is '5' (Export Ready) or '3' (Exported)
                 ' and its trimmed irfexprt is 1258 or 1260 characters long. Either way only the
                 ' first 1258 characters go into the file.
-                If (((myDataRow("actionrs") & vbNullString) = "5" Or (myDataRow("actionrs") & vbNullString) = "3") And _
+                If (((myDataRow("actionrs") & vbNullString) = ASMT_EXPORT_READY Or (myDataRow("actionrs") & vbNullString) = ASMT_EXPORTED) And _
                     (Len(Trim(myDataRow("irfexprt") & Nothing)) = IRFPAISTRINGLENGTH Or Len(Trim(myDataRow("irfexprt") & Nothing)) = IRFPAISTRINGLENGTH_CRLF)) Then
                     If myDataRow("corr_num") <> "99" Then
                         'write export string to file
