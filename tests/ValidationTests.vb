@@ -20,7 +20,7 @@ Public Class ValidationTests
     End Sub
 
     ' Job 2: a whole file is checked and the report lists each accepted record's errors; a short line is
-    ' not counted.
+    ' reported and not counted.
     <Fact>
     Public Sub FileCheckWritesTheErrorReport()
         Dim folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "irfcheck" & Guid.NewGuid.ToString("N"))).FullName
@@ -30,20 +30,21 @@ Public Class ValidationTests
         Dim easy As New clsEasyValidate
         easy.Error_Check_IRFPAI_File(infile, outfile, False, BinFolder)
         Dim report As String() = File.ReadAllLines(outfile)
-        Assert.Contains("""Error(s) for a header record (Line 1):""", report)
-        Assert.Contains("""Error(s) for an assessment record.  (PC0001, line 4):""", report)
-        Assert.Contains("""   ERROR:  The value is out of range. (7) (8.Sex)""", report)
-        Assert.Equal(3, report.Count(Function(l) l = """   None"""))
-        Assert.Contains("""Error Check Complete.  Checked 4 records.""", report)
+        Assert.Contains("Error(s) for a header record (Line 1):", report)
+        Assert.Contains("Error(s) for an assessment record.  (PC0001, line 4):", report)
+        Assert.Contains("The data on line 3 is not 1260 in length.  Ignoring.", report)
+        Assert.Contains("   ERROR:  The value is out of range. (7) (8.Sex)", report)
+        Assert.Equal(3, report.Count(Function(l) l = "   None"))
+        Assert.Contains("Error Check Complete.  Checked 4 records.", report)
 
         ' Without the header check a file may start with a data record; with extra data ignored the
         ' count filler is not checked.
         File.WriteAllLines(infile, {DataRecord("CNT_FILLER=EXTRA"), TrailerRecord(2)})
         easy.Error_Check_IRFPAI_File_Ver2(infile, outfile, False, BinFolder, True, True)
         report = File.ReadAllLines(outfile)
-        Assert.Equal(2, report.Count(Function(l) l = """   None"""))
+        Assert.Equal(2, report.Count(Function(l) l = "   None"))
         easy.Error_Check_IRFPAI_File_Ver2(infile, outfile, False, BinFolder, True, False)
-        Assert.Contains("""   ERROR:  The value is out of range. (EXTRA) (CNT_FILLER.Count filler)""", File.ReadAllLines(outfile))
+        Assert.Contains("   ERROR:  The value is out of range. (EXTRA) (CNT_FILLER.Count filler)", File.ReadAllLines(outfile))
         Directory.Delete(folder, True)
     End Sub
 

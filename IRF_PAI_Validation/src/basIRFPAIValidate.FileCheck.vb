@@ -6,8 +6,8 @@ Partial Module basIRFPAIValidate
 
     ''' <summary>
     ''' Writes a text report of per-record errors for infile to outfile, then header, assessment and
-    ''' trailer counts. Lines rejected by IsValidIRF_PAIString get no report entry and are not
-    ''' counted.
+    ''' trailer counts. A line rejected by IsValidIRF_PAIString gets its message in the report and is
+    ''' not counted.
     ''' </summary>
     Public Sub Error_Check_IRF_PAI_File(ByVal infile As String, _
                                       ByVal outfile As String, _
@@ -68,14 +68,14 @@ Partial Module basIRFPAIValidate
                     loopcount = errorarray.Count
                     On Error GoTo ErrBranch
                     If loopcount > -1 Then
-                        WriteLine(outseq, "Error(s) for a header record (Line " & Trim(Str(inrecnum)) & "):")
+                        PrintLine(outseq, "Error(s) for a header record (Line " & Trim(Str(inrecnum)) & "):")
                         If errorarray.Count = 0 Then
-                            WriteLine(outseq, "   None")
+                            PrintLine(outseq, "   None")
                         End If
                         For loopcount = 1 To errorarray.Count
-                            WriteLine(outseq, "   " & errorarray(loopcount).errorstring)
+                            PrintLine(outseq, "   " & errorarray(loopcount).errorstring)
                         Next loopcount
-                        WriteLine(outseq)
+                        PrintLine(outseq)
                     End If
                     header_count = header_count + 1
                     record_count = record_count + 1
@@ -92,14 +92,14 @@ Partial Module basIRFPAIValidate
                     loopcount = errorarray.Count
                     On Error GoTo ErrBranch
                     If loopcount > -1 Then
-                        WriteLine(outseq, "Error(s) for a trailer record.  (Line " & Trim(Str(inrecnum)) & "):")
+                        PrintLine(outseq, "Error(s) for a trailer record.  (Line " & Trim(Str(inrecnum)) & "):")
                         If errorarray.Count = 0 Then
-                            WriteLine(outseq, Space(3) & "None")
+                            PrintLine(outseq, Space(3) & "None")
                         End If
                         For loopcount = 1 To errorarray.Count
-                            WriteLine(outseq, Space(3) & errorarray(loopcount).errorstring)
+                            PrintLine(outseq, Space(3) & errorarray(loopcount).errorstring)
                         Next loopcount
-                        WriteLine(outseq)
+                        PrintLine(outseq)
                     End If
                 Else
                     ' Both B2 and X2 records reach this branch and are counted as assessment
@@ -120,24 +120,26 @@ Partial Module basIRFPAIValidate
                     On Error GoTo ErrBranch
                     If loopcount > -1 Then
                         ' Characters 167 to 184 label the assessment in the report heading.
-                        WriteLine(outseq, "Error(s) for an assessment record.  (" & Trim(Mid(datastring, 167, 18)) & ", line " & Trim(Str(inrecnum)) & "):")
+                        PrintLine(outseq, "Error(s) for an assessment record.  (" & Trim(Mid(datastring, 167, 18)) & ", line " & Trim(Str(inrecnum)) & "):")
                         If errorarray.Count = 0 Then
-                            WriteLine(outseq, Space(3) & "None")
+                            PrintLine(outseq, Space(3) & "None")
                         End If
                         For loopcount = 1 To errorarray.Count
-                            WriteLine(outseq, Space(3) & Trim(errorarray(loopcount).errorstring))
+                            PrintLine(outseq, Space(3) & Trim(errorarray(loopcount).errorstring))
                         Next loopcount
-                        WriteLine(outseq)
+                        PrintLine(outseq)
                     End If
                 End If
+            Else
+                PrintLine(outseq, errmsg)
             End If
             inrecnum = inrecnum + 1
         Loop
         ' The total is always equal to record_count.
-        WriteLine(outseq, "Error Check Complete.  Checked " & Trim(Str(header_count + assess_count + trailer_count)) & " records.")
-        WriteLine(outseq, "  Header records checked=" & Trim(Str(header_count)))
-        WriteLine(outseq, "  Data records checked=" & Trim(Str(assess_count)))
-        WriteLine(outseq, "  Trailer records checked=" & Trim(Str(trailer_count)))
+        PrintLine(outseq, "Error Check Complete.  Checked " & Trim(Str(header_count + assess_count + trailer_count)) & " records.")
+        PrintLine(outseq, "  Header records checked=" & Trim(Str(header_count)))
+        PrintLine(outseq, "  Data records checked=" & Trim(Str(assess_count)))
+        PrintLine(outseq, "  Trailer records checked=" & Trim(Str(trailer_count)))
 
         FileClose(inseq)
 
@@ -145,10 +147,12 @@ Partial Module basIRFPAIValidate
         Exit Sub
 
 ErrBranch:
-        ' Only error 14 resumes; any other error ends the Sub.
+        ' Only error 14 resumes; any other error ends the Sub, with the error as the report's last line.
         If Err.Number = 14 Then
             Resume Next
         End If
+        PrintLine(outseq, "Error Check Stopped.  " & Err.Description)
+        FileClose(inseq, outseq)
     End Sub
 
     ''' <summary>
