@@ -199,7 +199,8 @@ Public Class ImportExportTests
                       "The assessment could not be imported because it is a duplicate assessment.",
                       "Import complete." & vbCrLf & "Records processed:  5" & vbCrLf & "Records imported:  1"}, said)
         Assert.Equal({"Error(s) occurred for an assessment record - Original assessment for EXAMPLE" & Space(11) & " at line 2:",
-                      "ERROR:  The value is out of range. (7) (8.Sex)", "Error check complete.  Records checked:  5"}, report)
+                      "ERROR:  The value is out of range. (7) (8.Sex)", "The data on line 3 is not 1260 in length.  Ignoring.",
+                      "Error check complete.  Records checked:  5"}, report)
         Assert.Equal("NEW NAME HOSPITAL", Sql(dir & "IRF.MDB", "SELECT FAC_NAME FROM FACILITY"))
         ' the new patients, each with the assessment of its record: as imported, or with status 0 for the one in error
         Assert.Equal("JANE EXAMPLE 2 01/01/1950 01000;BOB EXAMPLE 7 01/01/1950 01000",

@@ -122,6 +122,8 @@ Module basImportExport
                         Case Else
 
                     End Select
+                Else
+                    locerrfile.WriteLine(err_msg)
                 End If
 
 
