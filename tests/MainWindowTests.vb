@@ -100,9 +100,23 @@ Public Class MainWindowTests
                                main.filterText.Text = "we"
                                main.filter_button.PerformClick()
                                found.Add(Column(main.patientDBList, 1))
+                           End Sub,
+                           Sub(main)
+                               ' With the patients' identifying columns encrypted the searches find the same patients.
+                               Using enc As New frmEncrypt
+                                   enc.encryptCurrentPatTab()
+                               End Using
+                               main.Search_Filter_Tab.SelectedTab = main.Search_TabPage
+                               main.filterText.Text = ""
+                               For Each search In {"0 test", "4 000000002"}
+                                   main.searchCombo1.SelectedIndex = CInt(search.Split(" "c)(0))
+                                   main.searchTextField.Text = search.Split(" "c)(1)
+                                   main.search_Button.PerformClick()
+                                   found.Add(Column(main.patientDBList, 1))
+                               Next
                            End Sub)
         Assert.Empty(said)
-        Assert.Equal({"TESTPATIENT", "OTHERMAN", "TESTPATIENT", "OTHERMAN", "TESTPATIENT", "OTHERMAN,TESTPATIENT", "OTHERMAN"}, found)
+        Assert.Equal({"TESTPATIENT", "OTHERMAN", "TESTPATIENT", "OTHERMAN", "TESTPATIENT", "OTHERMAN,TESTPATIENT", "OTHERMAN", "TESTPATIENT", "OTHERMAN"}, found)
         Directory.Delete(dir, True)
     End Sub
 

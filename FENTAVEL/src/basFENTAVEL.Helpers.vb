@@ -67,11 +67,21 @@ Partial Module basFENTAVEL
     ''' <summary>
     ''' The condition on PATIENTS of a search in the patient lists: the column of the search box's choice (0 last
     ''' name IRF5A, 1 Medicare IRF2, 2 Medicaid IRF3, 3 patient ID IRF5B, 4 SSN IRF7) starts with text, and the unit
-    ''' starts with unit; a part only when its text is given, Nothing when neither is.
+    ''' starts with unit; a part only when its text is given, Nothing when neither is. In the encrypted
+    ''' layout (see basEncrypt.oldPatTabExists) the column holds TripleDES bytes, so the patients whose
+    ''' decrypted value starts with text are named by FU_PATID instead.
     ''' </summary>
     Public Function PatientSearchClause(ByVal choice As Integer, ByVal text As String, ByVal unit As String) As String
         Dim clause As String = Nothing
-        If Trim(text) <> vbNullString Then clause = " " & New String() {"IRF5A", "IRF2", "IRF3", "IRF5B", "IRF7"}(choice) & " LIKE '" & Replace(text, "'", "''") & "%'"
+        Dim column As String = New String() {"IRF5A", "IRF2", "IRF3", "IRF5B", "IRF7"}(choice)
+        Dim found As New List(Of String)
+        If Trim(text) <> vbNullString Then clause = " " & column & " LIKE '" & Replace(text, "'", "''") & "%'"
+        If Trim(text) <> vbNullString AndAlso Not oldPatTabExists() Then
+            For Each row As DataRow In OpenRecordset("SELECT FU_PATID, " & column & " FROM patients", ModuleDataConn).Tables("BASE").Rows
+                If PatientText(row(column)).StartsWith(text, StringComparison.OrdinalIgnoreCase) Then found.Add("'" & Replace(row("FU_PATID").ToString, "'", "''") & "'")
+            Next
+            clause = " FU_PATID IN (" & IIf(found.Count = 0, "NULL", Join(found.ToArray, ",")) & ")"
+        End If
         If Trim(unit) <> vbNullString Then clause = IIf(clause = Nothing, "", clause & " AND") & " unit LIKE '" & Replace(Trim(unit), "'", "''") & "%'"
         Return clause
     End Function
