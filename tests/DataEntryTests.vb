@@ -310,6 +310,8 @@ Public Class DataEntryTests
         Assert.Equal({"ERROR:  A value is required for this field. (30.Days of therapy) "}, errors)
         Assert.Equal("Adm complete", status)
         Assert.Equal({"123456789", "01/12/2024", "10", "1", "Y", ""}, {"IRF7", "IRF13", "IRF30", "ACTIONRS", "ADM_COMP", "ISINUSE"}.Select(Function(c) Stored(dir, c)))
+        ' The right side of a rule such as "IRF13-IRF12 < -1" is the number itself, not the days between two fields.
+        Assert.Equal("-1", ProgramSession.Run("Inference", "GetRightSideValue", New Collection, "-1", 7, False, "", False, "", ""))
         IO.Directory.Delete(dir, True)
     End Sub
 

@@ -60,16 +60,17 @@ Partial Module Inference
         End If
       Else
         If InStr(rightside, "-") > 0 Then
-          rightsidevar = "BADVALUE"
           Dim span_text As String
           span_text = Mid(rightside, InStr(rightside, "(") + 1, 9999)
           If Right(span_text, 1) = ")" Then span_text = Mid(span_text, 1, Len(span_text) - 1)
           startstr = Mid(span_text, 1, InStr(span_text, "-") - 1)
           endstr = Mid(span_text, InStr(span_text, "-") + 1, 9999)
+          ' A side that is not two fields, such as "-1", fails a lookup and stays the literal.
           datestr1 = Varcollection.Item(startstr).value
           datestr2 = Varcollection.Item(endstr).value
           datetype1 = Varcollection.Item(startstr).edittype
           datetype2 = Varcollection.Item(endstr).edittype
+          rightsidevar = "BADVALUE"
           If datetype1 = 10 Or datetype2 = 10 Then
             If ValidDate(datestr1, datetype1) = True And ValidDate(datestr2, datetype2) = True Then rightsidevar = Trim(Str(DateDiff("d", DateValue(datestr1), DateValue(datestr2), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)))
             If do_english = True Then
@@ -165,8 +166,8 @@ Partial Module Inference
     End If
     GetRightSideValue = rightsidevar
     Exit Function
-' On any error the function returns whatever rightsidevar holds so far, which may be the sentinel
-' or "BADVALUE".
+' On any error the function returns whatever rightsidevar holds so far, which may be the literal,
+' the sentinel or "BADVALUE".
 L1:
     GetRightSideValue = rightsidevar
   End Function
