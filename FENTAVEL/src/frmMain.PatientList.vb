@@ -542,7 +542,7 @@ Partial Public Class frmMain
 
 
     Private Sub enterData()
-        ' Any error jumps to the empty handler below, which ends the sub without a message and
+        ' Any error jumps to the handler below, which shows the main form again with the error and
         ' skips the remaining steps.
         On Error GoTo ErrorHandler
 
@@ -623,6 +623,8 @@ Partial Public Class frmMain
         Exit Sub
 
 ErrorHandler:
+        Me.Visible = True
+        MessageBox.Show("Error: " & vbCrLf & Err.Description)
     End Sub
 
 
