@@ -43,7 +43,7 @@ Module LoadData
 			' the value is queried from the database instead.
 			cached_pcfile = "z"
 			cached_pcfile = ScreensetRecordSets(tablename).pcfile
-			' From here any error jumps to ErrorExit and silently abandons the remaining fields.
+			' From here any error jumps to ErrorExit, which reports it and abandons the remaining fields.
 			On Error GoTo ErrorExit
 			If cached_pcfile <> "z" Then
 				tablerows = ScreensetRecordSets(tablename).zDataTable.rows(0)
@@ -67,6 +67,7 @@ SkipAssign:
 		Next
 		Exit Sub
 ErrorExit:
+		Share.MsgBox("Error in LoadData_Into_Collection_From_Database:  " & Err.Description, MessageBoxIcon.Hand)
 	End Sub
 	''' <summary>
 	''' the_counter is the check box's 1-based position. With NOLSBF it reads that character
