@@ -344,6 +344,7 @@ ProcError:
         fac.Dispose()
 
         Cursor.Current = Cursors.Default
+        UpdateFacilityDataInAsmt = True
         Exit Function
 ProcError:
         MsgBox(Err.Description, MessageBoxIcon.Hand)
