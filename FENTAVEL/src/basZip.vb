@@ -35,7 +35,7 @@ Public Sub ZipDirectory(ByVal SourceDir As String, ByVal ZipFileName As string)
             Dim arrData(CInt(objFileStream.Length - 1)) As Byte
             objFileStream.Read(arrData, 0, arrData.Length)
 
-            Dim objEntry As New ZipEntry(strFile)
+            Dim objEntry As New ZipEntry(Path.GetFileName(strFile))
             objEntry.DateTime = DateTime.Now
             objEntry.Size = objFileStream.Length
             objFileStream.Close()
